@@ -1,0 +1,52 @@
+Partial Class FrmDatosReceta
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BtnMedicamentos As System.Windows.Forms.Button
+    Friend WithEvents TexNIFcolegiado As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents PanMedico As System.Windows.Forms.Panel
+    Friend WithEvents BtnCancelar As System.Windows.Forms.Button
+    Friend WithEvents BtnAceptar As System.Windows.Forms.Button
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents LabNumRecetas As System.Windows.Forms.Label
+    Friend WithEvents BtnCerrarSup As System.Windows.Forms.Button
+    Friend WithEvents BtnTest As System.Windows.Forms.Button
+    Friend WithEvents LabeRecetaActual As System.Windows.Forms.Label
+    Friend WithEvents BtnPaciente As System.Windows.Forms.Button
+    Friend WithEvents PanNumReceta As System.Windows.Forms.Panel
+    Friend WithEvents BtnCerrarPanNumRecetas As System.Windows.Forms.Button
+    Friend WithEvents BtnMenos As System.Windows.Forms.Button
+    Friend WithEvents BtnMas As System.Windows.Forms.Button
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Lab60dias As System.Windows.Forms.Label
+    Friend WithEvents BtnAyda As System.Windows.Forms.Button
+    Friend WithEvents PicLogoColegiado As System.Windows.Forms.PictureBox
+    Friend WithEvents TexNombreCompletoColegiado As System.Windows.Forms.TextBox
+    Friend WithEvents TexNumColegiado As System.Windows.Forms.TextBox
+    Friend WithEvents TexEspecialidad As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents BtnEspecialidad As System.Windows.Forms.Button
+    Friend WithEvents PanEspecialidades As System.Windows.Forms.Panel
+    Friend WithEvents BtnCerrarEspecialidad As System.Windows.Forms.Button
+    Friend WithEvents BtnHoyFechaPres As System.Windows.Forms.Button
+    Friend WithEvents BtnHoyFechaDisp As System.Windows.Forms.Button
+    Friend WithEvents BtnAñadirEspecialidad As System.Windows.Forms.Button
+    Friend WithEvents PanNuevaEspeciaidad As System.Windows.Forms.Panel
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents BtnCancelarNuevaEspecialidad As System.Windows.Forms.Button
+    Friend WithEvents BtnAceptarNuevaEspecialidad As System.Windows.Forms.Button
+    Friend WithEvents TexNuevaEspecialidad As System.Windows.Forms.TextBox
+    Friend WithEvents LabTituloPanEspecilaidades As System.Windows.Forms.Label
+    Friend WithEvents PanNumeroRecetas As System.Windows.Forms.Panel
+    Friend WithEvents TexNumRecetas As System.Windows.Forms.TextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents BtnCancelarNumRecetas As System.Windows.Forms.Button
+    Friend WithEvents BtnImprimirNumRecetas As System.Windows.Forms.Button
+    Friend WithEvents PanTop As System.Windows.Forms.Panel
+    Friend WithEvents PicRecetator As System.Windows.Forms.PictureBox
+    Friend WithEvents LabTituloRecetaActual As System.Windows.Forms.Label
+    Friend WithEvents BtnMinimizar As System.Windows.Forms.Button
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,54 @@
+Partial Class FormAgenda
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DGV As DataGridView
+    Friend WithEvents LabHuecosOcupados As Label
+    Friend WithEvents LabHuecosLibres As Label
+    Friend WithEvents LabHanLLegado As Label
+    Friend WithEvents LabFecha As Label
+    Friend WithEvents BtnDiaMenos As Button
+    Friend WithEvents BtnDiaMas As Button
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents LabPaciente As Label
+    Friend WithEvents ContextMenuYaCitado As ContextMenuStrip
+    Friend WithEvents VerFiliacionToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MenCopiarCita As ToolStripMenuItem
+    Friend WithEvents MenAnularCita As ToolStripMenuItem
+    Friend WithEvents MenPegarCita As ToolStripMenuItem
+    Friend WithEvents MenCortarCita As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents BtnAlmanaque As Button
+    Friend WithEvents TexBuscar As TextBox
+    Friend WithEvents Label1 As Label
+    Friend WithEvents LabHoy As Label
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents BtnBuscarPaciente As Button
+    Friend WithEvents BtnProximoPaciente As Button
+    Friend WithEvents ImageList1 As ImageList
+    Friend WithEvents BtnPaciente As Button
+    Friend WithEvents BtnRefrescar As Button
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents BtnVerPP As Button
+    Friend WithEvents PanMarcarComo As Panel
+    Friend WithEvents BtnCancelarMarcarComo As Button
+    Friend WithEvents BtnAceptarMarcarComo As Button
+    Friend WithEvents TexMarcarComo As TextBox
+    Friend WithEvents ContextMenuCitarMulti As ContextMenuStrip
+    Friend WithEvents MenCitarMulti As ToolStripMenuItem
+    Friend WithEvents MenBorrarMulti As ToolStripMenuItem
+    Friend WithEvents MenMarcarComoMulti As ToolStripMenuItem
+    Friend WithEvents BtnMarcarComo As Button
+    Friend WithEvents TexMarcarComoMotivo As TextBox
+    Friend WithEvents Label11 As Label
+    Friend WithEvents BtnMarcarTodoMotivo As Button
+    Friend WithEvents Label10 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents ContextMenuCitarUno As ContextMenuStrip
+    Friend WithEvents MenCitarUno As ToolStripMenuItem
+    Friend WithEvents MenBorrarUno As ToolStripMenuItem
+    Friend WithEvents MenMarcarUno As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+End Class

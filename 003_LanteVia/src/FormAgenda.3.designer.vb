@@ -1,0 +1,51 @@
+Partial Class FormAgenda
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenPegarCitaUno As ToolStripMenuItem
+    Friend WithEvents PicLogoMarcarComo As PictureBox
+    Friend WithEvents BtnImprimir As Button
+    Friend WithEvents BtnDiaHoy As Button
+    Friend WithEvents RadioButton5 As RadioButton
+    Friend WithEvents RadioButton4 As RadioButton
+    Friend WithEvents RadioButton3 As RadioButton
+    Friend WithEvents RadioButton2 As RadioButton
+    Friend WithEvents RadioButton1 As RadioButton
+    Friend WithEvents MenNocitar As ToolStripMenuItem
+    Friend WithEvents MenNoCitarUno As ToolStripMenuItem
+    Friend WithEvents ButtonPermutarModoAgenda As Button
+    Friend WithEvents ContextMenuLed As ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem9 As ToolStripMenuItem
+    Friend WithEvents ContextMenuStripLlego As ContextMenuStrip
+    Friend WithEvents ToolStripMenuItemInicial As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemEspera As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemConsulta As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemCobrar As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemCobrado As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents MenGuardarComoNota As ToolStripMenuItem
+    Friend WithEvents ButtonBloquear As Button
+    Friend WithEvents PanelObservaciones As Panel
+    Friend WithEvents TextBoxObservaciones As TextBox
+    Friend WithEvents ButtonCancelarObservaciones As Button
+    Friend WithEvents ButtonGrabarObservaciones As Button
+    Friend WithEvents LabelEstadoAgenda As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents ButtonObservaciones As Button
+    Friend WithEvents CheckBoxMostrarObservaciones As CheckBox
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents PresupuestarToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PanelNuevaFactura As Panel
+    Friend WithEvents TexMovil As TextBox
+    Friend WithEvents Label15 As Label
+    Friend WithEvents Label16 As Label
+    Friend WithEvents TexTelefono As TextBox
+    Friend WithEvents LabelConexionCreaGestionTitulo As Label
+End Class
