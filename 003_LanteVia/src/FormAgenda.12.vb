@@ -4,8 +4,6 @@ Imports GesFacProMini
 Partial Public Class FormAgenda
     Inherits System.Windows.Forms.Form
 
-    Private Property AgendaDiaEspecifico As Boolean
-    Public Property AgendaIntervaloExtra As Boolean
 
     Private Delegate Sub RefrescarAgenda()
 

@@ -1,0 +1,2 @@
+Public Module ModuleMain
+End Module

@@ -1,0 +1,2 @@
+Public Class ClasePrintDGV
+End Class

@@ -1,0 +1,2 @@
+Public Class ClassEntidadPaciente
+End Class

@@ -1,0 +1,2 @@
+Public Class ClassEntidadProceso
+End Class

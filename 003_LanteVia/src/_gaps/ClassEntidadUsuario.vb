@@ -1,0 +1,2 @@
+Public Class ClassEntidadUsuario
+End Class

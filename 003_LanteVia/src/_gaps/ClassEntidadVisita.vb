@@ -1,0 +1,2 @@
+Public Class ClassEntidadVisita
+End Class

@@ -1,0 +1,3 @@
+Public Class FormAseguradoras
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormCalendario
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormCambiaClave
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormCarga
+    Inherits Form
+End Class

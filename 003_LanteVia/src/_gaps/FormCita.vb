@@ -1,0 +1,3 @@
+Public Class FormCita
+    Inherits Form
+End Class

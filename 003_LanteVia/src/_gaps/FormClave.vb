@@ -1,0 +1,3 @@
+Public Class FormClave
+    Inherits Form
+End Class

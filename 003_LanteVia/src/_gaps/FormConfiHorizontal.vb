@@ -1,0 +1,3 @@
+Public Class FormConfiHorizontal
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormConfiLocal
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormConsentimientosTxt
+    Inherits Form
+End Class

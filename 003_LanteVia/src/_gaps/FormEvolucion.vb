@@ -1,0 +1,3 @@
+Public Class FormEvolucion
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormFestivos
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormGesDocDetalle
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormGesDocTipos
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormHistoricoVisitas
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormImagenes
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormImpRecetaOficial
+    Inherits Form
+End Class

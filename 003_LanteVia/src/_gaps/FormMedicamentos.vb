@@ -1,0 +1,3 @@
+Public Class FormMedicamentos
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormModoAlquiler
+    Inherits Form
+End Class

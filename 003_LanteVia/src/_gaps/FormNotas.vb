@@ -1,0 +1,3 @@
+Public Class FormNotas
+    Inherits Form
+End Class

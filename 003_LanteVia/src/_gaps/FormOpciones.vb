@@ -1,0 +1,3 @@
+Public Class FormOpciones
+    Inherits Form
+End Class

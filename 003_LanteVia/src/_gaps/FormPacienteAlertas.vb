@@ -1,0 +1,3 @@
+Public Class FormPacienteAlertas
+    Inherits Form
+End Class

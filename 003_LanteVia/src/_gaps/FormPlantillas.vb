@@ -1,0 +1,3 @@
+Public Class FormPlantillas
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FormRegistro
+    Inherits Form
+End Class

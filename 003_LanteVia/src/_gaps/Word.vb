@@ -1,0 +1,4 @@
+Namespace Global.Microsoft.Office.Interop.Word
+Public Class Application
+End Class
+End Namespace

@@ -1,0 +1,2 @@
+Public Class claseRegistro
+End Class
