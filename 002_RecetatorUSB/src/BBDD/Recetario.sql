@@ -1,0 +1,2 @@
+-- Recetario: schema of the Access database this part opens (the .accdb files are SQLite databases made from this file at build time).
+-- Each area appends its own section below.

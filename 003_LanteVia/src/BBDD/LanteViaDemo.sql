@@ -1,0 +1,3 @@
+-- LanteViaDemo: schema of the Access database this part opens (the .accdb files are SQLite databases made from this file at build time).
+-- Each area appends its own section below.
+-- The demo practice: applied after LanteViaInicial.sql.
