@@ -506,7 +506,7 @@ Partial Public Class FrmDatosReceta
         PanNumeroRecetas.Visible = False
     End Sub
 
-    Private Sub PanTop_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles PicLogo.MouseDown, LabeRecetaActual.MouseDown, PanTop.MouseDown, PicRecetator.MouseDown, LabTituloRecetaActual.MouseDown
+    Private Sub PanTop_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown, PicLogo.MouseDown, LabeRecetaActual.MouseDown, PanTop.MouseDown, PicRecetator.MouseDown, LabTituloRecetaActual.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' The press point is kept in the pressed control's own coordinates. Because that
             ' control moves with the form, the delta stays relative. For example, pressing at
@@ -514,7 +514,7 @@ Partial Public Class FrmDatosReceta
             Me.Tag = New Point(e.X, e.Y)
         End If
     End Sub
-    Private Sub PanTop_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles PicLogo.MouseMove, LabeRecetaActual.MouseMove, PanTop.MouseMove, PicRecetator.MouseMove, LabTituloRecetaActual.MouseMove
+    Private Sub PanTop_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove, PicLogo.MouseMove, LabeRecetaActual.MouseMove, PanTop.MouseMove, PicRecetator.MouseMove, LabTituloRecetaActual.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             With Me
                 Dim p As Point = CType(.Tag, Point)
@@ -574,7 +574,7 @@ Partial Public Class FrmDatosReceta
         End If
     End Sub
 
-    Private Sub BtnRecetasImpresas_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub BtnRecetasImpresas_Click(sender As System.Object, e As System.EventArgs) Handles BtnRecetasImpresas.Click
         ' Disposing the default instance makes the next access create a new form, so a patient
         ' name from an earlier call does not carry over when the current field is blank.
         FrmRecetasImpresas.Dispose()
@@ -584,15 +584,15 @@ Partial Public Class FrmDatosReceta
         FrmRecetasImpresas.Show()
     End Sub
 
-    Private Sub LabelMedicamentos_Click(sender As Object, e As EventArgs)
+    Private Sub LabelMedicamentos_Click(sender As Object, e As EventArgs) Handles LabelMedicamentos.Click
         AccesoMedicamentos()
     End Sub
 
-    Private Sub LabelPacientes_Click(sender As Object, e As EventArgs)
+    Private Sub LabelPacientes_Click(sender As Object, e As EventArgs) Handles LabelPacientes.Click
         AccesoPacientes()
     End Sub
 
-    Private Sub LabelConfiguracion_Click(sender As Object, e As EventArgs)
+    Private Sub LabelConfiguracion_Click(sender As Object, e As EventArgs) Handles LabelConfiguracion.Click
         If PanelSubMenu.Visible Then
             PanelSubMenu.Visible = False
         Else
@@ -603,17 +603,17 @@ Partial Public Class FrmDatosReceta
         End If
     End Sub
 
-    Private Sub LabelOtrasOperaciones_Click(sender As Object, e As EventArgs)
+    Private Sub LabelOtrasOperaciones_Click(sender As Object, e As EventArgs) Handles LabelOtrasOperaciones.Click
         PanelSubMenu.Visible = False
         AccesoConfi()
     End Sub
 
-    Private Sub LabelPresentarCambioNumeracion_Click(sender As Object, e As EventArgs)
+    Private Sub LabelPresentarCambioNumeracion_Click(sender As Object, e As EventArgs) Handles LabelPresentarCambioNumeracion.Click
         PanelSubMenu.Visible = False
         AccesoNumReceta()
     End Sub
 
-    Private Sub LabelOtrasOperaciones_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub LabelOtrasOperaciones_MouseLeave(sender As Object, e As EventArgs) Handles LabelOtrasOperaciones.MouseLeave
         LabelOtrasOperaciones.BackColor = Color.LightBlue
     End Sub
 

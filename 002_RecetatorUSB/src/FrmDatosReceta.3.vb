@@ -11,7 +11,7 @@ Imports Microsoft.VisualBasic
 Partial Public Class FrmDatosReceta
     Inherits System.Windows.Forms.Form
 
-    Private Sub LabelCargarRecetas_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub LabelCargarRecetas_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LabelCargarRecetas.Click
         PanelSubMenu.Visible = False
         ' Confirmation is asked first because the current batch file is replaced by the one
         ' loaded.
@@ -23,11 +23,11 @@ Partial Public Class FrmDatosReceta
         End If
     End Sub
 
-    Private Sub LabelSubMenuMouseHover(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub LabelSubMenuMouseHover(ByVal sender As Object, ByVal e As EventArgs) Handles LabelCargarRecetas.MouseHover, LabelCargarlogoColegio.MouseHover, LabelCargarLogoColegiado.MouseHover, LabelPresentarCambioNumeracion.MouseHover, LabelMoverPendrive.MouseHover, LabelOtrasOperaciones.MouseHover
         DirectCast(sender, Label).BackColor = Color.AliceBlue
     End Sub
 
-    Private Sub LabelSubMenuMouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub LabelSubMenuMouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles LabelCargarRecetas.MouseLeave, LabelCargarlogoColegio.MouseLeave, LabelCargarLogoColegiado.MouseLeave, LabelPresentarCambioNumeracion.MouseLeave, LabelMoverPendrive.MouseLeave
         DirectCast(sender, Label).BackColor = Color.LightBlue
     End Sub
 
@@ -77,6 +77,7 @@ Partial Public Class FrmDatosReceta
                 If ComprobarLoteUsado() Then
                     If My.Computer.FileSystem.FileExists(rutaDatos & "recetasOLD.xml") Then
                         My.Computer.FileSystem.CopyFile(rutaDatos & "recetasOLD.xml", rutaDatos & "recetas.xml", True)
+                        AbrirXMLrecetasYcomprobarColegiado(rutaDatos & "recetas.xml")
                     End If
                     Exit Sub
                 Else
@@ -103,6 +104,7 @@ Partial Public Class FrmDatosReceta
                     End If
                     InicializarMedico()
                     ContadorRecetas_Setup = 1
+                    MostrarContadorRecetas()
                     If Not BtnImprimir.Enabled Then
                         BtnImprimir.Text = "Imprimir"
                         BtnImprimir.Enabled = True
@@ -114,6 +116,7 @@ Partial Public Class FrmDatosReceta
                 ' shown.
                 If My.Computer.FileSystem.FileExists(rutaDatos & "recetasOLD.xml") Then
                     My.Computer.FileSystem.CopyFile(rutaDatos & "recetasOLD.xml", rutaDatos & "recetas.xml", True)
+                    AbrirXMLrecetasYcomprobarColegiado(rutaDatos & "recetas.xml")
                 End If
                 MsgBox("Se ha producido un error al leer el archivo XML de recetas proporcionado por su Colegio.", MsgBoxStyle.Critical)
             End If
@@ -126,7 +129,7 @@ Partial Public Class FrmDatosReceta
 
     End Sub
 
-    Private Sub LabelCargarLogoColegiado_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub LabelCargarLogoColegiado_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LabelCargarLogoColegiado.Click
         PanelSubMenu.Visible = False
         ' Changing either logo requires RegistradoOK.
         If RegistradoOK Then
@@ -193,7 +196,7 @@ Partial Public Class FrmDatosReceta
         End If
     End Sub
 
-    Private Sub LabelCargarlogoColegio_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub LabelCargarlogoColegio_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LabelCargarlogoColegio.Click
         PanelSubMenu.Visible = False
         If RegistradoOK Then
             CargarLogo("colegio")
@@ -202,7 +205,7 @@ Partial Public Class FrmDatosReceta
         End If
     End Sub
 
-    Private Sub ButtonBuscarPorDNI_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ButtonBuscarPorDNI_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonBuscarPorDNI.Click
         BuscarPacientePorDNI()
     End Sub
 
@@ -217,8 +220,7 @@ Partial Public Class FrmDatosReceta
 
             CmdConsulta = "SELECT * FROM Pacientes WHERE NIF=@p1;"
 
-            Using sqlCommand1 As DbCommand = Nothing 'Se inicializa con el comando
-                sqlCommand1 = pFabrica.CreateCommand
+            Using sqlCommand1 As DbCommand = pFabrica.CreateCommand 'Se inicializa con el comando
                 sqlCommand1.Connection = pConexion
                 sqlCommand1.CommandText = CmdConsulta 'Toma la select. El command no puede llevar control de texto
 
@@ -255,7 +257,7 @@ Partial Public Class FrmDatosReceta
 
     End Sub
 
-    Private Sub ButtonLimpiarMedicamento_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ButtonLimpiarMedicamento_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonLimpiarMedicamento.Click
         Dim queResp As MsgBoxResult = MsgBox("¿Limpiar las cajas de texto referentes al medicamento?", MsgBoxStyle.Question + MsgBoxStyle.YesNo)
         If queResp = vbYes Then
             LimpiarCajasTexto("MEDICAMENTO")
@@ -273,7 +275,7 @@ Partial Public Class FrmDatosReceta
         DirectCast(sender, TextBox).BackColor = Color.White
     End Sub
 
-    Private Sub LabelMoverPendrive_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub LabelMoverPendrive_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LabelMoverPendrive.Click
         PanelSubMenu.Visible = False
         Dim RutaDestino As String
         Dim queRespM As DialogResult = MessageBox.Show("Este proceso trasladará RecetatorUSB desde el origen al destino seleccionado y dejará de funcionar en el origen." & vbCrLf & "¿Desea continuar?", "Trasladar RecetatorUSB", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -347,7 +349,7 @@ Partial Public Class FrmDatosReceta
         End
     End Sub
 
-    Private Sub PanelSubMenu_DoubleClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PanelSubMenu_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles PanelSubMenu.DoubleClick
         ' The XML batch form opens only on a double-click with Shift held down.
         If My.Computer.Keyboard.ShiftKeyDown Then
             FormRecetasXML.Show()
@@ -381,6 +383,133 @@ Partial Public Class FrmDatosReceta
     Private Sub Label12_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles Label12.DoubleClick
         ' Double-clicking this label shows the data paths in use and the batch file name.
         MsgBox(String.Format("RutaDatosPorComando={0} - RutaDatos={1} - FicheroRecetas={2}", rutaDatosPorComando, rutaDatos, ficheroRecetas))
+    End Sub
+
+    Private Sub FrmDatosReceta_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        ' Counter of the batch, trial and registration, prescriber and logos.
+        ContadorRecetas_Setup = LeerContadorDerecetas()
+        RegistradoOK = ComprobarRegistro()
+        InicializarMedico()
+        MostrarContadorRecetas()
+        CargarLogoColegioInterfaz()
+        CargarLogoColegiadoInterfaz()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the counter ("5 de 50 recetas") and the number of the current prescription of the batch.
+    ''' </summary>
+    Friend Sub MostrarContadorRecetas()
+        LabNumRecetas.Text = ContadorRecetas_Setup.ToString & " de " & NumRectasLote.ToString & " recetas"
+        If ContadorRecetas_Setup > 0 And ContadorRecetas_Setup <= dtRecetas.Rows.Count Then
+            LabeRecetaActual.Text = CStr(dtRecetas.Rows(ContadorRecetas_Setup - 1)("NumReceta"))
+        Else
+            LabeRecetaActual.Text = ""
+        End If
+        PanNumReceta.Tag = ContadorRecetas_Setup
+    End Sub
+
+    ''' <summary>
+    ''' Prescriber boxes: the stored settings, or the batch XML while a setting is empty.
+    ''' </summary>
+    Private Sub InicializarMedico()
+        TexNombreCompletoColegiado.Text = DatoColegiado("NOMBRE COMPLETO COLEGIADO", NombreCompletoColegiado_XML)
+        TexNumColegiado.Text = DatoColegiado("NUMERO DE COLEGIADO", NumColegiado_XML)
+        TexNIFcolegiado.Text = DatoColegiado("NIF COLEGIADO", NIFcolegiado_XML)
+        TexEspecialidad.Text = DatoColegiado("ESPECIALIDAD COLEGIADO", Especialidad_XML)
+        TexDireccion.Text = (DatoColegiado("TIPO VIA COLEGIADO", TipoViacolegiado_XML) & " " & DatoColegiado("DIRECCION COLEGIADO", DireccionColegiado_XML)).Trim
+        TexCPcolegiado.Text = (DatoColegiado("CODIGO POSTAL COLEGIADO", CPcolegiado_XML) & " " & DatoColegiado("MUNICIPIO COLEGIADO", MunicipioColegiado_XML)).Trim
+    End Sub
+
+    Private Sub CargarLogoColegioInterfaz()
+        Dim logo As Image = LeerLogo("LogoColegio")
+        If logo IsNot Nothing Then PicLogo.Image = logo
+    End Sub
+
+    Private Sub CargarLogoColegiadoInterfaz()
+        PicLogoColegiado.Image = LeerLogo("LogoColegiado")
+    End Sub
+
+    Private Sub LimpiarCajasTexto(ByVal queCajas As String)
+        Dim cajas As New List(Of TextBox) From {TexMedicamento, TexNumEnvases, TexDuracion, TexPsologia, TexUnidades, TexPauta, TexNumOrden,
+                                                TexfechaPrescipcion, TexFechaPrevista, TexDiagnostico, TexInstruccionesPaciente, TexInstruccionesFarmacia}
+        If queCajas <> "MEDICAMENTO" Then
+            cajas.AddRange({TexNombrePaciente, TexNacimiento, TexNIFpaciente})
+        End If
+        For Each caja As TextBox In cajas
+            caja.Text = ""
+        Next
+        If queCajas = "MEDICAMENTO" Then
+            TexMedicamento.Focus()
+        Else
+            TexNombrePaciente.Focus()
+        End If
+    End Sub
+
+    Private Sub BtnLimpiar_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnLimpiar.Click
+        LimpiarCajasTexto("TODO")
+    End Sub
+
+    ''' <summary>
+    ''' The message label shows for two seconds; Timer2Sgs hides it.
+    ''' </summary>
+    Private Sub MsgBoxLabel(ByVal texto As String, ByVal x As Integer, ByVal y As Integer)
+        Timer2Sgs.Enabled = False
+        LabMsg.Text = texto
+        LabMsg.Location = New Point(x, y)
+        LabMsg.Visible = True
+        LabMsg.BringToFront()
+        Timer2Sgs.Enabled = True
+    End Sub
+
+    Private Sub Timer2Sgs_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer2Sgs.Tick
+        Timer2Sgs.Enabled = False
+        LabMsg.Visible = False
+    End Sub
+
+    Private Sub BtnImprimir_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnImprimir.Click
+        If TexNombrePaciente.Text.Trim = "" Or TexMedicamento.Text.Trim = "" Then
+            MsgBoxLabel("Falta el paciente o el medicamento.", BtnImprimir.Left - LabMsg.Width - 10, BtnImprimir.Top)
+            Exit Sub
+        End If
+        FrmVisorReceta = Nothing
+        FrmVisorReceta.enBlanco = False
+        FrmVisorReceta.NumeroDeCopias = 1
+        FrmVisorReceta.TomarDatosDeFormulario(Me)
+        FrmVisorReceta.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Blank prescriptions: asks how many in PanNumeroRecetas.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
+        PanNumeroRecetas.Location = New Point(CInt((Me.Width - PanNumeroRecetas.Width) / 2), CInt((Me.Height - PanNumeroRecetas.Height) / 2))
+        TexNumRecetas.Text = ""
+        PanNumeroRecetas.Show()
+        PanNumeroRecetas.BringToFront()
+        TexNumRecetas.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Enter moves to the next box (multi-line boxes keep it for a new line); dates are checked
+    ''' and a NIF of digits only gets its letter.
+    ''' </summary>
+    Private Sub CajaTeclaPulsada(ByVal sender As Object, ByVal e As KeyEventArgs) Handles TexNombrePaciente.KeyDown, TexNacimiento.KeyDown, TexNIFpaciente.KeyDown, TexNumEnvases.KeyDown, TexDuracion.KeyDown, TexPsologia.KeyDown, TexUnidades.KeyDown, TexNumOrden.KeyDown, TexFechaPrevista.KeyDown, TexDireccion.KeyDown, TexCPcolegiado.KeyDown, TexfechaPrescipcion.KeyDown, TexMedicamento.KeyDown, TexDiagnostico.KeyDown, TexInstruccionesPaciente.KeyDown, TexPauta.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        Dim caja As TextBox = DirectCast(sender, TextBox)
+        If caja.Multiline Then Exit Sub
+        If (caja Is TexfechaPrescipcion Or caja Is TexFechaPrevista) And caja.Text.Trim <> "" Then
+            If Not compruebaFecha(caja, "/", True, #1/1/1900#, #12/31/2100#) Then Exit Sub
+        ElseIf caja Is TexNIFpaciente And IsNumeric(caja.Text.Trim) Then
+            caja.Text = CalculaNIF(caja.Text)
+        End If
+        e.SuppressKeyPress = True
+        Me.SelectNextControl(caja, True, True, True, True)
+    End Sub
+
+    Private Sub CajaTeclaCaracter(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles TexNombrePaciente.KeyPress, TexNacimiento.KeyPress, TexNIFpaciente.KeyPress, TexNumEnvases.KeyPress, TexDuracion.KeyPress, TexPsologia.KeyPress, TexUnidades.KeyPress, TexNumOrden.KeyPress, TexFechaPrevista.KeyPress, TexDireccion.KeyPress, TexCPcolegiado.KeyPress, TexfechaPrescipcion.KeyPress, TexMedicamento.KeyPress, TexDiagnostico.KeyPress, TexInstruccionesPaciente.KeyPress, TexPauta.KeyPress
+        If e.KeyChar = Chr(13) AndAlso Not DirectCast(sender, TextBox).Multiline Then
+            e.Handled = True
+        End If
     End Sub
 
 End Class

@@ -870,6 +870,7 @@ Module basRecetator
 
             Dim textRead As New XmlTextReader(ficheroYruta)
             textRead.XmlResolver = Nothing
+            dtRecetas.Rows.Clear()
 
             Dim NumReceta As String = ""
             Dim NumCBreceta As String = ""
@@ -1460,5 +1461,30 @@ Module basRecetator
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' A prescriber datum: its stored setting, or the batch XML's value while the setting is empty.
+    ''' </summary>
+    Public Function DatoColegiado(ByVal clave As String, ByVal valorXML As String) As String
+        Dim valor As String = CStr(GetSettingMV("confi_vertical", clave, False, ""))
+        If String.IsNullOrEmpty(valor) Then valor = "" & valorXML
+        Return valor
+    End Function
+
+    ''' <summary>
+    ''' rutaApp\<nombre>.jpg or .png (the files CargarLogo copies), read without keeping the file open.
+    ''' </summary>
+    Public Function LeerLogo(ByVal nombre As String) As Image
+        For Each ext As String In {".jpg", ".png"}
+            If File.Exists(rutaApp & nombre & ext) Then
+                Try
+                    Return Image.FromStream(New MemoryStream(File.ReadAllBytes(rutaApp & nombre & ext)))
+                Catch ex As Exception
+                    SalvarError("basRecetator->LeerLogo" & vbCrLf & ex.Message)
+                End Try
+            End If
+        Next
+        Return Nothing
+    End Function
 
 End Module
