@@ -77,6 +77,7 @@ Public Class FormPrimeraVez2
                 End If
                 '-------------------------
                 SaveSettingMV("confi_vertical", "NUMERO DE LOTE", NumLote_XML)
+                AnotarLoteUsado()
                 '-------------------------
                 SaveSettingMV("confi_vertical", "CONTADOR DE RECETAS", 1)
                 SaveSettingMV("confi_vertical", "ESPECIALIDAD COLEGIADO", Especialidad_XML)

@@ -469,6 +469,9 @@ Partial Public Class FrmDatosReceta
 
         Especialidad_XML = TexNuevaEspecialidad.Text
         SaveSettingMV("confi_vertical", "ESPECIALIDAD COLEGIADO", Especialidad_XML)
+        Dim oCom As New System.Data.OleDb.OleDbCommand("INSERT INTO Especialidades (Especialidad, Contador) VALUES (?, 0)", pConexion)
+        oCom.Parameters.AddWithValue("@especialidad", Especialidad_XML)
+        oCom.ExecuteNonQuery()
 
         TexEspecialidad.Text = Especialidad_XML
         PanNuevaEspeciaidad.Visible = False

@@ -87,6 +87,7 @@ Partial Public Class FrmDatosReceta
                     ' A newly loaded batch always restarts the prescription counter at 1, both in
                     ' the settings and in ContadorRecetas_Setup.
                     SaveSettingMV("confi_vertical", "NUMERO DE LOTE", NumLote_XML)
+                    AnotarLoteUsado()
                     SaveSettingMV("confi_vertical", "CONTADOR DE RECETAS", CStr(1))
                     ' Prescriber details are taken from the XML only while USUARIO FICTICIO is
                     ' "1". It is then set to "0", so later loads keep the stored details.

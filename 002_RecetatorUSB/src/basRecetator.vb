@@ -597,6 +597,23 @@ Module basRecetator
         Return False
 
     End Function
+
+    ''' <summary>
+    ''' Adds the loaded batch's number to the used-lot list (comentario of NUMERO DE LOTE) that
+    ''' ComprobarLoteUsado reads.
+    ''' </summary>
+    Public Sub AnotarLoteUsado()
+        Dim cmdB As DbCommand = pFabrica.CreateCommand
+        cmdB.Connection = pConexion
+        cmdB.CommandText = "SELECT comentario FROM confi_vertical WHERE clave='NUMERO DE LOTE'"
+        Dim comentario As String = "" & cmdB.ExecuteScalar()
+
+        cmdB = pFabrica.CreateCommand
+        cmdB.Connection = pConexion
+        cmdB.CommandText = "UPDATE confi_vertical SET comentario=? WHERE clave='NUMERO DE LOTE'"
+        AgregarParametro(cmdB, "@comentario", (comentario & " " & NumLote_XML).Trim)
+        cmdB.ExecuteNonQuery()
+    End Sub
     Public Function ComprobarRegistro() As Boolean
 
         If NumRectasLote = 0 Then
@@ -1014,8 +1031,6 @@ Module basRecetator
 
 
             Loop
-
-            Console.ReadLine()
 
             textRead.Close()
 
