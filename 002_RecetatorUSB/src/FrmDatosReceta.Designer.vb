@@ -195,7 +195,7 @@ Partial Class FrmDatosReceta
         '
         Me.LabNumRecetas.ForeColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.LabNumRecetas.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LabNumRecetas.Location = New System.Drawing.Point(486, 32)
+        Me.LabNumRecetas.Location = New System.Drawing.Point(486, 36)
         Me.LabNumRecetas.Name = "LabNumRecetas"
         Me.LabNumRecetas.Size = New System.Drawing.Size(190, 18)
         Me.LabNumRecetas.TabIndex = 105
@@ -206,9 +206,9 @@ Partial Class FrmDatosReceta
         Me.Lab60dias.ForeColor = System.Drawing.Color.Yellow
         Me.Lab60dias.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Lab60dias.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.Lab60dias.Location = New System.Drawing.Point(486, 8)
+        Me.Lab60dias.Location = New System.Drawing.Point(486, 2)
         Me.Lab60dias.Name = "Lab60dias"
-        Me.Lab60dias.Size = New System.Drawing.Size(280, 18)
+        Me.Lab60dias.Size = New System.Drawing.Size(280, 30)
         Me.Lab60dias.TabIndex = 106
         Me.Lab60dias.Text = "Versión de pruebas."
         '
@@ -437,7 +437,7 @@ Partial Class FrmDatosReceta
         Me.TexNombrePaciente.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TexNombrePaciente.Location = New System.Drawing.Point(15, 124)
         Me.TexNombrePaciente.Name = "TexNombrePaciente"
-        Me.TexNombrePaciente.Size = New System.Drawing.Size(420, 22)
+        Me.TexNombrePaciente.Size = New System.Drawing.Size(380, 22)
         Me.TexNombrePaciente.TabIndex = 0
         '
         'Label2
@@ -445,7 +445,7 @@ Partial Class FrmDatosReceta
         Me.Label2.ForeColor = System.Drawing.Color.White
         Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label2.AutoSize = True
-        Me.Label2.Location = New System.Drawing.Point(445, 104)
+        Me.Label2.Location = New System.Drawing.Point(405, 104)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(112, 16)
         Me.Label2.TabIndex = 124
@@ -455,9 +455,9 @@ Partial Class FrmDatosReceta
         '
         Me.TexNacimiento.MaxLength = 10
         Me.TexNacimiento.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TexNacimiento.Location = New System.Drawing.Point(445, 124)
+        Me.TexNacimiento.Location = New System.Drawing.Point(405, 124)
         Me.TexNacimiento.Name = "TexNacimiento"
-        Me.TexNacimiento.Size = New System.Drawing.Size(90, 22)
+        Me.TexNacimiento.Size = New System.Drawing.Size(110, 22)
         Me.TexNacimiento.TabIndex = 1
         '
         'Label3
@@ -465,7 +465,7 @@ Partial Class FrmDatosReceta
         Me.Label3.ForeColor = System.Drawing.Color.White
         Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(545, 104)
+        Me.Label3.Location = New System.Drawing.Point(530, 104)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(72, 16)
         Me.Label3.TabIndex = 126
@@ -475,9 +475,9 @@ Partial Class FrmDatosReceta
         '
         Me.TexNIFpaciente.MaxLength = 10
         Me.TexNIFpaciente.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TexNIFpaciente.Location = New System.Drawing.Point(545, 124)
+        Me.TexNIFpaciente.Location = New System.Drawing.Point(530, 124)
         Me.TexNIFpaciente.Name = "TexNIFpaciente"
-        Me.TexNIFpaciente.Size = New System.Drawing.Size(110, 22)
+        Me.TexNIFpaciente.Size = New System.Drawing.Size(120, 22)
         Me.TexNIFpaciente.TabIndex = 2
         '
         'ButtonBuscarPorDNI
@@ -578,7 +578,7 @@ Partial Class FrmDatosReceta
         Me.TexNumEnvases.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TexNumEnvases.Location = New System.Drawing.Point(15, 276)
         Me.TexNumEnvases.Name = "TexNumEnvases"
-        Me.TexNumEnvases.Size = New System.Drawing.Size(70, 22)
+        Me.TexNumEnvases.Size = New System.Drawing.Size(90, 22)
         Me.TexNumEnvases.TabIndex = 4
         '
         'Label7
@@ -586,7 +586,7 @@ Partial Class FrmDatosReceta
         Me.Label7.ForeColor = System.Drawing.Color.White
         Me.Label7.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label7.AutoSize = True
-        Me.Label7.Location = New System.Drawing.Point(99, 256)
+        Me.Label7.Location = New System.Drawing.Point(121, 256)
         Me.Label7.Name = "Label7"
         Me.Label7.Size = New System.Drawing.Size(64, 16)
         Me.Label7.TabIndex = 136
@@ -596,7 +596,7 @@ Partial Class FrmDatosReceta
         '
         Me.TexDuracion.MaxLength = 12
         Me.TexDuracion.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TexDuracion.Location = New System.Drawing.Point(99, 276)
+        Me.TexDuracion.Location = New System.Drawing.Point(121, 276)
         Me.TexDuracion.Name = "TexDuracion"
         Me.TexDuracion.Size = New System.Drawing.Size(110, 22)
         Me.TexDuracion.TabIndex = 5
@@ -606,7 +606,7 @@ Partial Class FrmDatosReceta
         Me.Label8.ForeColor = System.Drawing.Color.White
         Me.Label8.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label8.AutoSize = True
-        Me.Label8.Location = New System.Drawing.Point(223, 256)
+        Me.Label8.Location = New System.Drawing.Point(247, 256)
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(72, 16)
         Me.Label8.TabIndex = 138
@@ -616,7 +616,7 @@ Partial Class FrmDatosReceta
         '
         Me.TexPsologia.MaxLength = 14
         Me.TexPsologia.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TexPsologia.Location = New System.Drawing.Point(223, 276)
+        Me.TexPsologia.Location = New System.Drawing.Point(247, 276)
         Me.TexPsologia.Name = "TexPsologia"
         Me.TexPsologia.Size = New System.Drawing.Size(110, 22)
         Me.TexPsologia.TabIndex = 6
@@ -626,7 +626,7 @@ Partial Class FrmDatosReceta
         Me.Label9.ForeColor = System.Drawing.Color.White
         Me.Label9.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label9.AutoSize = True
-        Me.Label9.Location = New System.Drawing.Point(347, 256)
+        Me.Label9.Location = New System.Drawing.Point(373, 256)
         Me.Label9.Name = "Label9"
         Me.Label9.Size = New System.Drawing.Size(64, 16)
         Me.Label9.TabIndex = 140
@@ -636,9 +636,9 @@ Partial Class FrmDatosReceta
         '
         Me.TexUnidades.MaxLength = 2
         Me.TexUnidades.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TexUnidades.Location = New System.Drawing.Point(347, 276)
+        Me.TexUnidades.Location = New System.Drawing.Point(373, 276)
         Me.TexUnidades.Name = "TexUnidades"
-        Me.TexUnidades.Size = New System.Drawing.Size(70, 22)
+        Me.TexUnidades.Size = New System.Drawing.Size(80, 22)
         Me.TexUnidades.TabIndex = 7
         '
         'Label20
@@ -646,7 +646,7 @@ Partial Class FrmDatosReceta
         Me.Label20.ForeColor = System.Drawing.Color.White
         Me.Label20.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label20.AutoSize = True
-        Me.Label20.Location = New System.Drawing.Point(431, 256)
+        Me.Label20.Location = New System.Drawing.Point(469, 256)
         Me.Label20.Name = "Label20"
         Me.Label20.Size = New System.Drawing.Size(40, 16)
         Me.Label20.TabIndex = 142
@@ -656,7 +656,7 @@ Partial Class FrmDatosReceta
         '
         Me.TexPauta.MaxLength = 6
         Me.TexPauta.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TexPauta.Location = New System.Drawing.Point(431, 276)
+        Me.TexPauta.Location = New System.Drawing.Point(469, 276)
         Me.TexPauta.Name = "TexPauta"
         Me.TexPauta.Size = New System.Drawing.Size(90, 22)
         Me.TexPauta.TabIndex = 8
@@ -666,7 +666,7 @@ Partial Class FrmDatosReceta
         Me.Label10.ForeColor = System.Drawing.Color.White
         Me.Label10.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label10.AutoSize = True
-        Me.Label10.Location = New System.Drawing.Point(535, 256)
+        Me.Label10.Location = New System.Drawing.Point(575, 256)
         Me.Label10.Name = "Label10"
         Me.Label10.Size = New System.Drawing.Size(112, 16)
         Me.Label10.TabIndex = 144
@@ -676,7 +676,7 @@ Partial Class FrmDatosReceta
         '
         Me.TexNumOrden.MaxLength = 2
         Me.TexNumOrden.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TexNumOrden.Location = New System.Drawing.Point(535, 276)
+        Me.TexNumOrden.Location = New System.Drawing.Point(575, 276)
         Me.TexNumOrden.Name = "TexNumOrden"
         Me.TexNumOrden.Size = New System.Drawing.Size(110, 22)
         Me.TexNumOrden.TabIndex = 9

@@ -126,7 +126,8 @@ Public Class FrmVisorReceta
 
     Private Sub PrepararVista()
         CargarNumeroActual()
-        Dim bmp As New Bitmap(827, 1169)
+        ' A4 at 96 points per inch.
+        Dim bmp As New Bitmap(794, 1123)
         Using g As Graphics = Graphics.FromImage(bmp)
             g.Clear(Color.White)
             DibujarReceta(g)
@@ -255,25 +256,40 @@ Public Class FrmVisorReceta
     End Sub
 
     '-----------------------------------------------------------------
-    'DIBUJO DE LA PÁGINA (A4, centésimas de pulgada)
+    'DIBUJO DE LA PÁGINA (A4; medidas en centésimas de pulgada, dibujadas en puntos)
     '-----------------------------------------------------------------
+    ''' <summary>
+    ''' Points per hundredth of an inch: the page is drawn with PageUnit Point, which places text
+    ''' and lines alike on the printer and on the screen.
+    ''' </summary>
+    Private Const k As Single = 0.72F
+
     Private Sub DibujarReceta(ByVal g As Graphics)
         TextosImpresos.Clear()
+        g.PageUnit = GraphicsUnit.Point
         Dim x0 As Integer = 40
         DibujarParteFarmacia(g, x0, 30)
         Using p As New Pen(Color.Gray, 1)
             p.DashStyle = Drawing2D.DashStyle.Dash
-            g.DrawLine(p, 20, 584, 807, 584)
+            g.DrawLine(p, 20 * k, 584 * k, 807 * k, 584 * k)
         End Using
         DibujarParteInstrucciones(g, x0, 600)
     End Sub
 
+    Private Sub Rectangulo(ByVal g As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer)
+        g.DrawRectangle(Pens.Black, x * k, y * k, w * k, h * k)
+    End Sub
+
+    Private Sub Imagen(ByVal g As Graphics, ByVal img As Image, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer)
+        g.DrawImage(img, New RectangleF(x * k, y * k, w * k, h * k))
+    End Sub
+
     Private Sub DibujarParteFarmacia(ByVal g As Graphics, ByVal x0 As Integer, ByVal y0 As Integer)
-        g.DrawRectangle(Pens.Black, x0, y0, 747, 540)
+        Rectangulo(g, x0, y0, 747, 540)
 
         Dim logoColegio As Image = LeerLogo("LogoColegio")
         If logoColegio IsNot Nothing Then
-            g.DrawImage(logoColegio, New Rectangle(x0 + 5, y0 + 5, 110, 60))
+            Imagen(g, logoColegio, x0 + 5, y0 + 5, 110, 60)
         End If
         Escribir(g, "RECETA MÉDICA", x0 + 125, y0 + 8, 290, 24, 13, FontStyle.Bold)
         Escribir(g, "Asistencia sanitaria privada", x0 + 125, y0 + 36, 290, 18, 8, FontStyle.Regular)
@@ -300,7 +316,7 @@ Public Class FrmVisorReceta
     End Sub
 
     Private Sub DibujarParteInstrucciones(ByVal g As Graphics, ByVal x0 As Integer, ByVal y0 As Integer)
-        g.DrawRectangle(Pens.Black, x0, y0, 747, 540)
+        Rectangulo(g, x0, y0, 747, 540)
         Escribir(g, "INSTRUCCIONES AL PACIENTE", x0 + 10, y0 + 8, 400, 24, 13, FontStyle.Bold)
         Escribir(g, "Receta nº " & NumReceta, x0 + 480, y0 + 10, 260, 20, 11, FontStyle.Bold)
 
@@ -320,7 +336,7 @@ Public Class FrmVisorReceta
     End Sub
 
     Private Sub DibujarPrescriptor(ByVal g As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer)
-        g.DrawRectangle(Pens.Black, x, y, w, h)
+        Rectangulo(g, x, y, w, h)
         Escribir(g, "Prescriptor", x + 4, y + 2, 200, 14, 7, FontStyle.Regular)
         Escribir(g, pNombreColegiado, x + 4, y + 18, w - 110, 36, 10, FontStyle.Bold)
         Escribir(g, "Nº colegiado: " & pNumColegiado, x + 4, y + 56, w - 110, 18, 9, FontStyle.Regular)
@@ -330,7 +346,7 @@ Public Class FrmVisorReceta
         Escribir(g, pCPcolegiado, x + 4, y + 128, w - 110, 18, 8, FontStyle.Regular)
         Dim logoColegiado As Image = LeerLogo("LogoColegiado")
         If logoColegiado IsNot Nothing Then
-            g.DrawImage(logoColegiado, New Rectangle(x + w - 104, y + 6, 98, 70))
+            Imagen(g, logoColegiado, x + w - 104, y + 6, 98, 70)
         End If
         Escribir(g, "Firma del prescriptor", x + 4, y + h - 18, 200, 14, 7, FontStyle.Regular)
     End Sub
@@ -343,13 +359,13 @@ Public Class FrmVisorReceta
         If NumReceta <> "" Then
             Dim cb As New ClaseCB128
             BarrasImpresas = cb.CodigoBarraCerosYunos(NumReceta, "b")
-            cb.DibujaCodigoBarras(g, BarrasImpresas, x, y, 300, 42)
+            cb.DibujaCodigoBarras(g, BarrasImpresas, CInt(x * k), CInt(y * k), CInt(300 * k), CInt(42 * k))
         End If
         Escribir(g, "Nº " & NumReceta, x + 10, y + 46, 300, 20, 11, FontStyle.Bold)
     End Sub
 
     Private Sub Caja(ByVal g As Graphics, ByVal etiqueta As String, ByVal valor As String, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer, ByVal tamaño As Single)
-        g.DrawRectangle(Pens.Black, x, y, w, h)
+        Rectangulo(g, x, y, w, h)
         Escribir(g, etiqueta, x + 4, y + 2, w - 8, 14, 7, FontStyle.Regular)
         Escribir(g, valor, x + 4, y + 16, w - 8, h - 18, tamaño, FontStyle.Bold)
     End Sub
@@ -358,7 +374,7 @@ Public Class FrmVisorReceta
         If String.IsNullOrEmpty(texto) Then Exit Sub
         TextosImpresos.Add(texto)
         Using f As New Font("Arial", tamaño, estilo)
-            g.DrawString(texto, f, Brushes.Black, New RectangleF(x, y, w, h))
+            g.DrawString(texto, f, Brushes.Black, New RectangleF(x * k, y * k, w * k, h * k))
         End Using
     End Sub
 
