@@ -1,2 +1,0 @@
-Public Module ModuleMain
-End Module
