@@ -2,7 +2,6 @@ Imports System.Data.SqlClient
 Imports System.ComponentModel
 
 Imports iTextSharp.text
-Imports iTextSharp.text.pdf
 Imports iTextSharp.text.html
 
 Imports GesFacProMini

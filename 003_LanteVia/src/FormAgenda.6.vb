@@ -2,7 +2,6 @@ Imports System.Data.SqlClient
 Imports System.Drawing.Printing
 Imports System.ComponentModel
 Imports iTextSharp.text
-Imports iTextSharp.text.pdf
 Imports System.Data
 Imports System.Globalization.CultureInfo
 Imports GesFacProMini.WinForm

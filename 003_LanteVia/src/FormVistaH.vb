@@ -161,7 +161,7 @@ Public Class FormVistaH
             claseBD.comandoSql = localComandoSql
             claseBD.listaParametros = New Dictionary(Of String, Object)
             claseBD.listaParametros = localListaParametros
-            claseBD.tResp = claseBD.EjecutarConsulta(, claseBD.comandoSql, , claseBD.listaParametros, UsaCadenaCreaGestion, True)
+            claseBD.tResp = claseBD.EjecutarConsulta(Nothing, claseBD.comandoSql, Nothing, claseBD.listaParametros, UsaCadenaCreaGestion, True)
             formateaLineaTotales = False
             If Not IsNothing(claseBD.tResp) Then
 
