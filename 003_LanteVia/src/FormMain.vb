@@ -35,7 +35,7 @@ Public Class FormMain
     End Sub
 
     ''' <summary>
-    ''' Uses the default FormPlantillas instance, so at most one exists. The name check matches that
+    ''' Uses the default FormPlantillaAgenda instance, so at most one exists. The name check matches that
     ''' form's own designer name.
     ''' </summary>
     Private Sub AbrirPlantillasAgenda()
@@ -47,7 +47,7 @@ Public Class FormMain
         Me.Cursor = Cursors.WaitCursor
 
         For Each frm As Form In Me.MdiChildren
-            If frm.Name = "FormPlantillas" Then
+            If frm.Name = "FormPlantillaAgenda" Then
                 frm.WindowState = FormWindowState.Normal
                 frm.BringToFront()
                 Me.Cursor = Cursors.Default
@@ -55,8 +55,8 @@ Public Class FormMain
             End If
         Next
 
-        FormPlantillas.MdiParent = Me
-        FormPlantillas.Show()
+        FormPlantillaAgenda.MdiParent = Me
+        FormPlantillaAgenda.Show()
         Me.Cursor = Cursors.Default
 
     End Sub

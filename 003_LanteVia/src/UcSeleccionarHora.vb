@@ -57,7 +57,7 @@ Public Class UcSeleccionarHora
         Dim h As Integer = CType(LabelHora.Text, Integer)
 
         If h + n >= 24 Then
-            h = 0
+            h = h + n - 24
         Else
             h = h + n
         End If
@@ -68,10 +68,9 @@ Public Class UcSeleccionarHora
         Dim n As Integer = CType(CType(sender, Button).Tag, Integer)
         Dim h As Integer = CType(LabelHora.Text, Integer)
 
-        ' Any underflow lands on 24 - n, whatever the current hour: from 01, "- 3" gives 21, not
-        ' 22.
+        ' Wraps round midnight: from 01, "- 3" gives 22.
         If h - n < 0 Then
-            h = 24 - n
+            h = h - n + 24
         Else
             h = h - n
         End If
@@ -82,10 +81,9 @@ Public Class UcSeleccionarHora
         Dim n As Integer = CType(CType(sender, Button).Tag, Integer)
         Dim m As Integer = CType(LabelMinutos.Text, Integer)
 
-        ' Any overflow resets to 00 rather than carrying: 57 plus 5 gives 00, and the hour is not
-        ' changed.
+        ' Wraps round the hour without carrying: 57 plus 5 gives 02, and the hour is not changed.
         If m + n >= 60 Then
-            m = 0
+            m = m + n - 60
         Else
             m = m + n
         End If
@@ -95,9 +93,9 @@ Public Class UcSeleccionarHora
     Private Sub MinutosMenos(sender As Object, e As EventArgs) Handles ButtonMinutosMenos.Click, ButtonMinutosMenosUno.Click, ButtonMinutosMenosCinco.Click
         Dim n As Integer = CType(CType(sender, Button).Tag, Integer)
         Dim m As Integer = CType(LabelMinutos.Text, Integer)
-        ' Any underflow lands on 60 - n, whatever the current minute: from 02, "- 5" gives 55.
+        ' Wraps round the hour: from 02, "- 5" gives 57.
         If m - n < 0 Then
-            m = 60 - n
+            m = m - n + 60
         Else
             m = m - n
         End If

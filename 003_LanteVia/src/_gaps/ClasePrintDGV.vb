@@ -1,2 +1,0 @@
-Public Class ClasePrintDGV
-End Class

@@ -1,3 +1,0 @@
-Public Class FormCalendario
-    Inherits Form
-End Class

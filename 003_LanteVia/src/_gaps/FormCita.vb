@@ -1,3 +1,0 @@
-Public Class FormCita
-    Inherits Form
-End Class

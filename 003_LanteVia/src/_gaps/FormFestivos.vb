@@ -1,3 +1,0 @@
-Public Class FormFestivos
-    Inherits Form
-End Class

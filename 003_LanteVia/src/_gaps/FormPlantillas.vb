@@ -1,3 +1,0 @@
-Public Class FormPlantillas
-    Inherits Form
-End Class
