@@ -288,7 +288,7 @@ Partial Public Class FormAgenda
                     Dim coleccion = New Collection
                     coleccion.Add(_vFechaSel.ToShortDateString, "1")
                     coleccion.Add(idGenerado.ToString, "2")
-                    coleccion.Add(objAgenda.EntidadCita.HoraF, "3") 'PRIMERA HORA F
+                    coleccion.Add(objAgenda.EntidadCita.Hora, "3") 'PRIMERA HORA
                     coleccion.Add(titularAgendaNombreCorto, "4")
                     coleccion.Add(NombrePaciente, "5")
                     coleccion.Add(objAgenda.EntidadCita.Telefono, "6")

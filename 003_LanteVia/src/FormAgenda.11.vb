@@ -623,10 +623,11 @@ Partial Public Class FormAgenda
 
         Try
 
-            ' The day-template flag and the counter are reset before loading, so a template from
-            ' the previous day does not carry over.
+            ' The day-template flag, the counter and the weekly template are reset before loading,
+            ' so a template from the previous day does not carry over.
             UsarPlantillaDiaEspecifico = False
             contadorVecesSinPlantilla = 0
+            plantillaActual = 0
 
             Select Case operacion
                 Case 1

@@ -154,6 +154,8 @@ Partial Public Class FormAgenda
                 End If
 
             Next
+            ' Counters cover the whole day: after recolouring only the selected rows, count again over all rows.
+            If Not String.IsNullOrEmpty(queFilas) Then CalculaOcupacionYcoloreaCeldas() : Exit Sub
             'Contadores
             LabHuecosOcupados.Text = Me.HuecosOcupados.ToString
             LabHuecosLibres.Text = Me.HuecosTotales - Me.HuecosOcupados

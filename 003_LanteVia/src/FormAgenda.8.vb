@@ -162,7 +162,7 @@ Partial Public Class FormAgenda
         Me.Cursor = Cursors.WaitCursor
         ' Only one calendar window is kept. An existing one, found by the Name set below, is
         ' restored and brought forward instead of opening another.
-        For Each f In Me.MdiChildren
+        For Each f In FormMain.MdiChildren
             If f.Name = "Calendario" Then
                 f.WindowState = FormWindowState.Normal
                 f.BringToFront()

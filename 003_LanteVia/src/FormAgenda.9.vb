@@ -527,10 +527,10 @@ Partial Public Class FormAgenda
         cambiarColorLed(6)
     End Sub
     ''' <summary>
-    ''' The menu item numbers do not match the colour values: items 7, 8 and 9 set 9, 7 and 8.
+    ''' The menu item numbers do not match the colour values: items 7 (pink), 8 and 9 set 0, 7 and 8.
     ''' </summary>
     Private Sub ToolStripMenuItem7_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem7.Click
-        cambiarColorLed(9)
+        cambiarColorLed(0)
     End Sub
     Private Sub ToolStripMenuItem8_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem8.Click
         cambiarColorLed(7)

@@ -314,8 +314,10 @@ Public Class FormPlantillaDia
 
         If tipoTrabajo = "ACTUALIZAR" Then
             parametros = New Dictionary(Of String, Object)
-            consulta = "UPDATE AgendaDia SET Plantilla=@Plantilla,PlantillaDesde=@PlantillaDesde,PlantillaHasta=@PlantillaHasta,PlantillaIntervalo=@PlantillaIntervalo,PlantillaHuecos=@PlantillaHuecos WHERE Id=@Id"
-            parametros.Add("@Plantilla", True)
+            consulta = "UPDATE AgendaDia SET Plantilla=@Plantilla,SubPlantilla=@SubPlantilla,PlantillaDesde=@PlantillaDesde,PlantillaHasta=@PlantillaHasta,PlantillaIntervalo=@PlantillaIntervalo,PlantillaHuecos=@PlantillaHuecos WHERE Id=@Id"
+            ' A day template sets Plantilla, an extra interval SubPlantilla, as the insert does.
+            parametros.Add("@Plantilla", TipoPlantilla = "DIA")
+            parametros.Add("@SubPlantilla", TipoPlantilla <> "DIA")
             parametros.Add("@PlantillaDesde", desde.ToShortTimeString)
             parametros.Add("@PlantillaHasta", hasta.ToShortTimeString)
             parametros.Add("@PlantillaIntervalo", intervalo)
