@@ -679,7 +679,7 @@ Public Class FormHCU
                             Paragraph = New iTextSharp.text.Paragraph
                             Paragraph.Alignment = 2
                             Paragraph.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
-                            Paragraph.Add(LTrim(rowsCount(i)("valor1")))
+                            Paragraph.Add(New Chunk(LTrim(rowsCount(i)("valor1"))))
                             documentoPDF.Add(Paragraph)
                             cuenta_ += 1
                         End If
@@ -709,7 +709,7 @@ Public Class FormHCU
             .SetStyle("Bold")
             .SetStyle("Underline")
         End With
-        Paragraph.Add("INFORME MÉDICO")
+        Paragraph.Add(New Chunk("INFORME MÉDICO"))
         documentoPDF.Add(Paragraph)
         For i = 1 To 1
             documentoPDF.Add(New iTextSharp.text.Paragraph(Chunk.NEWLINE))
@@ -719,7 +719,7 @@ Public Class FormHCU
         Paragraph = New iTextSharp.text.Paragraph
         Paragraph.Alignment = 0
         Paragraph.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
-        Paragraph.Add(String.Format("PACIENTE: {0}", Nombre))
+        Paragraph.Add(New Chunk(String.Format("PACIENTE: {0}", Nombre)))
         documentoPDF.Add(Paragraph)
         For i = 1 To 1
             documentoPDF.Add(New iTextSharp.text.Paragraph(Chunk.NEWLINE))
@@ -733,7 +733,7 @@ Public Class FormHCU
                 Paragraph.Alignment = 0
                 Paragraph.Font = iTextSharp.text.FontFactory.GetFont("Times", 14)
                 Paragraph.Font.SetStyle("Bold")
-                Paragraph.Add("Reconocimiento")
+                Paragraph.Add(New Chunk("Reconocimiento"))
                 documentoPDF.Add(Paragraph)
 
                 For i = 1 To 1
@@ -744,7 +744,7 @@ Public Class FormHCU
             Paragraph = New iTextSharp.text.Paragraph
             Paragraph.Alignment = 3
             Paragraph.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
-            Paragraph.Add(TexReconocimiento.Text)
+            Paragraph.Add(New Chunk(TexReconocimiento.Text))
             documentoPDF.Add(Paragraph)
             For i = 1 To 1
                 documentoPDF.Add(New iTextSharp.text.Paragraph(Chunk.NEWLINE))
@@ -759,7 +759,7 @@ Public Class FormHCU
                 Paragraph.Alignment = 0
                 Paragraph.Font = iTextSharp.text.FontFactory.GetFont("Times", 14)
                 Paragraph.Font.SetStyle("Bold")
-                Paragraph.Add("Tratamiento")
+                Paragraph.Add(New Chunk("Tratamiento"))
                 documentoPDF.Add(Paragraph)
 
                 For i = 1 To 1
@@ -770,7 +770,7 @@ Public Class FormHCU
             Paragraph = New iTextSharp.text.Paragraph
             Paragraph.Alignment = 3
             Paragraph.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
-            Paragraph.Add(TexTratamiento.Text)
+            Paragraph.Add(New Chunk(TexTratamiento.Text))
             documentoPDF.Add(Paragraph)
             For i = 1 To 1
                 documentoPDF.Add(New iTextSharp.text.Paragraph(Chunk.NEWLINE))
@@ -798,7 +798,7 @@ Public Class FormHCU
         Paragraph = New iTextSharp.text.Paragraph
         Paragraph.Alignment = 1
         Paragraph.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
-        Paragraph.Add(String.Format("Fdo.: {0}", NombreMedico))
+        Paragraph.Add(New Chunk(String.Format("Fdo.: {0}", NombreMedico)))
         documentoPDF.Add(Paragraph)
 
         'Linea con municipio y fecha
@@ -816,7 +816,7 @@ Public Class FormHCU
         Paragraph = New iTextSharp.text.Paragraph
         Paragraph.Alignment = 1
         Paragraph.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
-        Paragraph.Add(llinea2)
+        Paragraph.Add(New Chunk(llinea2))
         documentoPDF.Add(Paragraph)
 
         'Cerramos el documento

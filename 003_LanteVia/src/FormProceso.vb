@@ -863,7 +863,7 @@ Public Class FormProceso
                                 p = New Paragraph()
                                 p.Alignment = Element.ALIGN_RIGHT
                                 p.Font = FontFactory.GetFont("Times", 12)
-                                p.Add(Trim(unaEmpresa(i)("valor1")))
+                                p.Add(New Chunk(Trim(unaEmpresa(i)("valor1"))))
                                 doc.Add(p)
                                 contEmpresa += 1
                             End If
@@ -890,7 +890,7 @@ Public Class FormProceso
         p.Font = FontFactory.GetFont("Times", 20)
         p.Font().SetStyle("Bold")
         p.Font().SetStyle("Underline")
-        p.Add("INFORME MÉDICO")
+        p.Add(New Chunk("INFORME MÉDICO"))
         doc.Add(p)
 
         For i = 1 To 1
@@ -901,7 +901,7 @@ Public Class FormProceso
         p = New Paragraph()
         p.Alignment = Element.ALIGN_LEFT
         p.Font = FontFactory.GetFont("Times", 12)
-        p.Add(String.Format("PACIENTE: {0}", sCuerpo))
+        p.Add(New Chunk(String.Format("PACIENTE: {0}", sCuerpo)))
         doc.Add(p)
 
         For i = 1 To 1
@@ -916,7 +916,7 @@ Public Class FormProceso
                 p.Alignment = Element.ALIGN_LEFT
                 p.Font = FontFactory.GetFont("Times", 14)
                 p.Font().SetStyle("Bold")
-                p.Add("Motivo de la consulta")
+                p.Add(New Chunk("Motivo de la consulta"))
                 doc.Add(p)
                 For i = 1 To 1
                     doc.Add(New Paragraph(Chunk.NEWLINE))
@@ -926,7 +926,7 @@ Public Class FormProceso
             p = New Paragraph()
             p.Alignment = Element.ALIGN_JUSTIFIED
             p.Font = FontFactory.GetFont("Times", 12)
-            p.Add(TextBoxMotivoConsulta.Text)
+            p.Add(New Chunk(TextBoxMotivoConsulta.Text))
             doc.Add(p)
 
             For i = 1 To 1
@@ -942,7 +942,7 @@ Public Class FormProceso
                 p.Alignment = Element.ALIGN_LEFT
                 p.Font = FontFactory.GetFont("Times", 14)
                 p.Font().SetStyle("Bold")
-                p.Add("Reconocimiento")
+                p.Add(New Chunk("Reconocimiento"))
                 doc.Add(p)
                 For i = 1 To 1
                     doc.Add(New Paragraph(Chunk.NEWLINE))
@@ -952,7 +952,7 @@ Public Class FormProceso
             p = New Paragraph()
             p.Alignment = Element.ALIGN_JUSTIFIED
             p.Font = FontFactory.GetFont("Times", 12)
-            p.Add(TexExploracion.Text)
+            p.Add(New Chunk(TexExploracion.Text))
             doc.Add(p)
 
             For i = 1 To 1
@@ -968,7 +968,7 @@ Public Class FormProceso
                 p.Alignment = Element.ALIGN_LEFT
                 p.Font = FontFactory.GetFont("Times", 14)
                 p.Font().SetStyle("Bold")
-                p.Add("Pruebas complementarias")
+                p.Add(New Chunk("Pruebas complementarias"))
                 doc.Add(p)
                 For i = 1 To 1
                     doc.Add(New Paragraph(Chunk.NEWLINE))
@@ -978,7 +978,7 @@ Public Class FormProceso
             p = New Paragraph()
             p.Alignment = Element.ALIGN_JUSTIFIED
             p.Font = FontFactory.GetFont("Times", 12)
-            p.Add(TexPruebas.Text)
+            p.Add(New Chunk(TexPruebas.Text))
             doc.Add(p)
 
             For i = 1 To 1
@@ -994,7 +994,7 @@ Public Class FormProceso
                 p.Alignment = Element.ALIGN_LEFT
                 p.Font = FontFactory.GetFont("Times", 14)
                 p.Font().SetStyle("Bold")
-                p.Add("Diagnóstico")
+                p.Add(New Chunk("Diagnóstico"))
                 doc.Add(p)
                 For i = 1 To 1
                     doc.Add(New Paragraph(Chunk.NEWLINE))
@@ -1004,7 +1004,7 @@ Public Class FormProceso
             p = New Paragraph()
             p.Alignment = Element.ALIGN_JUSTIFIED
             p.Font = FontFactory.GetFont("Times", 12)
-            p.Add(TexDiagnostico.Text)
+            p.Add(New Chunk(TexDiagnostico.Text))
             doc.Add(p)
 
             For i = 1 To 1
@@ -1020,7 +1020,7 @@ Public Class FormProceso
                 p.Alignment = Element.ALIGN_LEFT
                 p.Font = FontFactory.GetFont("Times", 14)
                 p.Font().SetStyle("Bold")
-                p.Add("Tratamiento")
+                p.Add(New Chunk("Tratamiento"))
                 doc.Add(p)
                 For i = 1 To 1
                     doc.Add(New Paragraph(Chunk.NEWLINE))
@@ -1030,7 +1030,7 @@ Public Class FormProceso
             p = New Paragraph()
             p.Alignment = Element.ALIGN_JUSTIFIED
             p.Font = FontFactory.GetFont("Times", 12)
-            p.Add(TexTratamiento.Text)
+            p.Add(New Chunk(TexTratamiento.Text))
             doc.Add(p)
 
             For i = 1 To 1
@@ -1057,7 +1057,7 @@ Public Class FormProceso
         p = New Paragraph()
         p.Alignment = Element.ALIGN_CENTER
         p.Font = FontFactory.GetFont("Times", 12)
-        p.Add(String.Format("Fdo.: {0}", cadMedico))
+        p.Add(New Chunk(String.Format("Fdo.: {0}", cadMedico)))
         doc.Add(p)
 
         ' Fecha y lugar
@@ -1073,7 +1073,7 @@ Public Class FormProceso
         p = New Paragraph()
         p.Alignment = Element.ALIGN_CENTER
         p.Font = FontFactory.GetFont("Times", 12)
-        p.Add(cadFecha)
+        p.Add(New Chunk(cadFecha))
         doc.Add(p)
 
         ' Closing the document flushes and releases the file. This must happen before

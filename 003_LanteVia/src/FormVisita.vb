@@ -451,7 +451,7 @@ Public Class FormVisita
         ' The doctor label changes only when the stored doctor id is positive and a name is found
         ' for it.
         If EntidadVisita.C_Medico > 0 Then
-            visitaMedicoNombre = pConfiguracion.DevolverNombreMedico(EntidadVisita.C_Medico)
+            visitaMedicoNombre = pConfiguracion.DevolverNombreMedico(EntidadVisita.C_Medico, "LARGO")
             If Not String.IsNullOrEmpty(visitaMedicoNombre) Then
                 LabelMedico.Text = "Médico: " & visitaMedicoNombre
             End If
@@ -1024,7 +1024,7 @@ Public Class FormVisita
                         objParagraph = New Paragraph
                         objParagraph.Alignment = Element.ALIGN_RIGHT
                         objParagraph.Font = FontFactory.GetFont("Times", 12)
-                        objParagraph.Add(Trim(empresaDatos(i).Item("valor1")))
+                        objParagraph.Add(New Chunk(Trim(empresaDatos(i).Item("valor1"))))
                         objDocument.Add(objParagraph)
                         contadorDatosEmpresa += 1
                     End If
@@ -1049,7 +1049,7 @@ Public Class FormVisita
         objParagraph.Font = FontFactory.GetFont("Times", 20)
         objParagraph.Font.SetStyle("Bold")
         objParagraph.Font.SetStyle("Underline")
-        objParagraph.Add("INFORME MÉDICO")
+        objParagraph.Add(New Chunk("INFORME MÉDICO"))
         objDocument.Add(objParagraph)
         For w As Integer = 1 To 1
             objDocument.Add(New Paragraph(Chunk.NEWLINE))
@@ -1059,7 +1059,7 @@ Public Class FormVisita
         objParagraph = New Paragraph
         objParagraph.Alignment = Element.ALIGN_LEFT
         objParagraph.Font = FontFactory.GetFont("Times", 12)
-        objParagraph.Add(String.Format("PACIENTE: {0}", IdPaciente))
+        objParagraph.Add(New Chunk(String.Format("PACIENTE: {0}", IdPaciente)))
         objDocument.Add(objParagraph)
         For w As Integer = 1 To 1
             objDocument.Add(New Paragraph(Chunk.NEWLINE))
@@ -1071,7 +1071,7 @@ Public Class FormVisita
                 objParagraph.Alignment = Element.ALIGN_LEFT
                 objParagraph.Font = FontFactory.GetFont("Times", 14)
                 objParagraph.Font.SetStyle("Bold")
-                objParagraph.Add("Motivo de la consulta")
+                objParagraph.Add(New Chunk("Motivo de la consulta"))
                 objDocument.Add(objParagraph)
                 For w As Integer = 1 To 1
                     objDocument.Add(New Paragraph(Chunk.NEWLINE))
@@ -1081,7 +1081,7 @@ Public Class FormVisita
             objParagraph = New Paragraph()
             objParagraph.Alignment = Element.ALIGN_JUSTIFIED
             objParagraph.Font = FontFactory.GetFont("Times", 12)
-            objParagraph.Add(TextBoxMotivoConsulta.Text)
+            objParagraph.Add(New Chunk(TextBoxMotivoConsulta.Text))
             objDocument.Add(objParagraph)
 
             For w As Integer = 1 To 1
@@ -1095,7 +1095,7 @@ Public Class FormVisita
                 objParagraph.Alignment = Element.ALIGN_LEFT
                 objParagraph.Font = FontFactory.GetFont("Times", 14)
                 objParagraph.Font.SetStyle("Bold")
-                objParagraph.Add("Reconocimiento")
+                objParagraph.Add(New Chunk("Reconocimiento"))
                 objDocument.Add(objParagraph)
                 For w As Integer = 1 To 1
                     objDocument.Add(New Paragraph(Chunk.NEWLINE))
@@ -1104,7 +1104,7 @@ Public Class FormVisita
             objParagraph = New Paragraph()
             objParagraph.Alignment = Element.ALIGN_JUSTIFIED
             objParagraph.Font = FontFactory.GetFont("Times", 12)
-            objParagraph.Add(TexReconocimiento.Text)
+            objParagraph.Add(New Chunk(TexReconocimiento.Text))
             objDocument.Add(objParagraph)
 
             For w As Integer = 1 To 1
@@ -1118,7 +1118,7 @@ Public Class FormVisita
                 objParagraph.Alignment = Element.ALIGN_LEFT
                 objParagraph.Font = FontFactory.GetFont("Times", 14)
                 objParagraph.Font.SetStyle("Bold")
-                objParagraph.Add("Diagnóstico")
+                objParagraph.Add(New Chunk("Diagnóstico"))
                 objDocument.Add(objParagraph)
                 For w As Integer = 1 To 1
                     objDocument.Add(New Paragraph(Chunk.NEWLINE))
@@ -1128,7 +1128,7 @@ Public Class FormVisita
             objParagraph = New Paragraph()
             objParagraph.Alignment = Element.ALIGN_JUSTIFIED
             objParagraph.Font = FontFactory.GetFont("Times", 12)
-            objParagraph.Add(TexDiagnostico.Text)
+            objParagraph.Add(New Chunk(TexDiagnostico.Text))
             objDocument.Add(objParagraph)
 
             For w As Integer = 1 To 1
@@ -1142,7 +1142,7 @@ Public Class FormVisita
                 objParagraph.Alignment = Element.ALIGN_LEFT
                 objParagraph.Font = FontFactory.GetFont("Times", 14)
                 objParagraph.Font.SetStyle("Bold")
-                objParagraph.Add("Tratamiento")
+                objParagraph.Add(New Chunk("Tratamiento"))
                 objDocument.Add(objParagraph)
                 For w As Integer = 1 To 1
                     objDocument.Add(New Paragraph(Chunk.NEWLINE))
@@ -1151,7 +1151,7 @@ Public Class FormVisita
             objParagraph = New Paragraph()
             objParagraph.Alignment = Element.ALIGN_JUSTIFIED
             objParagraph.Font = FontFactory.GetFont("Times", 12)
-            objParagraph.Add(TexTratamiento.Text)
+            objParagraph.Add(New Chunk(TexTratamiento.Text))
             objDocument.Add(objParagraph)
 
             For w As Integer = 1 To 1
@@ -1178,7 +1178,7 @@ Public Class FormVisita
         objParagraph = New Paragraph
         objParagraph.Alignment = Element.ALIGN_CENTER
         objParagraph.Font = FontFactory.GetFont("Times", 12)
-        objParagraph.Add(String.Format("Fdo.: {0}", infoMedico))
+        objParagraph.Add(New Chunk(String.Format("Fdo.: {0}", infoMedico)))
         objDocument.Add(objParagraph)
 
         'Generamos la fecha del documento.
@@ -1194,7 +1194,7 @@ Public Class FormVisita
         objParagraph = New Paragraph
         objParagraph.Alignment = Element.ALIGN_CENTER
         objParagraph.Font = FontFactory.GetFont("Times", 12)
-        objParagraph.Add(infoLocalidad)
+        objParagraph.Add(New Chunk(infoLocalidad))
         objDocument.Add(objParagraph)
 
 

@@ -225,7 +225,7 @@ Public Class FormVisitaEvolucion
             claseBD.listaParametros.Add("@pId", entidadEvolucion.Id)
 
             ' Any positive result counts as a successful update.
-            claseBD.respComando = claseBD.EjecutarComando(ccLanteVia, claseBD.comandoSql, claseBD.listaParametros)
+            claseBD.respComando = claseBD.EjecutarComando(ccLanteVia, claseBD.comandoSql, claseBD.listaParametros, False)
 
             If claseBD.respComando > 0 Then
                 hayCambios = False
@@ -394,7 +394,7 @@ Public Class FormVisitaEvolucion
                 claseBD.listaParametros = New Dictionary(Of String, Object)
                 claseBD.listaParametros.Add("@pId", visitaId)
 
-                claseBD.respComando = claseBD.EjecutarComando(ccLanteVia, claseBD.comandoSql, claseBD.listaParametros)
+                claseBD.respComando = claseBD.EjecutarComando(ccLanteVia, claseBD.comandoSql, claseBD.listaParametros, False)
 
                 If claseBD.respComando > 0 Then
                     ' A deletion reports success through seGrabo, the same flag a save sets.

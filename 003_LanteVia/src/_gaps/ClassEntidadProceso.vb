@@ -1,2 +1,0 @@
-Public Class ClassEntidadProceso
-End Class

@@ -1,2 +1,0 @@
-Public Class ClassEntidadVisita
-End Class

@@ -1,3 +1,0 @@
-Public Class FormHistoricoVisitas
-    Inherits Form
-End Class

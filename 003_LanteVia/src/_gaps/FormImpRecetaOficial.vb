@@ -1,3 +1,0 @@
-Public Class FormImpRecetaOficial
-    Inherits Form
-End Class

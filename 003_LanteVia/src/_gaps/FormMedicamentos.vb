@@ -1,3 +1,0 @@
-Public Class FormMedicamentos
-    Inherits Form
-End Class

@@ -1,3 +1,0 @@
-Public Class FormOpciones
-    Inherits Form
-End Class
