@@ -68,7 +68,10 @@ Public Class ClassEnfermeria
                 }
         End If
         
-        Return EjecutarComando(ccLanteVia, comandoSql, listaParametros, False)
+        ' A new visit returns its new Id; an updated one returns its own Id, so the caller keeps it.
+        Dim resp As Integer = EjecutarComando(ccLanteVia, comandoSql, listaParametros, id = 0)
+        If id > 0 AndAlso resp > 0 Then Return id
+        Return resp
     End Function
     
     Public Function GetVisita(id As Integer) As ClassEntidadVisitaEnfermeria
