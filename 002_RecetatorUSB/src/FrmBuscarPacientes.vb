@@ -310,7 +310,7 @@ Public Class FrmBuscarPacientes
     Private Sub DGV_Sorted(sender As Object, e As EventArgs) Handles DGV.Sorted
         ' After sorting, the first row becomes current so that accepting or editing acts on a
         ' visible row.
-        If DGV.Rows.Count > 0 Then DGV.CurrentCell = DGV.Rows(0).Cells("nombre")
+        If DGV.Rows.Count > 0 Then DGV.CurrentCell = DGV.Rows(0).Cells("Nombre")
     End Sub
 
     Private Sub BtnCancelarPaciente_Click(sender As Object, e As EventArgs) Handles BtnCancelarPaciente.Click
@@ -323,8 +323,8 @@ Public Class FrmBuscarPacientes
         Try
             ' If there is no current row, or no row in dsLocal has that Id, the exception is
             ' caught and Nothing is returned.
-            If DGV.CurrentRow.Cells("id").Value IsNot Nothing Then
-                Dim pIdEjercicio As Long = DGV.CurrentRow.Cells("id").Value
+            If DGV.CurrentRow.Cells("Id").Value IsNot Nothing Then
+                Dim pIdEjercicio As Long = DGV.CurrentRow.Cells("Id").Value
 
                 Dim filasEnc As DataRow() = dsLocal.Tables("Pacientes").Select("ID=" + pIdEjercicio.ToString)
 

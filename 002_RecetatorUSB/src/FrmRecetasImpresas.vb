@@ -38,7 +38,7 @@ Public Class FrmRecetasImpresas
 
         ' This runs the search on opening, so the grid starts filtered by NombrePaciente, or shows
         ' everything when it is empty.
-        Me.BtnBuscar.PerformClick()
+        Me.BtnBuscar_Click(Me.BtnBuscar, EventArgs.Empty)
 
         Me.TexBuscar.Focus()
     End Sub
@@ -110,7 +110,7 @@ Public Class FrmRecetasImpresas
         Me.DGV.Columns("psologia").Width = 80
         Me.DGV.Columns("unidades").Width = 40
         Me.DGV.Columns("pauta").Width = 80
-        Me.DGV.Columns("nombremedicamento").Width = 200
+        Me.DGV.Columns("NombreMedicamento").Width = 200
         Me.DGV.Columns("instruccionesAlPaciente").Width = 200
 
         ' Rows are rebuilt on every search, so their heights are reset each time.

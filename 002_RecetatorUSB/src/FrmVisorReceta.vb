@@ -44,6 +44,12 @@ Public Class FrmVisorReceta
     Private pDireccionColegiado As String = ""
     Private pCPcolegiado As String = ""
 
+    Public Sub New()
+        InitializeComponent()
+        ' Straight to the printer, without the progress window.
+        PrintDocument1.PrintController = New StandardPrintController
+    End Sub
+
     '-----------------------------------------------------------------
     'DATOS DE LA RECETA
     '-----------------------------------------------------------------
@@ -180,7 +186,6 @@ Public Class FrmVisorReceta
                 If NombreImpresoraRecetaOficial <> "" Then
                     PrintDocument1.PrinterSettings.PrinterName = NombreImpresoraRecetaOficial
                 End If
-                PrintDocument1.PrintController = New StandardPrintController
                 PrintDocument1.DocumentName = "Receta " & NumReceta
                 PrintDocument1.Print()
             Catch ex As Exception

@@ -661,7 +661,7 @@ Public Class FrmMedicamentos
         Me.LabelTituloMedicamento.Text = "Editar medicamento"
         Me.PanelMedicamento.BringToFront()
 
-        Me.LabelId.Text = DGV.CurrentRow.Cells("Id").Value.ToString
+        Me.LabelId.Text = DGV.CurrentRow.Cells("id").Value.ToString
         Me.TextBoxNombre.Text = DGV.CurrentRow.Cells("medicamento").Value.ToString
         ' A DBNull cell value is not Nothing. Its ToString gives an empty string, so the box is
         ' left empty.

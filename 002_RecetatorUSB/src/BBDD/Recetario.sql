@@ -2,7 +2,8 @@
 -- Each area appends its own section below.
 -- == recetator ==
 -- Settings (confi_vertical: one row per key, numbers as text), patients, medicine templates
--- (Recetas), printed prescriptions and specialties. The rows are those of a fresh install:
+-- (Recetas), printed prescriptions and specialties (column names cased as the grids look them up:
+-- Mono's DataGridView finds columns by exact name). The rows are those of a fresh install:
 -- the keys the reset of FrmConfiguracion writes, with their fresh values, plus the start-up keys.
 CREATE TABLE confi_vertical (
     id INTEGER PRIMARY KEY AUTOINCREMENT,
@@ -25,7 +26,7 @@ CREATE TABLE Pacientes (
 );
 
 CREATE TABLE Recetas (
-    Id INTEGER PRIMARY KEY AUTOINCREMENT,
+    id INTEGER PRIMARY KEY AUTOINCREMENT,
     medicamento VARCHAR(100),
     numEnvases VARCHAR(2),
     duraciontratamiento VARCHAR(12),
@@ -42,15 +43,15 @@ CREATE TABLE Recetas (
 
 CREATE TABLE Recetas_Impresas (
     Id INTEGER PRIMARY KEY AUTOINCREMENT,
-    NombrePaciente VARCHAR(50),
+    nombrepaciente VARCHAR(50),
     NifPaciente VARCHAR(10),
     Nacimiento VARCHAR(10),
     NombreMedicamento MEMO,
-    Psologia VARCHAR(14),
-    Unidades VARCHAR(2),
-    Pauta VARCHAR(6),
-    FechaPrescripcion VARCHAR(10),
-    InstruccionesAlPaciente MEMO
+    psologia VARCHAR(14),
+    unidades VARCHAR(2),
+    pauta VARCHAR(6),
+    fechaprescripcion VARCHAR(10),
+    instruccionesAlPaciente MEMO
 );
 
 CREATE TABLE Especialidades (
