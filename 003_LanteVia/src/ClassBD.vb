@@ -850,7 +850,7 @@ Public Class ClassBD
 
                     If listaParametros IsNot Nothing Then
 
-                        For Each parametro In listaParametros
+                        For Each parametro As KeyValuePair(Of String, Object) In listaParametros
 
                             comando.Parameters.AddWithValue(parametro.Key, parametro.Value)
 
@@ -923,7 +923,7 @@ Public Class ClassBD
 
                 If listaParametros IsNot Nothing Then
 
-                    For Each parametro In listaParametros
+                    For Each parametro As KeyValuePair(Of String, Object) In listaParametros
 
                         comando.Parameters.AddWithValue(parametro.Key, parametro.Value)
 
@@ -1052,7 +1052,7 @@ Public Class ClassBD
 
                 If listaParametros IsNot Nothing Then
 
-                    For Each parametro In listaParametros
+                    For Each parametro As KeyValuePair(Of String, Object) In listaParametros
 
                         comando.Parameters.AddWithValue(parametro.Key, parametro.Value)
 
@@ -1111,7 +1111,7 @@ Public Class ClassBD
                         ' Se añaden los parámetros, si los hay.            
                         If listaParametros IsNot Nothing Then
 
-                            For Each parametro In listaParametros
+                            For Each parametro As KeyValuePair(Of String, Object) In listaParametros
 
                                 comando.Parameters.AddWithValue(parametro.Key, parametro.Value)
 
@@ -1342,7 +1342,7 @@ Public Class ClassBD
 
                 If listaParametros IsNot Nothing Then
 
-                    For Each parametro In listaParametros
+                    For Each parametro As KeyValuePair(Of String, Object) In listaParametros
 
                         comando.Parameters.AddWithValue(parametro.Key, parametro.Value)
 
@@ -1475,7 +1475,7 @@ Public Class ClassBD
 
                     If parametrosSql IsNot Nothing Then
 
-                        For Each parametro In parametrosSql
+                        For Each parametro As KeyValuePair(Of String, Object) In parametrosSql
 
                             comando.Parameters.AddWithValue(parametro.Key,
                                                             parametro.Value)
@@ -1518,7 +1518,7 @@ Public Class ClassBD
 
                 If parametrosSql IsNot Nothing Then
 
-                    For Each parametro In parametrosSql
+                    For Each parametro As KeyValuePair(Of String, Object) In parametrosSql
 
                         msgError += $"Parametro: {parametro.Key.ToString()} - Valor: {parametro.Value.ToString()}{vbCrLf}"
 
@@ -1635,7 +1635,7 @@ Public Class ClassBD
 
             If listaParametros IsNot Nothing Then
 
-                For Each parametro In listaParametros
+                For Each parametro As KeyValuePair(Of String, Object) In listaParametros
 
                     msgError += $"Parametro: {parametro.Key.ToString()} - Valor: {parametro.Value.ToString()}{vbCrLf}"
 
