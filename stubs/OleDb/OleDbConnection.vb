@@ -244,8 +244,7 @@ Namespace Global.System.Data.OleDb
     End Class
 
     ''' <summary>
-    ''' Factory for DbProviderFactories.GetFactory("System.Data.OleDb"), registered in the program's
-    ''' App.config (system.data/DbProviderFactories).
+    ''' Factory that DbProviderFactories.GetFactory("System.Data.OleDb") gives (DbProviderFactories.vb).
     ''' </summary>
     Friend NotInheritable Class OleDbFactory
         Inherits Common.DbProviderFactory
