@@ -238,4 +238,63 @@ Public Class ClassUsuario : Inherits ClassBD
         comandoSql = "SELECT * FROM Operarios_Grupos"
         Return GetConsulta(comandoSql, Nothing, False, False)
     End Function
+
+    ''' <summary>
+    ''' Lee el usuario de la tabla USUARIOS en eUsuario. False si no existe o si falla la consulta.
+    ''' </summary>
+    Public Function ObtenerUsuario(ByVal idUsuario As Integer) As Boolean
+        comandoSql = "SELECT * FROM Usuarios WHERE Id=@Id"
+        listaParametros = New Dictionary(Of String, Object) From {{"@Id", idUsuario}}
+
+        drRegistro = ObtenerRegistro(ccLanteVia, comandoSql, listaParametros)
+        If drRegistro Is Nothing Then Return False
+
+        eUsuario = New ClassEntidadUsuario
+        With eUsuario
+            .Id = CInt(drRegistro("Id"))
+            .Nombre = drRegistro("Nombre").ToString
+            .NombreCorto = drRegistro("NombreCorto").ToString
+            .Iniciales = drRegistro("Iniciales").ToString
+            .Clave = drRegistro("Clave").ToString
+            .EjecutarPrograma = ValorSiNo(drRegistro("EjecutarPrograma"))
+            .EsMedico = ValorSiNo(drRegistro("EsMedico"))
+            .NumColegiado = drRegistro("NumColegiado").ToString
+            .EsAdministrador = ValorSiNo(drRegistro("EsAdministrador"))
+            .TieneAgenda = ValorSiNo(drRegistro("TieneAgenda"))
+            .Genero = ValorSiNo(drRegistro("Genero"))
+            .Activo = ValorSiNo(drRegistro("Activo"))
+            .Tratamientos = drRegistro("Tratamientos").ToString
+            .AccesoFotos = ValorSiNo(drRegistro("AccesoFotos"))
+            .EsATS = ValorSiNo(drRegistro("EsATS"))
+            If IsNumeric(drRegistro("FichaId")) Then .FichaId = CInt(drRegistro("FichaId"))
+            .Notas = drRegistro("Notas").ToString
+            .Recetator = ValorSiNo(drRegistro("Recetator"))
+            .RecetatorEnPrograma = ValorSiNo(drRegistro("RecetatorEnPrograma"))
+            If IsNumeric(drRegistro("EspecialidadId")) Then .EspecialidadId = CInt(drRegistro("EspecialidadId"))
+            'Descripción de la especialidad, de la tabla cargada al iniciar
+            If .EspecialidadId > 0 AndAlso DScomun IsNot Nothing AndAlso DScomun.Tables("Especialidades") IsNot Nothing Then
+                For Each filaEspecialidad As DataRow In DScomun.Tables("Especialidades").Select(String.Format("Id={0}", .EspecialidadId))
+                    .Especialidad = filaEspecialidad("Descripcion").ToString
+                Next
+            End If
+        End With
+
+        Return True
+    End Function
+
+    Private Function ValorSiNo(ByVal valor As Object) As Boolean
+        If IsDBNull(valor) Then Return False
+        Return CBool(valor)
+    End Function
+
+    ''' <summary>
+    ''' Graba sólo la contraseña (eUsuario.Clave) del usuario eUsuario.Id.
+    ''' </summary>
+    Public Function ActualizarClave() As Boolean
+        comandoSql = "UPDATE Usuarios SET Clave=@Clave WHERE Id=@Id"
+        listaParametros = New Dictionary(Of String, Object) From {{"@Clave", eUsuario.Clave}, {"@Id", eUsuario.Id}}
+
+        respComando = EjecutarComando(ccLanteVia, comandoSql, listaParametros, False)
+        Return respComando > 0
+    End Function
 End Class

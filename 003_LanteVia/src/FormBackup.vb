@@ -80,7 +80,7 @@ Public Class FormBackup
     Private Sub FormBackup_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' The path is saved only here, and only if it changed since loading.
         If destinoOld <> LabelDestino.Text Then
-            pConfiguracion.Vertical("RUTA COPIA SEGURIDAD", "APLICACION", "TEXT") = LabelDestino.Text
+            pConfiguracion("RUTA COPIA SEGURIDAD", "APLICACION", "TEXT") = LabelDestino.Text
         End If
 
     End Sub

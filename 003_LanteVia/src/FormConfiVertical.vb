@@ -201,7 +201,7 @@ Public Class FormConfiVertical
                 Me.Cursor = Cursors.WaitCursor
                 Mensajin("ACTUALIZANDO DATOS...", False)
                 comandoSQL = "SELECT * FROM CONFI_VERTICAL"
-                If (claseBD.GrabaConjuntoRegistros("CONFI_VERTICAL", comandoSQL, Nothing, "ACTUALIZAR") = True) Then
+                If (claseBD.GrabaConjuntoRegistros("CONFI_VERTICAL", comandoSQL, Nothing, "ACTUALIZAR", True, True, False, False, False) = True) Then
                     ' If the configuration cannot be reloaded after saving, the whole application
                     ' ends here.
                     If pConfiguracion.CargarVertical() = False Then

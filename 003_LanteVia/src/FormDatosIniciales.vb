@@ -105,15 +105,15 @@ Public Class FormDatosIniciales
         End If
 
         'Guardar datos de empresa en la variable, ya que puede ser usado más adelante.
-        pConfiguracion.Propiedad("EMPRESA", "DATOS EMPRESA", "TEXT") = TexEmpresa.Text
+        pConfiguracion.VerticalSet("EMPRESA", "DATOS EMPRESA", "TEXT") = TexEmpresa.Text
         ' The CIF is stored in upper case, but it is posted to the web as typed.
-        pConfiguracion.Propiedad("CIF", "DATOS EMPRESA", "TEXT") = TexCIF.Text.ToUpper
-        pConfiguracion.Propiedad("DIRECCION", "DATOS EMPRESA", "TEXT") = TexDireccion.Text
-        pConfiguracion.Propiedad("LOCALIDAD", "DATOS EMPRESA", "TEXT") = TexLocalidad.Text
-        pConfiguracion.Propiedad("PROVINCIA", "DATOS EMPRESA", "TEXT") = TexProvincia.Text
-        pConfiguracion.Propiedad("CP", "DATOS EMPRESA", "TEXT") = TexCP.Text
-        pConfiguracion.Propiedad("TELEFONO", "DATOS EMPRESA", "TEXT") = TexTelefono.Text
-        pConfiguracion.Propiedad("CORREO ELECTRONICO", "DATOS EMPRESA", "TEXT") = TexCorreoE.Text
+        pConfiguracion.VerticalSet("CIF", "DATOS EMPRESA", "TEXT") = TexCIF.Text.ToUpper
+        pConfiguracion.VerticalSet("DIRECCION", "DATOS EMPRESA", "TEXT") = TexDireccion.Text
+        pConfiguracion.VerticalSet("LOCALIDAD", "DATOS EMPRESA", "TEXT") = TexLocalidad.Text
+        pConfiguracion.VerticalSet("PROVINCIA", "DATOS EMPRESA", "TEXT") = TexProvincia.Text
+        pConfiguracion.VerticalSet("CP", "DATOS EMPRESA", "TEXT") = TexCP.Text
+        pConfiguracion.VerticalSet("TELEFONO", "DATOS EMPRESA", "TEXT") = TexTelefono.Text
+        pConfiguracion.VerticalSet("CORREO ELECTRONICO", "DATOS EMPRESA", "TEXT") = TexCorreoE.Text
 
         ' Setup counts as done before the web step, so a failed registration does not undo the
         ' saved data or the new database.
@@ -166,7 +166,7 @@ Public Class FormDatosIniciales
                         If CInt(CodigoAsignado) = 0 Then 'El formato no es de 4 cifras. Se pone 0 si no se introdujo porque ya se había introducido.
                             mensajeWeb = "El registro en la web del desarrollador fracasó."
                         Else
-                            pConfiguracion.Propiedad("CODIGO CLIENTE APLIGESCAN", "APLICACION", "TEXT") = CodigoAsignado
+                            pConfiguracion.VerticalSet("CODIGO CLIENTE APLIGESCAN", "APLICACION", "TEXT") = CodigoAsignado
                             mensajeWeb = "Registro en la web del desarrollador satisfactorio. Su código de cliente es " & CodigoAsignado
                         End If
                     Else

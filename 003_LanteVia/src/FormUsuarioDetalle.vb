@@ -338,7 +338,6 @@ Public Class FormUsuarioDetalle
         Else
             cUsuario.eUsuario.Activo = False
         End If
-        cUsuario.eUsuario.Tratamientos = ""
         If CheckBoxAccesoFotos.Checked Then
             cUsuario.eUsuario.AccesoFotos = True
         Else

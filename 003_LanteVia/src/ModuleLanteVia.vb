@@ -736,8 +736,8 @@ Module ModuleLanteVia
         End If
     End Function
     ''' <summary>
-    ''' Appends to ErroresLanteVia.txt in the data folder. The path is concatenated directly, so it
-    ''' expects the trailing backslash that CargarSetUpPuestoXml adds. If the write fails, a message
+    ''' Appends to ErroresLanteVia.txt in the data folder, with or without the trailing backslash
+    ''' that CargarSetUpPuestoXml adds. If the write fails, a message
     ''' box is shown and nothing is rethrown.
     ''' </summary>
     Public Sub SalvarError(ByVal DescripcionError As String)
@@ -746,7 +746,7 @@ Module ModuleLanteVia
         Try
 
             Using fPlano
-                fPlano = New StreamWriter(carpetaDatosLanteVia & "ErroresLanteVia.txt", True)
+                fPlano = New StreamWriter(Path.Combine(carpetaDatosLanteVia, "ErroresLanteVia.txt"), True)
 
                 fPlano.WriteLine(puestoNombre & vbTab & Now.ToString & ": " & DescripcionError & vbNewLine & "----------------------------------------------------")
                 fPlano.Close()
@@ -758,7 +758,7 @@ Module ModuleLanteVia
     Public Sub SalvarError(ByVal EE As Exception, ByVal TextoExtra As String)
         Try
             Dim fPlano As StreamWriter
-            fPlano = New StreamWriter(carpetaDatosLanteVia & "ErroresLanteVia.txt", True)
+            fPlano = New StreamWriter(Path.Combine(carpetaDatosLanteVia, "ErroresLanteVia.txt"), True)
             fPlano.WriteLine(puestoNombre & vbTab & Now.ToString & ": " & TextoExtra & " " & EE.Message & ": " & EE.StackTrace & vbNewLine & " ----------------------------------------------------")
             fPlano.Close()
         Catch ex As Exception
@@ -864,7 +864,7 @@ Module ModuleLanteVia
         ' The file always goes to carpetaLocal, which the ruta in the file never changes, so it is
         ' read from the local drive each time. The open root element is closed when the writer is
         ' disposed.
-        Using writer As XmlWriter = XmlWriter.Create(carpetaLocal & "SetupLanteVia.xml", writerSettings)
+        Using writer As XmlWriter = XmlWriter.Create(Path.Combine(carpetaLocal, "SetupLanteVia.xml"), writerSettings)
             writer.WriteStartElement("configuracion")
             writer.WriteElementString("ruta", carpetaDatosLanteVia)
             writer.WriteElementString("basedatos", nombreBBDD)

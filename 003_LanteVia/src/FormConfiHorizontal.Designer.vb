@@ -1,0 +1,81 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormConfiHorizontal
+    Inherits System.Windows.Forms.Form
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.LabelTitulo = New System.Windows.Forms.Label()
+        Me.Dgv = New System.Windows.Forms.DataGridView()
+        Me.LabelMensajin = New System.Windows.Forms.Label()
+        Me.TimerMensajin = New System.Windows.Forms.Timer(Me.components)
+        Me.SuspendLayout()
+        '
+        'LabelTitulo
+        '
+        Me.LabelTitulo.AutoSize = True
+        Me.LabelTitulo.Location = New System.Drawing.Point(10, 10)
+        Me.LabelTitulo.Name = "LabelTitulo"
+        Me.LabelTitulo.Size = New System.Drawing.Size(400, 13)
+        Me.LabelTitulo.TabIndex = 0
+        Me.LabelTitulo.Text = "Configuración de los puestos (ordenadores)"
+        '
+        'Dgv
+        '
+        Me.Dgv.Location = New System.Drawing.Point(10, 32)
+        Me.Dgv.Name = "Dgv"
+        Me.Dgv.Size = New System.Drawing.Size(880, 400)
+        Me.Dgv.TabIndex = 1
+        Me.Dgv.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Dgv.AllowUserToAddRows = False
+        Me.Dgv.AllowUserToDeleteRows = False
+        Me.Dgv.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        '
+        'LabelMensajin
+        '
+        Me.LabelMensajin.Location = New System.Drawing.Point(10, 440)
+        Me.LabelMensajin.Name = "LabelMensajin"
+        Me.LabelMensajin.Size = New System.Drawing.Size(880, 18)
+        Me.LabelMensajin.TabIndex = 2
+        Me.LabelMensajin.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.LabelMensajin.Visible = False
+        '
+        'TimerMensajin
+        '
+        Me.TimerMensajin.Interval = 10000
+        '
+        'FormConfiHorizontal
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(900, 465)
+        Me.Controls.Add(Me.LabelMensajin)
+        Me.Controls.Add(Me.Dgv)
+        Me.Controls.Add(Me.LabelTitulo)
+        Me.Name = "FormConfiHorizontal"
+        Me.Text = "Configuración horizontal"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Friend WithEvents LabelTitulo As System.Windows.Forms.Label
+    Friend WithEvents Dgv As System.Windows.Forms.DataGridView
+    Friend WithEvents LabelMensajin As System.Windows.Forms.Label
+    Friend WithEvents TimerMensajin As System.Windows.Forms.Timer
+End Class

@@ -1,2 +1,0 @@
-Public Class ClassEntidadUsuario
-End Class

@@ -1,3 +1,0 @@
-Public Class FormAseguradoras
-    Inherits Form
-End Class

@@ -1,3 +1,0 @@
-Public Class FormCambiaClave
-    Inherits Form
-End Class

@@ -1,3 +1,0 @@
-Public Class FormCarga
-    Inherits Form
-End Class

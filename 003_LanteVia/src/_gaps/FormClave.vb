@@ -1,3 +1,0 @@
-Public Class FormClave
-    Inherits Form
-End Class

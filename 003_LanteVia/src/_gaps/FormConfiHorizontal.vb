@@ -1,3 +1,0 @@
-Public Class FormConfiHorizontal
-    Inherits Form
-End Class

@@ -1,3 +1,0 @@
-Public Class FormConfiLocal
-    Inherits Form
-End Class

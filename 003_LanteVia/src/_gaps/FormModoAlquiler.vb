@@ -1,3 +1,0 @@
-Public Class FormModoAlquiler
-    Inherits Form
-End Class

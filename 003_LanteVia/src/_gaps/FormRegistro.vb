@@ -1,3 +1,0 @@
-Public Class FormRegistro
-    Inherits Form
-End Class

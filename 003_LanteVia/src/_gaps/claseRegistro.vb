@@ -1,2 +1,0 @@
-Public Class claseRegistro
-End Class
