@@ -277,3 +277,143 @@ CREATE TABLE Enfermeria_Historico (
     IdOperario LONG
 );
 CREATE INDEX IX_Enfermeria_Historico_Paciente ON Enfermeria_Historico (IdPaciente);
+
+-- == start ==
+-- Settings, stations, users and insurers (Sub Main, ClaseSetup, ClassUsuario, FormClave, FormUsuarios, FormConfiVertical,
+-- FormConfiHorizontal, FormAseguradoras) and the views of the Listados menu. A fresh database has no CLAVE PRIMARIA:
+-- the first start asks for the company data (or loads the demo database) and stores it.
+CREATE TABLE CONFI_VERTICAL (
+  ID INTEGER PRIMARY KEY AUTOINCREMENT,
+  GRUPO VARCHAR(50),
+  CLAVE VARCHAR(100),
+  VALOR1 VARCHAR(250),
+  VALOR2 VARCHAR(50),
+  COMENTARIO VARCHAR(255),
+  TIPO VARCHAR(20),
+  POR_DEFECTO VARCHAR(250)
+);
+CREATE INDEX CONFI_VERTICAL_CLAVE ON CONFI_VERTICAL (CLAVE);
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('DATOS EMPRESA', 'EMPRESA', '', '', 'Nombre o razón social', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('DATOS EMPRESA', 'CIF', '', '', 'CIF o NIF. Su cambio anula la activación', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('DATOS EMPRESA', 'DIRECCION', '', '', 'Dirección', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('DATOS EMPRESA', 'LOCALIDAD', '', '', 'Localidad', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('DATOS EMPRESA', 'PROVINCIA', '', '', 'Provincia', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('DATOS EMPRESA', 'CP', '', '', 'Código postal', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('DATOS EMPRESA', 'TELEFONO', '', '', 'Teléfono', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('DATOS EMPRESA', 'CORREO ELECTRONICO', '', '', 'Correo electrónico', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('INICIO', 'CREAGESTION', '0', '', 'Enlace con el programa de facturación (0/1)', 'BOOLEAN', '0');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('APLICACION', 'USO DE HC', '0', '', 'Pacientes con historia clínica única (0/1)', 'BOOLEAN', '0');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('AGENDA', 'CREAR COLUMNA NOTAS', '0', '', 'Columna de notas en la agenda (0/1)', 'BOOLEAN', '0');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('AGENDA', 'CREAR COLUMNA NOTASCORTAS', '0', '', 'Columna de notas cortas en la agenda (0/1)', 'BOOLEAN', '0');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('AGENDA', 'UN UNICO PACIENTE EN CONSULTA', '1', '', 'Un único paciente en consulta (0/1)', 'BOOLEAN', '1');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('APLICACION', 'HISTORIA CLINICA UNICA', '0', '', 'Historia clínica única (0/1)', 'BOOLEAN', '0');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('RECETAS', 'RECETA SIN MEMBRETE', '1', '', 'Receta sin membrete (0/1)', 'BOOLEAN', '1');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('APLICACION', 'INFO ECONOMICA', '0', '', 'Información económica (0/1)', 'BOOLEAN', '0');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('PACIENTES', 'DNI OBLIGATORIO', '0', '', 'DNI obligatorio en la ficha (0/1)', 'BOOLEAN', '0');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('ENFERMERIA', 'EXTRA_ENFERMERIA_1', '', '', 'Dato extra 1 de enfermería', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('ENFERMERIA', 'EXTRA_ENFERMERIA_2', '', '', 'Dato extra 2 de enfermería', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('ENFERMERIA', 'EXTRA_ENFERMERIA_3', '', '', 'Dato extra 3 de enfermería', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('ENFERMERIA', 'EXTRA_ENFERMERIA_4', '', '', 'Dato extra 4 de enfermería', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('ENFERMERIA', 'EXTRA_ENFERMERIA_5', '', '', 'Dato extra 5 de enfermería', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('ENFERMERIA', 'EXTRA_ENFERMERIA_6', '', '', 'Dato extra 6 de enfermería', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('APLICACION', 'WEBSERVICE', 'False', '', 'Menús de actividades (True/False)', 'TEXT', 'False');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('APLICACION', 'OCULTAR MENU VACIAR BASE DATOS', '0', '', 'Oculta Restablecer base de datos (0/1)', 'BOOLEAN', '0');
+
+-- One row per station slot; NombrePC 'LIBRE' is a free slot (LimiteOrdenadores = 15).
+CREATE TABLE CONFI_HORIZONTAL (
+  Estacion INTEGER PRIMARY KEY,
+  NombrePC VARCHAR(50) DEFAULT 'LIBRE',
+  NombrePCpreferidoUDP VARCHAR(255),
+  ImpresoraRecetas VARCHAR(255),
+  XrecetasNombre LONG DEFAULT 0,
+  YrecetasNombre LONG DEFAULT 0,
+  Xrecetas LONG DEFAULT 0,
+  Yrecetas LONG DEFAULT 0,
+  UsarMensajeria YESNO DEFAULT 0,
+  Servidor YESNO DEFAULT 0,
+  SesionIniciada YESNO DEFAULT 0,
+  IP VARCHAR(50)
+);
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (1, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (2, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (3, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (4, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (5, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (6, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (7, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (8, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (9, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (10, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (11, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (12, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (13, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (14, 'LIBRE');
+INSERT INTO CONFI_HORIZONTAL (Estacion, NombrePC) VALUES (15, 'LIBRE');
+
+-- One row per user slot; Nombre 'LIBRE' is a free slot (LimiteUsuarios = 15). A new user takes the first free Id.
+CREATE TABLE Usuarios (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  Nombre VARCHAR(100) DEFAULT 'LIBRE',
+  NombreCorto VARCHAR(10) DEFAULT '',
+  Iniciales VARCHAR(5) DEFAULT '',
+  Clave VARCHAR(50) DEFAULT '',
+  EjecutarPrograma YESNO DEFAULT 0,
+  EsMedico YESNO DEFAULT 0,
+  NumColegiado VARCHAR(50) DEFAULT '',
+  EsAdministrador YESNO DEFAULT 0,
+  TieneAgenda YESNO DEFAULT 0,
+  Genero YESNO DEFAULT 0,
+  Activo YESNO DEFAULT 0,
+  Tratamientos MEMO,
+  AccesoFotos YESNO DEFAULT 0,
+  IdSiguientePaciente LONG DEFAULT 0,
+  EsATS YESNO DEFAULT 0,
+  FichaId LONG DEFAULT 0,
+  Notas MEMO,
+  Recetator YESNO DEFAULT 0,
+  RecetatorEnPrograma YESNO DEFAULT 0,
+  EspecialidadId LONG DEFAULT 0
+);
+INSERT INTO Usuarios (Id, Nombre) VALUES (1, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (2, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (3, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (4, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (5, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (6, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (7, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (8, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (9, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (10, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (11, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (12, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (13, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (14, 'LIBRE');
+INSERT INTO Usuarios (Id, Nombre) VALUES (15, 'LIBRE');
+
+-- User groups (ClassUsuario.CargarGrupos, the notes' recipients).
+CREATE TABLE Operarios_Grupos (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  Grupo VARCHAR(50)
+);
+
+-- The user detail form selects the first specialty when a doctor has none.
+INSERT INTO Especialidades (Descripcion) VALUES ('MEDICINA GENERAL');
+
+-- Insurers offered by the patient record (dicAseguradoras).
+CREATE TABLE Aseguradoras (
+  AseguradoraId INTEGER PRIMARY KEY AUTOINCREMENT,
+  Aseguradora VARCHAR(100)
+);
+
+-- Listados (FormVistaH); column names in lower case as the listings look them up.
+CREATE VIEW V_PACIENTES_CORREO AS
+  SELECT p.cp AS cp, p.Nombre AS nombre, p.Apellidos AS apellidos, p.CorreoE AS correoe, p.Sexo AS sexo
+  FROM Paciente AS p
+  WHERE p.CorreoConsentimiento <> 0 AND p.CorreoE IS NOT NULL AND p.CorreoE <> '';
+CREATE VIEW V_PACIENTES_POR_PATOLOGIAS AS
+  SELECT pr.Id AS id, pr.PacienteId AS pacienteid, pr.EspecialidadId AS especialidadid, e.Descripcion AS descripcion,
+         (pa.Apellidos || ', ' || pa.Nombre) AS paciente, pa.FechaN AS fechan, pa.NIF AS nif,
+         pa.Alerta1 AS alerta1, pa.Alerta2 AS alerta2, pa.Alerta3 AS alerta3, pa.Alerta4 AS alerta4,
+         pr.FechaAlta AS fecha, pr.Diagnostico AS diagnostico, pr.Tratamiento AS tratamiento
+  FROM (Procesos AS pr LEFT JOIN Paciente AS pa ON pa.cp = pr.PacienteId)
+       LEFT JOIN Especialidades AS e ON e.Id = pr.EspecialidadId;
