@@ -48,7 +48,7 @@ Public Class FormBackup
                 contenido &= String.Format("{0}robocopy ""{1}"" ""{2}"" /s /r:0 /w:0", vbCrLf, carpetaDatosLanteVia.TrimEnd("\"c), LabelDestino.Text)
                 ' Only the database goes into the weekday folder, so seven copies rotate and each
                 ' is overwritten a week later.
-                contenido &= String.Format("{0}robocopy ""{1}"" ""{2}"" LanteVia.accdb /s /r:0 /w:0", vbCrLf, carpetaDatosLanteVia.TrimEnd("\"c), carpetaDestinoDia)
+                contenido &= String.Format("{0}robocopy ""{1}"" ""{2}"" {3} /s /r:0 /w:0", vbCrLf, carpetaDatosLanteVia.TrimEnd("\"c), carpetaDestinoDia, nombreBBDD)
                 contenido &= vbCrLf & "echo ""FIN DE LA COPIA"""
                 contenido &= vbCrLf & "pause"
                 Dim utf8 As System.Text.UTF8Encoding = New System.Text.UTF8Encoding(True)
@@ -58,7 +58,8 @@ Public Class FormBackup
                 If IO.File.Exists(ficheroBatch) Then
                     Dim proc As New Process
                     With proc.StartInfo
-                        .FileName = ficheroBatch
+                        .FileName = "cmd"
+                        .Arguments = String.Format("/c ""{0}""", ficheroBatch)
                         .UseShellExecute = True
                         .CreateNoWindow = False
                     End With
