@@ -7,7 +7,8 @@
 ' OleDbConnection: "Provider=...;Data Source=<path>;..." opens the file at that path (backslashes,
 ' relative to the current folder when not rooted, names matched without regard to case); a missing
 ' file fails on Open with Access's message "No se pudo encontrar el archivo '<path>'.", a provider
-' other than ACE/Jet with "El proveedor '<name>' no está registrado en el equipo local.".
+' other than ACE/Jet, or no SQLite library, with "El proveedor '<name>' no está registrado en el
+' equipo local.".
 Namespace Global.System.Data.OleDb
 
     Friend NotInheritable Class OleDbConnection
@@ -89,7 +90,13 @@ Namespace Global.System.Data.OleDb
             Dim constructor As New Global.Mono.Data.Sqlite.SqliteConnectionStringBuilder()
             constructor.DataSource = archivo
             Sqlite = New Global.Mono.Data.Sqlite.SqliteConnection(constructor.ConnectionString)
-            Sqlite.Open()
+            Try
+                Sqlite.Open()
+            Catch ex As DllNotFoundException
+                ' Sin el motor (libsqlite3), como Access sin el motor ACE instalado.
+                Sqlite = Nothing
+                Throw New InvalidOperationException($"El proveedor '{proveedor}' no está registrado en el equipo local.", ex)
+            End Try
             estado = ConnectionState.Open
 
         End Sub
