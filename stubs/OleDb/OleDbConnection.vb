@@ -19,6 +19,10 @@ Namespace Global.System.Data.OleDb
         Friend Sqlite As Global.Mono.Data.Sqlite.SqliteConnection = Nothing
         Friend TransaccionActiva As OleDbTransaction = Nothing
 
+        Shared Sub New()
+            Global.Mono.Data.Sqlite.SqliteFunction.RegisterFunction(GetType(LikeAccess))
+        End Sub
+
         Public Sub New()
         End Sub
 
@@ -171,6 +175,31 @@ Namespace Global.System.Data.OleDb
             If disposing Then Close()
             MyBase.Dispose(disposing)
         End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' LIKE as Access compares: % and _ as wildcards, without regard to case in any letter (SQLite's
+    ''' own LIKE ignores case only in A-Z, so "garcía" would not find "GARCÍA").
+    ''' </summary>
+    <Global.Mono.Data.Sqlite.SqliteFunction(Name:="like", Arguments:=2, FuncType:=Global.Mono.Data.Sqlite.FunctionType.Scalar)>
+    Friend NotInheritable Class LikeAccess
+        Inherits Global.Mono.Data.Sqlite.SqliteFunction
+
+        Public Overrides Function Invoke(args() As Object) As Object
+            If args(0) Is Nothing OrElse TypeOf args(0) Is DBNull OrElse args(1) Is Nothing OrElse TypeOf args(1) Is DBNull Then Return DBNull.Value
+            Dim patron As New Text.StringBuilder("^")
+            For Each c As Char In Convert.ToString(args(0), Globalization.CultureInfo.InvariantCulture)
+                Select Case c
+                    Case "%"c : patron.Append(".*")
+                    Case "_"c : patron.Append(".")
+                    Case Else : patron.Append(Text.RegularExpressions.Regex.Escape(c.ToString()))
+                End Select
+            Next
+            patron.Append("$")
+            Dim texto As String = Convert.ToString(args(1), Globalization.CultureInfo.InvariantCulture)
+            Return If(Text.RegularExpressions.Regex.IsMatch(texto, patron.ToString(), Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Singleline Or Text.RegularExpressions.RegexOptions.CultureInvariant), 1L, 0L)
+        End Function
 
     End Class
 
