@@ -1,0 +1,30 @@
+Public Class ClassEntidadPaciente
+    Public Property PacienteCp() As Integer = 0
+    Public Property PacienteHc() As Integer = 0
+    Public Property PacienteNif() As String = ""
+    Public Property PacienteNombre() As String = ""
+    Public Property PacienteApellidos() As String = ""
+    Public Property PacienteDireccion() As String = ""
+    Public Property PacienteCpostal() As String = ""
+    Public Property PacienteLocalidad() As String = ""
+    Public Property PacienteProvincia() As String = ""
+    Public Property PacienteTelefono() As String = ""
+    Public Property PacienteCorreoE() As String = ""
+    Public Property PacienteFechaN() As Date = Now.ToShortDateString
+    Public Property PacienteProfesion() As String = ""
+    Public Property PacienteFultAct() As Date = Now.ToShortDateString
+    Public Property PacienteNotas() As String = ""
+    Public Property PacienteAleta1() As String = ""
+    Public Property PacienteAleta2() As String = ""
+    Public Property PacienteAleta3() As String = ""
+    Public Property PacienteAleta4() As String = ""
+    Public Property PacienteMovil() As String = ""
+    Public Property PacienteSexo() As String = ""
+    Public Property PacienteCorreoConsentimiento() As Boolean = False
+    Public Property PacienteAseguradoraId() As Integer = 0
+    Public Property PacienteMedicoId() As Integer = 0
+    Public Property PacienteTutorId() As Integer = 0
+    Public Property PacienteAntecedentes() As String = ""
+    Public Property PacienteEvolucion() As String = ""
+    Public Property PacienteCuentaId() As Integer = 0
+End Class

@@ -1,2 +1,0 @@
-Public Class ClassEntidadPaciente
-End Class
