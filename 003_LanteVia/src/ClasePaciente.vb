@@ -463,7 +463,7 @@ Public Class ClasePaciente
                         {"@p2", drRegistro("Personales")},
                         {"@p3", drRegistro("Familiares")},
                         {"@p4", drRegistro("Biologicos")},
-                        {"@p5", idPrevalece}
+                        {"@p5", respEscalar}
                     }
 
                     If EjecutarComandoConTrasaccion(comandoSql, False, listaParametros, False, False, True, False, False) = -1 Then

@@ -37,6 +37,7 @@ Public Class FormGenerarConsentimientoTxt
     Private consentimientoId As Integer = 0
     Private consentimientoContenido As String = ""
     Private listaParametros As New List(Of String)
+    Private alturaInicialForm As Integer = 0
 
 #End Region
 
@@ -129,6 +130,14 @@ Public Class FormGenerarConsentimientoTxt
     Private Sub CargarParametros()
 
         Me.Cursor = Cursors.WaitCursor
+
+        ' A new choice replaces the boxes of the previous one and starts from the first heights.
+        If alturaInicialForm = 0 Then alturaInicialForm = Me.Height
+        listaParametros.Clear()
+        GroupBox1.Controls.Clear()
+        GroupBox1.Height = 32
+        GroupBox1.Visible = False
+        Me.Height = alturaInicialForm
 
         claseBD.comandoSql = "SELECT CONSENTIMIENTO_TXT_PARAMETROS.PARAMETRO FROM CONSENTIMIENTOS_TXT_RELACION_PARAMETROS INNER JOIN CONSENTIMIENTO_TXT_PARAMETROS ON CONSENTIMIENTOS_TXT_RELACION_PARAMETROS.PARAMETRO_ID = CONSENTIMIENTO_TXT_PARAMETROS.Id WHERE CONSENTIMIENTOS_TXT_RELACION_PARAMETROS.CONSENTIMIENTO_ID=@p1"
         claseBD.listaParametros = New Dictionary(Of String, Object)
@@ -354,7 +363,7 @@ Public Class FormGenerarConsentimientoTxt
                         paragraph = New Paragraph
                         paragraph.Alignment = Element.ALIGN_RIGHT
                         paragraph.Font = FontFactory.GetFont("Times", 12)
-                        paragraph.Add(Trim(Lista(cont).Item("valor1")))
+                        paragraph.Add(New Chunk(Trim(Lista(cont).Item("valor1"))))
                         doc.Add(paragraph)
                     End If
 
@@ -380,7 +389,7 @@ Public Class FormGenerarConsentimientoTxt
             paragraph.Font = FontFactory.GetFont("Times", 20)
             paragraph.Font.SetStyle("Bold")
             paragraph.Font.SetStyle("Underline")
-            paragraph.Add(TextBoxTitulo.Text)
+            paragraph.Add(New Chunk(TextBoxTitulo.Text))
             doc.Add(paragraph)
         End If
 
@@ -388,7 +397,7 @@ Public Class FormGenerarConsentimientoTxt
         paragraph.Alignment = Element.ALIGN_CENTER
         paragraph.Font = FontFactory.GetFont("Times", 14)
         paragraph.Font.SetStyle("Bold")
-        paragraph.Add(LabelConsentimiento.Text)
+        paragraph.Add(New Chunk(LabelConsentimiento.Text))
         doc.Add(paragraph)
 
         For i As Integer = 1 To 1
@@ -419,9 +428,9 @@ Public Class FormGenerarConsentimientoTxt
 
         ' With a guardian, the prefix separates the patient line from the guardian line below.
         If tutorId > 0 Then
-            paragraph.Add(String.Format("PACIENTE: {0}", LabelPaciente))
+            paragraph.Add(New Chunk(String.Format("PACIENTE: {0}", LabelPaciente)))
         Else
-            paragraph.Add(LabelPaciente)
+            paragraph.Add(New Chunk(LabelPaciente))
         End If
 
         doc.Add(paragraph)
@@ -456,13 +465,13 @@ Public Class FormGenerarConsentimientoTxt
                 LabelPaciente = LabelPaciente & String.Format(", con DNI {0}", tutorNIF)
             End If
 
-            paragraph.Add(LabelPaciente)
+            paragraph.Add(New Chunk(LabelPaciente))
             doc.Add(paragraph)
 
             paragraph = New Paragraph
             paragraph.Alignment = Element.ALIGN_CENTER
             paragraph.Font = FontFactory.GetFont("Times", 12)
-            paragraph.Add("como representante legal del paciente señalado")
+            paragraph.Add(New Chunk("como representante legal del paciente señalado"))
             doc.Add(paragraph)
 
             For i As Integer = 1 To 1
@@ -473,7 +482,7 @@ Public Class FormGenerarConsentimientoTxt
         paragraph = New Paragraph
         paragraph.Alignment = Element.ALIGN_CENTER
         paragraph.Font = FontFactory.GetFont("Times", 12)
-        paragraph.Add("D E C L A R O")
+        paragraph.Add(New Chunk("D E C L A R O"))
         doc.Add(paragraph)
 
         For i As Integer = 1 To 1
@@ -528,7 +537,7 @@ Public Class FormGenerarConsentimientoTxt
         paragraph.Alignment = Element.ALIGN_CENTER
         paragraph.Font = FontFactory.GetFont("Times", 12)
         paragraph.Font.SetStyle("Bold")
-        paragraph.Add("AUTORIZO Y DOY MI CONSENTIMIENTO")
+        paragraph.Add(New Chunk("AUTORIZO Y DOY MI CONSENTIMIENTO"))
         doc.Add(paragraph)
 
         For i As Integer = 1 To 6
@@ -539,9 +548,9 @@ Public Class FormGenerarConsentimientoTxt
         paragraph.Alignment = Element.ALIGN_CENTER
         paragraph.Font = FontFactory.GetFont("Times", 12)
         If String.IsNullOrEmpty(tutorNombre) Then
-            paragraph.Add(String.Format("Fdo.: {0}", pacienteNombre))
+            paragraph.Add(New Chunk(String.Format("Fdo.: {0}", pacienteNombre)))
         Else
-            paragraph.Add(String.Format("Fdo.: {0}", tutorNombre))
+            paragraph.Add(New Chunk(String.Format("Fdo.: {0}", tutorNombre)))
         End If
 
         doc.Add(paragraph)
@@ -566,7 +575,7 @@ Public Class FormGenerarConsentimientoTxt
         paragraph = New Paragraph
         paragraph.Alignment = Element.ALIGN_CENTER
         paragraph.Font = FontFactory.GetFont("Times", 12)
-        paragraph.Add(Localidad)
+        paragraph.Add(New Chunk(Localidad))
         doc.Add(paragraph)
 
         'Cerramos el documento

@@ -48,7 +48,7 @@ Public Class FormPaciente
         If TexApellidos.InvokeRequired Then
             ' Aquí llamo al delegado.
             Dim d As New delPresenta(AddressOf PresentarDatos)
-            Me.Invoke(d, New Object() {New Object})
+            Me.Invoke(d)
         Else
             TexNombre.Text = ClasePaciente.EntidadPaciente.PacienteNombre
             TexApellidos.Text = ClasePaciente.EntidadPaciente.PacienteApellidos
@@ -105,7 +105,7 @@ Public Class FormPaciente
 
         If ComboBoxSexo.InvokeRequired Then
             Dim d As New delPresenta(AddressOf PresentarDatos)
-            Me.Invoke(d, New Object() {New Object})
+            Me.Invoke(d)
         Else
             ' "M" selects MUJER and "H" selects HOMBRE. Any other value leaves the current
             ' selection.
@@ -119,7 +119,7 @@ Public Class FormPaciente
 
         If ComboBoxPublicidad.InvokeRequired Then
             Dim d As New delPresenta(AddressOf PresentarDatos)
-            Me.Invoke(d, New Object() {New Object})
+            Me.Invoke(d)
         Else
             Dim valor As Boolean = ClasePaciente.EntidadPaciente.PacienteCorreoConsentimiento
             Select Case valor
@@ -1225,7 +1225,7 @@ Public Class FormPaciente
             .pacienteNombre = TexNombre.Text & " " & TexApellidos.Text,
             .pacienteNIF = TexNIF.Text,
             .pacienteEdad = TexEdad.Text,
-            .pacienteSexo = ComboBoxSexo.SelectedText,
+            .pacienteSexo = ComboBoxSexo.Text,
             .tutorId = Me.ClasePaciente.EntidadPaciente.PacienteTutorId,
             .MdiParent = FormMain
         }

@@ -1,3 +1,0 @@
-Public Class FormConsentimientosTxt
-    Inherits Form
-End Class

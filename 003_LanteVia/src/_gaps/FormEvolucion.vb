@@ -1,3 +1,0 @@
-Public Class FormEvolucion
-    Inherits Form
-End Class

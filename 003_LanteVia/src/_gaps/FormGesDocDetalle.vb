@@ -1,3 +1,0 @@
-Public Class FormGesDocDetalle
-    Inherits Form
-End Class

@@ -1,3 +1,0 @@
-Public Class FormGesDocTipos
-    Inherits Form
-End Class

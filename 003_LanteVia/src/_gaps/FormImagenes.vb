@@ -1,3 +1,0 @@
-Public Class FormImagenes
-    Inherits Form
-End Class

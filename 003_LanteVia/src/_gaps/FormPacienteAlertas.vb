@@ -1,3 +1,0 @@
-Public Class FormPacienteAlertas
-    Inherits Form
-End Class
