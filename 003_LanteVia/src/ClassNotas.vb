@@ -307,9 +307,8 @@ Public Class ClassNotas
                                                                                    False, False,
                                                                                    False, False, False)
 
-                    ' On this path the re-insert runs only if the delete removed at least one row.
-                    ' Otherwise the result stays False.
-                    If iRegistrosBorrados > 0 Then
+                    ' The re-insert runs unless the delete failed (-1); a note to oneself has no rows.
+                    If iRegistrosBorrados > -1 Then
                         Dim iContador As Integer = 1
                         For Each iIdMedico As Integer In eNota.ListaReceptores
                             Dim iResultado As Integer = 0
@@ -401,7 +400,7 @@ Public Class ClassNotas
                                                                                    False, False,
                                                                                    False, False, False)
 
-                    ' Unlike the sender path, this re-insert also runs when the delete removed
+                    ' As on the sender path, this re-insert also runs when the delete removed
                     ' zero rows.
                     If iRegistrosBorrados > -1 Then
                         Dim iContador As Integer = 1

@@ -137,7 +137,7 @@ Public Class FormNota
         ' An empty value lists every user. Otherwise only users whose id appears in the
         ' comma-separated value are added. Ids are compared as exact strings, so in "3, 5" the
         ' entry " 5" does not match user 5.
-        Dim variosUsuariosNotas As String = pConfiguracion.VerticalExiste(ccLanteVia, "", "", "BOOLEAN", "_OCULTO")
+        Dim variosUsuariosNotas As String = pConfiguracion.VerticalExiste(ccLanteVia, "USUARIOS MODULO NOTAS", "", "TEXT", "_OCULTO")
 
         If String.IsNullOrEmpty(variosUsuariosNotas) Then
             For Each parejaU As KeyValuePair(Of Integer, String) In dicUsuariosEjecucion
@@ -433,6 +433,8 @@ Public Class FormNota
                 hayCambios = False
                 'Actualizamos  los valores del formulario
                 Id = idCreado
+                Nota.Id = idCreado
+                rolNota = "EMISOR"
 
                 NotaOld = New Nota
                 NotaOld = Nota
@@ -700,6 +702,22 @@ Public Class FormNota
         End If
 
         Dim cPaciente As New ClasePaciente
+        cPaciente.EntidadPaciente.PacienteCp = NotaOld.IdPaciente
+        Dim drPaciente As DataRow = cPaciente.ObtenerDatosPaciente()
+        If drPaciente Is Nothing Then
+            Mensajin("NO SE HA PODIDO OBTENER EL PACIENTE")
+            Exit Sub
+        End If
+        With cPaciente.EntidadPaciente
+            .PacienteNombre = drPaciente.Item("Nombre").ToString
+            .PacienteApellidos = drPaciente.Item("Apellidos").ToString
+            .PacienteNif = drPaciente.Item("NIF").ToString
+            If Not IsDBNull(drPaciente.Item("FechaN")) Then .PacienteFechaN = CDate(drPaciente.Item("FechaN"))
+            .PacienteAleta1 = drPaciente.Item("Alerta1").ToString
+            .PacienteAleta2 = drPaciente.Item("Alerta2").ToString
+            .PacienteAleta3 = drPaciente.Item("Alerta3").ToString
+            .PacienteAleta4 = drPaciente.Item("Alerta4").ToString
+        End With
 
         Dim edad As String = CInt(CalculaEdad(cPaciente.EntidadPaciente.PacienteFechaN))
 

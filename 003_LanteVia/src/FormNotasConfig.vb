@@ -1,5 +1,6 @@
 Public Class FormNotasConfig
   Public Property SeGrabo As Boolean = False
+  Private Const ccOculto As String = "_OCULTO"
   Private Sub FormNotasConfig_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     For Each par As KeyValuePair(Of Integer, String) In dicUsuariosEjecucion
       ListBoxHabilitados.Items.Add(par)
@@ -96,7 +97,7 @@ Public Class FormNotasConfig
       End If
     Next
 
-    pConfiguracion.VerticalExiste(ccLanteVia, "USUARIOS MODULO NOTAS", Nothing, "TEXT", ccOculto) = strUsuarios
+    pConfiguracion.VerticalSet("USUARIOS MODULO NOTAS", ccOculto, "TEXT") = strUsuarios
     ' Tells the caller that the setting was written.
     SeGrabo = True
     Me.Close()

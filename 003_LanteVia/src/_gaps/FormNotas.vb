@@ -1,3 +1,0 @@
-Public Class FormNotas
-    Inherits Form
-End Class
