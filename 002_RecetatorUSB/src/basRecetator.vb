@@ -597,6 +597,23 @@ Module basRecetator
         Return False
 
     End Function
+
+    ''' <summary>
+    ''' Adds the loaded batch's number to the used-lot list (comentario of NUMERO DE LOTE) that
+    ''' ComprobarLoteUsado reads.
+    ''' </summary>
+    Public Sub AnotarLoteUsado()
+        Dim cmdB As DbCommand = pFabrica.CreateCommand
+        cmdB.Connection = pConexion
+        cmdB.CommandText = "SELECT comentario FROM confi_vertical WHERE clave='NUMERO DE LOTE'"
+        Dim comentario As String = "" & cmdB.ExecuteScalar()
+
+        cmdB = pFabrica.CreateCommand
+        cmdB.Connection = pConexion
+        cmdB.CommandText = "UPDATE confi_vertical SET comentario=? WHERE clave='NUMERO DE LOTE'"
+        AgregarParametro(cmdB, "@comentario", (comentario & " " & NumLote_XML).Trim)
+        cmdB.ExecuteNonQuery()
+    End Sub
     Public Function ComprobarRegistro() As Boolean
 
         If NumRectasLote = 0 Then
@@ -870,6 +887,7 @@ Module basRecetator
 
             Dim textRead As New XmlTextReader(ficheroYruta)
             textRead.XmlResolver = Nothing
+            dtRecetas.Rows.Clear()
 
             Dim NumReceta As String = ""
             Dim NumCBreceta As String = ""
@@ -1013,8 +1031,6 @@ Module basRecetator
 
 
             Loop
-
-            Console.ReadLine()
 
             textRead.Close()
 
@@ -1460,5 +1476,30 @@ Module basRecetator
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' A prescriber datum: its stored setting, or the batch XML's value while the setting is empty.
+    ''' </summary>
+    Public Function DatoColegiado(ByVal clave As String, ByVal valorXML As String) As String
+        Dim valor As String = CStr(GetSettingMV("confi_vertical", clave, False, ""))
+        If String.IsNullOrEmpty(valor) Then valor = "" & valorXML
+        Return valor
+    End Function
+
+    ''' <summary>
+    ''' rutaApp\<nombre>.jpg or .png (the files CargarLogo copies), read without keeping the file open.
+    ''' </summary>
+    Public Function LeerLogo(ByVal nombre As String) As Image
+        For Each ext As String In {".jpg", ".png"}
+            If File.Exists(rutaApp & nombre & ext) Then
+                Try
+                    Return Image.FromStream(New MemoryStream(File.ReadAllBytes(rutaApp & nombre & ext)))
+                Catch ex As Exception
+                    SalvarError("basRecetator->LeerLogo" & vbCrLf & ex.Message)
+                End Try
+            End If
+        Next
+        Return Nothing
+    End Function
 
 End Module
