@@ -48,7 +48,7 @@ Public Class ClassSMS : Inherits ClassBD
         request.QueryString.Add("Resp", "JSON")
 
         Dim url As String
-        url = "https://api.mensatek.com/sms/v5/enviar.php"
+        url = UrlServicioSms() & "/sms/v5/enviar.php"
         'Obtenemos en respuesta la informacion/resultados que nos devuelve el API de Mensatek
         Dim webstream As Stream
         webstream = request.OpenRead(url)
@@ -67,6 +67,16 @@ Public Class ClassSMS : Inherits ClassBD
         Resp = New DataContractJsonSerializer(Resp.GetType()).ReadObject(ms)
 
         Return Resp
+    End Function
+
+    ''' <summary>
+    ''' Dirección base del servicio de SMS (esquema, servidor y puerto). La clave "UrlServicioSms"
+    ''' de App.config la cambia; sin ella se usa la del servicio de Mensatek.
+    ''' </summary>
+    Private Shared Function UrlServicioSms() As String
+        Dim url As String = Configuration.ConfigurationManager.AppSettings("UrlServicioSms")
+        If String.IsNullOrEmpty(url) Then url = "https://api.mensatek.com"
+        Return url.TrimEnd("/"c)
     End Function
 
     Public Class CreditosMensatek
@@ -101,7 +111,7 @@ Public Class ClassSMS : Inherits ClassBD
             request.QueryString.Add("Passwd", MensatekDatos.Clave)
             request.QueryString.Add("Resp", "JSON")
 
-            Dim url = "https://api.mensatek.com/v5/creditos.php"
+            Dim url = UrlServicioSms() & "/v5/creditos.php"
             'Obtenemos en respuesta la informacion/resultados que nos devuelve el API de Mensatek
             Dim webstream = request.OpenRead(url)
             Dim sr = New StreamReader(webstream)

@@ -31,8 +31,7 @@ Public Class FormConfiSms
             listaParametros.Add("EMPRESA")
         End If
 
-        LabelNumCaracteres.Text = "0"
-        LabelNumCreditos.Text = "Nº créditos: 0 (160 caracteres = 1 crédito)"
+        CalcularLongitudes()
     End Sub
 
     Private Sub CalcularLongitudes()

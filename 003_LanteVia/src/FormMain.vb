@@ -158,8 +158,7 @@ Public Class FormMain
         Me.CreaBotonesAgendas()
 
         If puestoMensajeria Then
-            Dim frm As New FormMensajeriaUDP
-            frm.Show()
+            FormMensajeriaUDP.Show()
         End If
 
         Me.CambioUsuario()

@@ -214,12 +214,25 @@ Public Class FormMensajeriaUDP
     End Sub
 
     Private Sub EnviarMensaje(ByVal mensaje As String)
-        Dim remoto As New IPEndPoint(IPAddress.Broadcast, puerto)
+        Dim remoto As IPEndPoint = DestinoMensajes()
         Dim mensajeEnviado As Byte() = Encoding.UTF8.GetBytes(mensaje)
 
         emisor.Connect(remoto)
         emisor.Send(mensajeEnviado, mensajeEnviado.Length)
     End Sub
+
+    ''' <summary>
+    ''' Destino de los mensajes: difusión a todo el segmento (255.255.255.255) en el puerto de la
+    ''' mensajería, salvo que la clave "DestinoMensajeriaUDP" de App.config dé otra dirección
+    ''' ("dirección" o "dirección:puerto").
+    ''' </summary>
+    Private Function DestinoMensajes() As IPEndPoint
+        Dim destino As String = Configuration.ConfigurationManager.AppSettings("DestinoMensajeriaUDP")
+        If String.IsNullOrEmpty(destino) Then Return New IPEndPoint(IPAddress.Broadcast, puerto)
+        Dim partes() As String = destino.Split(":"c)
+        If partes.Length > 1 Then Return New IPEndPoint(IPAddress.Parse(partes(0)), CInt(partes(1)))
+        Return New IPEndPoint(IPAddress.Parse(partes(0)), puerto)
+    End Function
 
     Private Sub HiloRecibiendoDatos()
         CheckForIllegalCrossThreadCalls = False

@@ -437,8 +437,8 @@ Public Class FormSmsRecordatorio
         End If
 
         ' Credito comes from the last ConsultaCredito call, made at load or on a LabelCredito
-        ' click. It is not refreshed after sending.
-        If cuentaSeleccionados > CInt(Credito.Cred) Then
+        ' click. It is not refreshed after sending. A failed query (Nothing or no Cred) counts as 0.
+        If Credito Is Nothing OrElse cuentaSeleccionados > Val(Credito.Cred) Then
             Mensajin("EL NÚMERO DE SMS A ENVIAR SUPERA EL CRÉDITO DISPONIBLE", 0)
             Exit Sub
         End If
