@@ -417,3 +417,33 @@ CREATE VIEW V_PACIENTES_POR_PATOLOGIAS AS
          pr.FechaAlta AS fecha, pr.Diagnostico AS diagnostico, pr.Tratamiento AS tratamiento
   FROM (Procesos AS pr LEFT JOIN Paciente AS pa ON pa.cp = pr.PacienteId)
        LEFT JOIN Especialidades AS e ON e.Id = pr.EspecialidadId;
+-- == notes ==
+-- Internal notes between users (ClassNotas, FormNotas, FormNota): the note with its sender and optional patient, one
+-- Notas_Receptores row per receiver (a note to oneself has none). V_NOTAS_RECEPTOR's Activa is off when the sender
+-- or the receiver has deactivated the note. Its presence turns the notes module on (ModuleLanteVia, "Notas", "Id").
+CREATE TABLE Notas (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  Alta DATETIME,
+  Actualizacion DATETIME,
+  IdEmisor LONG DEFAULT 0,
+  IdPaciente LONG DEFAULT 0,
+  Paciente VARCHAR(50),
+  Asunto VARCHAR(250),
+  LeidoEmisor YESNO,
+  Nota MEMO,
+  Activa YESNO
+);
+CREATE TABLE Notas_Receptores (
+  IdNota LONG,
+  IdReceptor LONG,
+  Leido YESNO,
+  Activa YESNO
+);
+CREATE INDEX Notas_Receptores_Nota ON Notas_Receptores (IdNota, IdReceptor);
+CREATE VIEW V_NOTAS_EMISOR AS
+SELECT n.Id, n.Alta, n.Actualizacion, n.IdEmisor, n.IdPaciente, n.Paciente, n.Asunto, n.Nota, n.LeidoEmisor, n.Activa
+FROM Notas AS n;
+CREATE VIEW V_NOTAS_RECEPTOR AS
+SELECT n.Id, n.Alta, n.Actualizacion, n.IdEmisor, n.IdPaciente, n.Paciente, n.Asunto, n.Nota, r.IdReceptor, r.Leido,
+       CASE WHEN n.Activa = 0 THEN n.Activa ELSE r.Activa END AS Activa
+FROM Notas AS n INNER JOIN Notas_Receptores AS r ON r.IdNota = n.Id;
