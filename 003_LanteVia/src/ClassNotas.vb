@@ -719,7 +719,7 @@ Public Class ClassNotas
     End Function
 
     ''' <summary>
-    ''' Reads from the in-memory Usuarios table, not from the database. Returns the Id_Medico of
+    ''' Reads from the in-memory Usuarios table, not from the database. Returns the Id of
     ''' every user in the group, or an empty list when none match.
     ''' </summary>
     Public Function ObtenerListaUsuariosGrupo(idGrupo As Integer) As List(Of Integer)
@@ -734,7 +734,7 @@ Public Class ClassNotas
 
         If filasUsuarios IsNot Nothing Then
             For Each rowTemp In filasUsuarios
-                listadoUsuarios.Add(CInt(rowTemp("Id_Medico")))
+                listadoUsuarios.Add(CInt(rowTemp("Id")))
             Next
         End If
 

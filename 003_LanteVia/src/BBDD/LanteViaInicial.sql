@@ -447,3 +447,5 @@ CREATE VIEW V_NOTAS_RECEPTOR AS
 SELECT n.Id, n.Alta, n.Actualizacion, n.IdEmisor, n.IdPaciente, n.Paciente, n.Asunto, n.Nota, r.IdReceptor, r.Leido,
        CASE WHEN n.Activa = 0 THEN n.Activa ELSE r.Activa END AS Activa
 FROM Notas AS n INNER JOIN Notas_Receptores AS r ON r.IdNota = n.Id;
+-- notes: a user's group (Operarios_Grupos.Id), read by ClassNotas.ObtenerListaUsuariosGrupo when a note goes to a group.
+ALTER TABLE Usuarios ADD COLUMN IdGrupo LONG DEFAULT 0;
