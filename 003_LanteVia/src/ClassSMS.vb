@@ -74,7 +74,7 @@ Public Class ClassSMS : Inherits ClassBD
     ''' de App.config la cambia; sin ella se usa la del servicio de Mensatek.
     ''' </summary>
     Private Shared Function UrlServicioSms() As String
-        Dim url As String = Configuration.ConfigurationManager.AppSettings("UrlServicioSms")
+        Dim url As String = Global.System.Configuration.ConfigurationManager.AppSettings("UrlServicioSms")
         If String.IsNullOrEmpty(url) Then url = "https://api.mensatek.com"
         Return url.TrimEnd("/"c)
     End Function

@@ -227,7 +227,7 @@ Public Class FormMensajeriaUDP
     ''' ("dirección" o "dirección:puerto").
     ''' </summary>
     Private Function DestinoMensajes() As IPEndPoint
-        Dim destino As String = Configuration.ConfigurationManager.AppSettings("DestinoMensajeriaUDP")
+        Dim destino As String = Global.System.Configuration.ConfigurationManager.AppSettings("DestinoMensajeriaUDP")
         If String.IsNullOrEmpty(destino) Then Return New IPEndPoint(IPAddress.Broadcast, puerto)
         Dim partes() As String = destino.Split(":"c)
         If partes.Length > 1 Then Return New IPEndPoint(IPAddress.Parse(partes(0)), CInt(partes(1)))
