@@ -307,9 +307,8 @@ Public Class ClassNotas
                                                                                    False, False,
                                                                                    False, False, False)
 
-                    ' On this path the re-insert runs only if the delete removed at least one row.
-                    ' Otherwise the result stays False.
-                    If iRegistrosBorrados > 0 Then
+                    ' The re-insert runs unless the delete failed (-1); a note to oneself has no rows.
+                    If iRegistrosBorrados > -1 Then
                         Dim iContador As Integer = 1
                         For Each iIdMedico As Integer In eNota.ListaReceptores
                             Dim iResultado As Integer = 0
@@ -401,7 +400,7 @@ Public Class ClassNotas
                                                                                    False, False,
                                                                                    False, False, False)
 
-                    ' Unlike the sender path, this re-insert also runs when the delete removed
+                    ' As on the sender path, this re-insert also runs when the delete removed
                     ' zero rows.
                     If iRegistrosBorrados > -1 Then
                         Dim iContador As Integer = 1
@@ -720,7 +719,7 @@ Public Class ClassNotas
     End Function
 
     ''' <summary>
-    ''' Reads from the in-memory Usuarios table, not from the database. Returns the Id_Medico of
+    ''' Reads from the in-memory Usuarios table, not from the database. Returns the Id of
     ''' every user in the group, or an empty list when none match.
     ''' </summary>
     Public Function ObtenerListaUsuariosGrupo(idGrupo As Integer) As List(Of Integer)
@@ -735,7 +734,7 @@ Public Class ClassNotas
 
         If filasUsuarios IsNot Nothing Then
             For Each rowTemp In filasUsuarios
-                listadoUsuarios.Add(CInt(rowTemp("Id_Medico")))
+                listadoUsuarios.Add(CInt(rowTemp("Id")))
             Next
         End If
 
