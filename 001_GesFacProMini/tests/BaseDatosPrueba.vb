@@ -1,0 +1,44 @@
+Imports System.IO
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Each test works on its own copy of the invoicing database the build makes from the shipped
+''' schema (GesFacProMini.accdb, copied next to the tests), opened through InicializarGesFacProMini.
+''' </summary>
+Public Module BaseDatosPrueba
+    Public Function Preparar() As String
+        Dim carpeta As String = Path.Combine(Path.GetTempPath(), "GesFacProMiniTests", Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(carpeta)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "GesFacProMini.accdb"), Path.Combine(carpeta, "GesFacProMini.accdb"))
+        ModuleMain.rutaBD = carpeta
+        Assert.Equal("OK", InicializarGesFacProMini())
+        Return carpeta
+    End Function
+
+    ''' <summary>
+    ''' Runs accion while a background thread answers the first message box it shows with Enter.
+    ''' </summary>
+    Public Sub ConMensaje(accion As Action)
+        Dim fin As Boolean = False
+        Dim t As New Threading.Thread(
+            Sub()
+                Do Until fin
+                    Threading.Thread.Sleep(300)
+                    If Not fin Then
+                        Try
+                            SendKeys.SendWait("{ENTER}")
+                        Catch
+                        End Try
+                    End If
+                Loop
+            End Sub)
+        t.IsBackground = True
+        t.Start()
+        Try
+            accion()
+        Finally
+            fin = True
+        End Try
+    End Sub
+End Module
