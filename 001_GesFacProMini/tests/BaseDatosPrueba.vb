@@ -17,20 +17,20 @@ Public Module BaseDatosPrueba
     End Function
 
     ''' <summary>
-    ''' Runs accion while a background thread answers the first message box it shows with Enter.
+    ''' Runs accion while a background thread closes the message box it shows (the rule's warning).
     ''' </summary>
     Public Sub ConMensaje(accion As Action)
         Dim fin As Boolean = False
         Dim t As New Threading.Thread(
             Sub()
                 Do Until fin
-                    Threading.Thread.Sleep(300)
-                    If Not fin Then
+                    Threading.Thread.Sleep(200)
+                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                         Try
-                            SendKeys.SendWait("{ENTER}")
+                            f.Invoke(Sub() f.Close())
                         Catch
                         End Try
-                    End If
+                    Next
                 Loop
             End Sub)
         t.IsBackground = True
