@@ -174,14 +174,6 @@ Public Class ClassBD
                 Using adaptador As New OleDbDataAdapter(comando)
                     Using constructor As New OleDbCommandBuilder(adaptador)
                         constructor.ConflictOption = ConflictOption.OverwriteChanges
-                        If conTransaccion Then
-                            adaptador.InsertCommand = constructor.GetInsertCommand()
-                            adaptador.UpdateCommand = constructor.GetUpdateCommand()
-                            adaptador.DeleteCommand = constructor.GetDeleteCommand()
-                            adaptador.InsertCommand.Transaction = transaccion
-                            adaptador.UpdateCommand.Transaction = transaccion
-                            adaptador.DeleteCommand.Transaction = transaccion
-                        End If
                         adaptador.Update(queDS, tablaNombre)
                         queDS.Tables(tablaNombre).AcceptChanges()
                     End Using
