@@ -1,0 +1,545 @@
+Imports System.IO
+Imports System.Reflection
+
+''' <summary>
+''' Pruebas de la agenda (issue 11): cada una recorre un trabajo de la agenda a través de las clases
+''' del programa (FormAgenda, FormCita, FormCalendario, FormFestivos, FormEspera, FormVistaH,
+''' ClaseAgenda, ClassAgenda2017, ClassPDF, ClasePrintDGV) sobre una base de datos nueva creada con
+''' LanteViaInicial.sql. El titular de agenda 1 tiene una plantilla de lunes a viernes de 09:00 a
+''' 10:00 cada 15 minutos.
+''' </summary>
+<Collection("LanteVia")>
+Public Class AgendaTests
+    Implements IDisposable
+
+    Private ReadOnly carpeta As String
+    Private ReadOnly baseDatos As String
+    ''' <summary>El próximo lunes (o el de dentro de una semana si hoy es lunes).</summary>
+    Private ReadOnly lunes As Date
+    Private ReadOnly formularios As New List(Of Form)
+
+    Public Sub New()
+        carpeta = Path.Combine(Path.GetTempPath(), "agenda_" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(carpeta)
+        Directory.CreateDirectory(carpeta & "Justificantes")
+        baseDatos = carpeta & "LanteVia.accdb"
+
+        lunes = Today.AddDays(1)
+        Do While lunes.DayOfWeek <> DayOfWeek.Monday
+            lunes = lunes.AddDays(1)
+        Loop
+
+        Sqlite(File.ReadAllText(BuscarFichero("003_LanteVia/src/BBDD/LanteViaInicial.sql")))
+        Sqlite("INSERT INTO Usuarios (Id, Nombre, NombreCorto, Iniciales, Clave, EjecutarPrograma, EsMedico, EsAdministrador, TieneAgenda, Activo, IdSiguientePaciente) VALUES (1, 'DRA. LOPEZ', 'DRA.LOPEZ', 'DL', '', 1, 1, 0, 1, 1, 0);" &
+               "INSERT INTO Usuarios (Id, Nombre, NombreCorto, Iniciales, Clave, EjecutarPrograma, EsMedico, EsAdministrador, TieneAgenda, Activo, IdSiguientePaciente) VALUES (2, 'RECEPCION', 'RECEPCION', 'RC', '', 1, 0, 1, 1, 1, 0);" &
+               "INSERT INTO Agenda_Plantillas (Id, Intervalo, Desde, Hasta, Operario, Dias, Huecos) VALUES (1, 15, '09:00', '10:00', 1, 'L,M,X,J,V', 0);" &
+               "INSERT INTO Agenda_Plantilla_Horas (Plantilla_ID, Hora, Estado) VALUES (1, '09:00', 'Disponible'), (1, '09:15', 'Disponible'), (1, '09:30', 'Disponible'), (1, '09:45', 'Disponible'), (1, '10:00', 'Disponible');" &
+               "INSERT INTO Paciente (cp, Nombre, Apellidos, NIF, Sexo, Telefono, Movil) VALUES (7, 'ANA', 'GARCIA', '12345678Z', 'M', '911111111', '611111111');")
+
+        ' Estado del programa tras el arranque (ModuleLanteVia.Main), dentro del periodo de demostración
+        ccLanteVia = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & baseDatos & ";"
+        carpetaDatosLanteVia = carpeta
+        DScomun = New DataSet
+        claseBD = New ClassBD
+        pConfiguracion = New ClaseSetup
+        pConfiguracion.CargarVertical()
+        Assert.True(CargaUsuarios())
+        CrearDiccionarios()
+        Assert.True(CargarPlantillas())
+        CreaDiccionarioAgendaPlantilla()
+        Assert.True(pConfiguracion.CargarLeyedasModoCitacion())
+        Assert.True(ObtenerFestivos())
+        UsuarioApp = New ClassEntidadUsuario With {.Id = 2, .Nombre = "RECEPCION", .NombreCorto = "RECEPCION", .Iniciales = "RC", .EsMedico = False}
+        RegistradoOK = False
+        DemoFinalizada = False
+        FechaHoy = Today
+        ppAgenda = New ExtPorta
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In formularios
+            f.Dispose()
+        Next
+        Try
+            Directory.Delete(carpeta, True)
+        Catch
+        End Try
+    End Sub
+
+#Region "Utilidades"
+
+    Private Shared Function BuscarFichero(relativo As String) As String
+        Dim dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do While dir IsNot Nothing
+            Dim ruta As String = Path.Combine(dir.FullName, relativo)
+            If File.Exists(ruta) Then Return ruta
+            dir = dir.Parent
+        Loop
+        Throw New FileNotFoundException(relativo)
+    End Function
+
+    ''' <summary>Ejecuta SQL directamente en la base de datos de la prueba (preparación y comprobación).</summary>
+    Private Function Sqlite(sql As String) As String
+        Dim psi As New ProcessStartInfo("sqlite3", """" & baseDatos & """") With {
+            .RedirectStandardInput = True, .RedirectStandardOutput = True, .RedirectStandardError = True, .UseShellExecute = False}
+        Using p As Process = Process.Start(psi)
+            p.StandardInput.Write(sql)
+            p.StandardInput.Close()
+            Dim salida As String = p.StandardOutput.ReadToEnd()
+            Dim errores As String = p.StandardError.ReadToEnd()
+            p.WaitForExit()
+            Assert.True(p.ExitCode = 0, errores)
+            Return salida.Trim
+        End Using
+    End Function
+
+    Private Shared Function Fecha(d As Date) As String
+        Return d.ToString("yyyy-MM-dd 00:00:00")
+    End Function
+
+    Private Function NuevaCitaBD(dia As Date, hora As String, nombre As String, Optional cp As Integer = 0, Optional estado As String = "0") As Integer
+        Sqlite(String.Format("INSERT INTO Agenda_Citacion (Fecha, Hora, Nombre, cp, C_Medico, EstadoFinal, estadoModoCitacion, idUsuarioCita) VALUES ('{0}', '{1}', '{2}', {3}, 1, '{4}', 1, 1);", Fecha(dia), hora, nombre, cp, estado))
+        Return CInt(Sqlite("SELECT MAX(IDCita) FROM Agenda_Citacion;"))
+    End Function
+
+    ''' <summary>Abre la agenda del titular 1 en el día indicado como lo hace AbrirFormularioAgenda.</summary>
+    Private Function AbrirAgenda(dia As Date) As FormAgenda
+        Dim f As New FormAgenda
+        f.C_Medico = 1
+        f.FechaSel = dia
+        formularios.Add(f)
+        Assert.False(f.CargaFormulario())
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Private Shared Function Fila(f As FormAgenda, hora As String) As DataGridViewRow
+        For Each r As DataGridViewRow In f.DGV.Rows
+            If CStr(r.Cells("hora").Value) = hora Then Return r
+        Next
+        Throw New Exception("No hay fila para " & hora)
+    End Function
+
+    Private Shared Sub Seleccionar(f As FormAgenda, hora As String, Optional columna As String = "paciente")
+        Dim r As DataGridViewRow = Fila(f, hora)
+        f.DGV.ClearSelection()
+        f.DGV.CurrentCell = r.Cells(columna)
+        r.Selected = True
+    End Sub
+
+    Private Shared Function Llamar(objeto As Object, metodo As String, ParamArray argumentos() As Object) As Object
+        Return objeto.GetType().GetMethod(metodo, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objeto, argumentos)
+    End Function
+
+    ''' <summary>Escribe en la celda Paciente como el usuario y la valida (DGV.CellValidated).</summary>
+    Private Shared Sub Escribir(f As FormAgenda, hora As String, texto As String)
+        Seleccionar(f, hora)
+        f.DGV.CurrentCell.Value = texto
+        Llamar(f, "DGV_CellValidated", f.DGV, New DataGridViewCellEventArgs(f.DGV.Columns("paciente").Index, f.DGV.CurrentRow.Index))
+    End Sub
+
+#End Region
+
+#Region "Abrir y recorrer días"
+
+    <Fact>
+    Public Sub AbrirDia_PresentaLasHorasDeLaPlantillaConSusCitas()
+        NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Assert.Equal({"09:00", "09:15", "09:30", "09:45", "10:00"}, f.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("hora").Value)).ToArray)
+        Assert.Equal("GARCIA, ANA", Fila(f, "09:15").Cells("paciente").Value)
+        Assert.Equal("1", f.LabHuecosOcupados.Text)
+        Assert.Equal("4", f.LabHuecosLibres.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CambiarDeDia_SaltaFestivosYDiasSinPlantilla()
+        Dim festivos As New FormFestivos
+        formularios.Add(festivos)
+        Assert.True(festivos.AñadirFestivo(lunes.AddDays(1), 1))
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        f.BtnDiaMas.PerformClick()
+        Assert.Contains(lunes.AddDays(2).Day & " de ", f.LabFecha.Text)
+        ' Del viernes se pasa al lunes: sábado y domingo no tienen plantilla ni citas
+        f.BtnDiaMas.PerformClick() : f.BtnDiaMas.PerformClick()
+        f.BtnDiaMas.PerformClick()
+        Assert.Contains(lunes.AddDays(7).Day & " de ", f.LabFecha.Text)
+        f.BtnDiaMenos.PerformClick()
+        Assert.Contains(lunes.AddDays(4).Day & " de ", f.LabFecha.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Refrescar_PresentaLasCitasGrabadasDesdeOtroPuesto()
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        NuevaCitaBD(lunes, "09:30", "PEREZ, LUIS")
+        f.BtnRefrescar.PerformClick()
+        Assert.Equal("PEREZ, LUIS", Fila(f, "09:30").Cells("paciente").Value)
+    End Sub
+
+    <Fact>
+    Public Sub ColumnasExtendidas_MuestranEstadoCitaYUsuarios()
+        NuevaCitaBD(lunes, "09:00", "GARCIA, ANA", 7)
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Assert.False(f.DGV.Columns("estadoModoCitacion").Visible)
+        f.ButtonPermutarModoAgenda.PerformClick()
+        Assert.True(f.DGV.Columns("estadoModoCitacion").Visible)
+        Assert.True(f.DGV.Columns("usuarioCita").Visible)
+        Assert.Equal("NO CONFIRMADA", Fila(f, "09:00").Cells("estadoModoCitacion").Value)
+        Assert.Equal("DL", Fila(f, "09:00").Cells("usuarioCita").Value)
+    End Sub
+
+#End Region
+
+#Region "Citar"
+
+    <Fact>
+    Public Sub CitaRapida_ApellidosNombreEsCitaYOtroTextoEsNota()
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Escribir(f, "09:00", "garcia, ana")
+        Escribir(f, "09:15", "llamar a proveedor")
+        Assert.Equal("GARCIA, ANA|0|2", Sqlite("SELECT Nombre, EstadoFinal, idUsuarioCita FROM Agenda_Citacion WHERE Hora='09:00';"))
+        Assert.Equal("LLAMAR A PROVEEDOR|NOTA", Sqlite("SELECT Nombre, EstadoFinal FROM Agenda_Citacion WHERE Hora='09:15';"))
+        Assert.Contains("+ ALTA", File.ReadAllText(carpeta & "Citas.txt"))
+        Assert.Contains(vbTab & "09:00" & vbTab, File.ReadAllText(carpeta & "Citas.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub CitaPorDialogo_GrabaLaCitaConSusDatos()
+        Dim f As New FormCita
+        formularios.Add(f)
+        f.EntidadCita.Fecha = lunes
+        f.EntidadCita.Hora = "09:45"
+        f.EntidadCita.Medico = 1
+        f.titularAgendaNombre = "DRA.LOPEZ"
+        f.Intervalo = 15
+        f.Show()
+        f.TextBoxPaciente.Text = "Garcia, Ana"
+        f.TextBoxMotivo.Text = "REVISION"
+        f.TextBoxMovil.Text = "611111111"
+        f.CheckBoxPrimeraVez.Checked = True
+        f.ButtonAceptar.PerformClick()
+        Assert.True(f.SeleccionOK)
+        Assert.Equal(Fecha(lunes) & "|09:45|GARCIA, ANA|REVISION|611111111|1|0|0", Sqlite("SELECT Fecha, Hora, Nombre, motivoC, Movil, PrimeraVez, EstadoFinal, Fila FROM Agenda_Citacion;"))
+    End Sub
+
+    <Fact>
+    Public Sub CitarOtraHora_EligeUnaHoraFueraDeLaPlantilla()
+        Dim f As New FormCita
+        formularios.Add(f)
+        f.EntidadCita.Fecha = lunes
+        f.EntidadCita.Hora = "09:15"
+        f.EntidadCita.Medico = 1
+        f.Intervalo = 15
+        f.seleccionarHora = True
+        f.Show()
+        Application.DoEvents()
+        ' El selector propone la hora del hueco más 5 minutos
+        Assert.True(f.UcSeleccionarHora1.Visible)
+        f.UcSeleccionarHora1.ButtonOk.PerformClick()
+        Assert.Equal("09:20", f.LabelHora.Text)
+        f.TextBoxPaciente.Text = "PEREZ, LUIS"
+        Assert.True(f.GrabarCita())
+        Dim a As FormAgenda = AbrirAgenda(lunes)
+        Assert.Equal("PEREZ, LUIS", Fila(a, "09:20").Cells("paciente").Value)
+    End Sub
+
+    <Fact>
+    Public Sub MultiCita_GrabaLaPrimeraHoraYLasSecundariasEnlazadas()
+        Dim f As New FormCita
+        formularios.Add(f)
+        f.EntidadCita.Fecha = lunes
+        f.EntidadCita.Hora = "09:00"
+        f.EntidadCita.HoraF = "09:30"
+        f.EntidadCita.Medico = 1
+        f.HorasStrip = New List(Of String) From {"09:30", "09:15", "09:00"}
+        f.Intervalo = 15
+        f.Show()
+        Assert.Contains("45 minutos", f.LabelDuracion.Text)
+        f.TextBoxPaciente.Text = "GARCIA, ANA"
+        Assert.True(f.GrabarCita())
+        Dim id As String = Sqlite("SELECT IDCita FROM Agenda_Citacion WHERE Fila=-1 AND Hora='09:00';")
+        Assert.Equal("09:15|" & id & vbLf & "09:30|" & id, Sqlite("SELECT Hora, Fila FROM Agenda_Citacion WHERE Fila>0 ORDER BY Hora;"))
+        ' Anular la multicita borra también sus horas secundarias
+        Assert.True(New ClaseAgenda().BorrarHorasSecundariasMulticita(CInt(id)))
+        Assert.Equal("1", Sqlite("SELECT COUNT(*) FROM Agenda_Citacion;"))
+    End Sub
+
+    <Fact>
+    Public Sub EditarCita_CargaYActualizaLaCita()
+        Dim id As Integer = NuevaCitaBD(lunes, "09:30", "GARCIA, ANA", 7)
+        Dim f As New FormCita
+        formularios.Add(f)
+        f.EntidadCita.Id = id
+        f.Show()
+        Assert.Equal("GARCIA, ANA", f.TextBoxPaciente.Text)
+        Assert.Equal("09:30", f.LabelHora.Text)
+        f.TextBoxMotivo.Text = "CONTROL"
+        f.TextBoxNotas.Text = "Trae analítica"
+        f.ButtonAceptar.PerformClick()
+        Assert.True(f.SeleccionOK)
+        Assert.Equal("CONTROL|Trae analítica|7|2", Sqlite("SELECT motivoC, Notas, cp, idUsuarioUltimo FROM Agenda_Citacion WHERE IDCita=" & id & ";"))
+    End Sub
+
+    <Fact>
+    Public Sub VincularPaciente_GuardaElPacienteEnLaCita()
+        Dim id As Integer = NuevaCitaBD(lunes, "09:30", "GARCIA ANA")
+        Dim campos As New Hashtable From {{"Nombre", "GARCIA, ANA"}, {"cp", 7}, {"Telefono", "911111111"}}
+        Assert.Equal(1, New ClaseAgenda().ActualizarFragmentosCita(campos, id))
+        Assert.Equal("GARCIA, ANA|7|911111111|2", Sqlite("SELECT Nombre, cp, Telefono, idUsuarioUltimo FROM Agenda_Citacion;"))
+    End Sub
+
+    <Fact>
+    Public Sub CortarYPegar_MueveLaCitaAOtroHueco()
+        NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Seleccionar(f, "09:15")
+        f.MenCortarCita.PerformClick()
+        Assert.Equal("GARCIA, ANA", ppAgenda.Paciente)
+        Seleccionar(f, "09:45")
+        f.MenPegarCita.PerformClick()
+        Assert.Equal("09:45|GARCIA, ANA|7", Sqlite("SELECT Hora, Nombre, cp FROM Agenda_Citacion;"))
+        Assert.Equal("", ppAgenda.Paciente)
+    End Sub
+
+    <Fact>
+    Public Sub AnularCita_BorraLaCitaYLoAnota()
+        NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Assert.True(f._BorrarCitaBaseDatos(Fila(f, "09:15")))
+        Assert.Equal("0", Sqlite("SELECT COUNT(*) FROM Agenda_Citacion;"))
+        Assert.Contains("- BAJA", File.ReadAllText(carpeta & "Citas.txt"))
+    End Sub
+
+#End Region
+
+#Region "Estados, color, confirmación, bloqueos"
+
+    <Fact>
+    Public Sub EstadosDeLlegada_CuentanLaSalaDeEspera()
+        Dim id As Integer = NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Seleccionar(f, "09:15", "llego")
+        f.ToolStripMenuItemEspera.PerformClick()
+        Assert.Equal("1", Sqlite("SELECT EstadoFinal FROM Agenda_Citacion;"))
+        Assert.Equal("1", f.LabHanLLegado.Text)
+        f.ToolStripMenuItemConsulta.PerformClick()
+        Assert.Equal("2", Sqlite("SELECT EstadoFinal FROM Agenda_Citacion;"))
+        Assert.Equal("7", Sqlite("SELECT IdSiguientePaciente FROM Usuarios WHERE Id=1;"))
+        Assert.Equal("0", f.LabHanLLegado.Text)
+        f.BtnRefrescar.PerformClick()
+        Assert.Equal("2", Fila(f, "09:15").Cells("llego").Tag)
+    End Sub
+
+    <Fact>
+    Public Sub ColorDeLaCita_SeGuardaYSeVeAlRecargar()
+        NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Seleccionar(f, "09:15", "ColorLedBtn")
+        f.ToolStripMenuItem1.PerformClick()
+        Assert.Equal("1", Sqlite("SELECT ColorLed FROM Agenda_Citacion;"))
+        ' Rosa se guarda como 0, el valor que al recargar se presenta en rosa
+        f.ToolStripMenuItem7.PerformClick()
+        Assert.Equal("0", Sqlite("SELECT ColorLed FROM Agenda_Citacion;"))
+        f.BtnRefrescar.PerformClick()
+        Assert.Equal("0", Fila(f, "09:15").Cells("ColorLedBtn").Tag)
+    End Sub
+
+    <Fact>
+    Public Sub ModoCitacion_GuardaLaConfirmacionConSuLeyenda()
+        Dim id As Integer = NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        Assert.Equal(1, New ClaseAgenda().ActualizarEstadoCitacion(id, 2))
+        Assert.Equal("2|2", Sqlite("SELECT estadoModoCitacion, idUsuarioConfirma FROM Agenda_Citacion;"))
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Assert.Equal("CONFIRMADA", Fila(f, "09:15").Cells("estadoModoCitacion").Value)
+    End Sub
+
+    <Fact>
+    Public Sub NoCitar_BloqueaLosHuecosSeleccionados()
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Seleccionar(f, "09:30")
+        Fila(f, "09:45").Selected = True
+        f.MenNocitar.PerformClick()
+        Assert.Equal("09:30|NO CITAR|NOTA" & vbLf & "09:45|NO CITAR|NOTA", Sqlite("SELECT Hora, Nombre, EstadoFinal FROM Agenda_Citacion ORDER BY Hora;"))
+        Assert.Equal("NO CITAR", Fila(f, "09:45").Cells("paciente").Value)
+    End Sub
+
+    <Fact>
+    Public Sub BloquearDiaYObservaciones_SeGuardanEnAgendaDia()
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        f.ButtonBloquear.PerformClick()
+        Assert.Equal("1|2", Sqlite("SELECT Bloqueada, BloqueadaUsuario FROM AgendaDia;"))
+        f.ButtonBloquear.PerformClick()
+        Assert.Equal("0", Sqlite("SELECT Bloqueada FROM AgendaDia;"))
+        f.TextBoxObservaciones.Text = "Llega tarde"
+        f.ButtonGrabarObservaciones.PerformClick()
+        Assert.Equal("1|Llega tarde", Sqlite("SELECT COUNT(*), Observaciones FROM AgendaDia;"))
+    End Sub
+
+#End Region
+
+#Region "Plantillas, festivos, calendario"
+
+    <Fact>
+    Public Sub PlantillaSemanal_DaLasHorasDisponiblesDeCadaDia()
+        Sqlite("UPDATE Agenda_Plantilla_Horas SET Estado='No disponible' WHERE Hora='09:45';")
+        Assert.True(CargarPlantillas())
+        Dim c As New ClassAgenda2017
+        Assert.Equal(1, c.ObtenerPlantillaId(1, Nothing, lunes))
+        Assert.Equal(0, c.ObtenerPlantillaId(1, "S", Nothing))
+        Assert.Equal({"09:00", "09:15", "09:30", "10:00"}, c.ObtenerPlantilla(1).Keys.ToArray)
+        ' Una hora sin valor en Activo cuenta como hueco activo
+        Assert.Equal(5, c.ObtenerHuecosLibresPlantilla(1))
+    End Sub
+
+    <Fact>
+    Public Sub PlantillaDiaEspecifico_DaLasHorasDeUnSabado()
+        Dim sabado As Date = lunes.AddDays(5)
+        Sqlite(String.Format("INSERT INTO AgendaDia (Fecha, IdMedico, Plantilla, PlantillaDesde, PlantillaHasta, PlantillaIntervalo, PlantillaHuecos) VALUES ('{0}', 1, 1, '10:00', '11:00', 30, 1);", Fecha(sabado)))
+        Dim f As FormAgenda = AbrirAgenda(sabado)
+        Assert.Equal({"10:00", "10:30", "11:00", "U 1"}, f.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("hora").Value)).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub IntervaloExtra_SeAñadeALaPlantillaDelDiaAunqueElDiaEsteBloqueado()
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        f.ButtonBloquear.PerformClick()
+        Dim p As New FormPlantillaDia
+        formularios.Add(p)
+        p.Fecha = lunes
+        p.MedicoId = 1
+        p.TipoPlantilla = "INTERVALO"
+        p.IdPlantillaBase = 1
+        p.Show()
+        p.LabelDesde.Text = "17:00"
+        p.LabelHasta.Text = "17:30"
+        p.ComboBoxIntervalo.SelectedItem = "15"
+        p.ButtonGenerarPlantilla.PerformClick()
+        Assert.Equal("ACTUALIZADO", p.BorradoActualizado)
+        Assert.Equal("1|0|1", Sqlite("SELECT Bloqueada, Plantilla, SubPlantilla FROM AgendaDia;"))
+        f.BtnRefrescar.PerformClick()
+        Assert.Equal({"09:00", "09:15", "09:30", "09:45", "10:00", "17:00", "17:15", "17:30"}, f.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("hora").Value)).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub Festivos_DeUnaAgendaODeTodas()
+        Dim f As New FormFestivos
+        formularios.Add(f)
+        f.Show()
+        Assert.True(f.AñadirFestivo(lunes, 1))
+        Assert.True(f.AñadirFestivo(lunes.AddDays(1), 0))
+        f.CargarFestivos()
+        Assert.Equal(2, f.DGV.Rows.Count)
+        Dim c As New ClassAgenda2017
+        Assert.True(c.ComprobarDiaFestivo(lunes, 1))
+        Assert.False(c.ComprobarDiaFestivo(lunes, 2))
+        Assert.True(c.ComprobarDiaFestivo(lunes.AddDays(1), 2))
+        Assert.True(f.EliminarFestivo(CInt(f.DGV.Rows(0).Cells("Id").Value)))
+        Assert.False(c.ComprobarDiaFestivo(lunes, 1))
+    End Sub
+
+    <Fact>
+    Public Sub Calendario_HuecosLibresPorDiaYFestivos()
+        NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        Sqlite(String.Format("INSERT INTO Agenda_Festivos (Fecha, UsuarioId) VALUES ('{0}', 0);", Fecha(lunes.AddDays(1))))
+        Assert.True(ObtenerFestivos())
+        Dim f As New FormCalendario With {.medicoId = 1, .fecha = lunes}
+        formularios.Add(f)
+        f.Show()
+        Dim celdas = f.DGV.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).Where(Function(c) c.Tag IsNot Nothing).ToDictionary(Function(c) CDate(c.Tag), Function(c) CStr(c.Value))
+        Assert.EndsWith("4 libres", celdas(lunes))
+        Assert.EndsWith("Festivo", celdas(lunes.AddDays(1)))
+        Assert.EndsWith("5 libres", celdas(lunes.AddDays(2)))
+        Assert.EndsWith("0 libres", celdas(lunes.AddDays(5)))
+    End Sub
+
+#End Region
+
+#Region "Imprimir, justificante, lista de espera, listado de citas"
+
+    <Fact>
+    Public Sub ImprimirDia_EligeLasColumnasPorSuCabecera()
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Dim columnas = ClasePrintDGV.SeleccionarColumnas(f.DGV, "Hora Paciente Motivo@Consulta Teléfono Móvil CT CF UT")
+        Assert.Equal({"hora", "paciente", "motivoC", "telefono", "movil"}, columnas.Select(Function(c) c.Name).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub JustificanteAsistencia_EscribeElPdfDelPaciente()
+        Dim logo As New Bitmap(200, 100)
+        logo.Save(carpeta & "Logo.png", Imaging.ImageFormat.Png)
+        Dim r As KeyValuePair(Of Boolean, String) = New ClassPDF().JustificanteAsistencia("ANA GARCIA", "12345678Z", "M", lunes.ToShortDateString)
+        Assert.True(r.Key)
+        Assert.True(File.Exists(r.Value))
+        Dim psi As New ProcessStartInfo("pdftotext", """" & r.Value & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
+        Dim texto As String
+        Using p As Process = Process.Start(psi)
+            texto = p.StandardOutput.ReadToEnd
+        End Using
+        Assert.Contains("JUSTIFICANTE ASISTENCIA CONSULTA", texto)
+        Assert.Contains("La paciente ANA GARCIA con DNI 12345678Z", texto)
+    End Sub
+
+    <Fact>
+    Public Sub ListaEspera_CopiarYPegarEnLaAgenda()
+        Sqlite("INSERT INTO Agenda_ListaEspera (PacienteId, Paciente, Telefono, Movil, Motivo, TitularId, Notas) VALUES (7, 'GARCIA, ANA', '911111111', '611111111', 'ADELANTAR', 1, 'Cualquier mañana');")
+        Dim e As New FormEspera
+        formularios.Add(e)
+        e.Show()
+        Application.DoEvents()
+        Assert.Equal(1, e.Dgv.Rows.Count)
+        e.Dgv.CurrentCell = e.Dgv.Rows(0).Cells("Paciente")
+        e.ButtonCopiar.PerformClick()
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Seleccionar(f, "09:30")
+        f.MenPegarCita.PerformClick()
+        Assert.Equal("09:30|GARCIA, ANA|7|ADELANTAR|611111111", Sqlite("SELECT Hora, Nombre, cp, motivoC, Movil FROM Agenda_Citacion;"))
+    End Sub
+
+    <Fact>
+    Public Sub ListadoDeCitas_PorFechaYPorPaciente()
+        NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        NuevaCitaBD(lunes, "09:30", "PEREZ, LUIS")
+        NuevaCitaBD(lunes, "09:45", "NO CITAR", 0, "NOTA")
+        Dim v As New FormVistaH
+        formularios.Add(v)
+        v.SqlString = "SELECT * FROM V_CITAS"
+        v.SqlStringInicial = "SELECT * FROM V_CITAS WHERE (FECHA>=@p1) AND (PACIENTE LIKE @p2)"
+        v.listaParametros = New Dictionary(Of String, Object) From {{"@p1", Today}, {"@p2", "GAR%"}}
+        v.NombreTabla = "V_CITAS"
+        v.Show()
+        Application.DoEvents()
+        Assert.Equal(1, v.DGV.Rows.Count)
+        Assert.Equal("DRA.LOPEZ", v.DGV.Rows(0).Cells("TITULAR").Value)
+        Assert.Equal("2", Sqlite(String.Format("SELECT COUNT(*) FROM V_CITAS WHERE FECHA BETWEEN '{0}' AND '{0}';", Fecha(lunes))))
+    End Sub
+
+#End Region
+
+#Region "Reglas"
+
+    <Fact>
+    Public Sub HoraOcupada_LasNotasSoloCuentanSiSePide()
+        NuevaCitaBD(lunes, "09:30", "NO CITAR", 0, "NOTA")
+        Assert.Equal(1, ComprobarHoraCitaLibre(lunes, "09:30", "09:30", 1, "0"))
+        Assert.Equal(0, ComprobarHoraCitaLibre(lunes, "09:30", "09:30", 1, "1"))
+        Assert.Equal(0, ComprobarHoraCitaLibre(lunes, "09:30", "09:30", 2, "0"))
+    End Sub
+
+    <Fact>
+    Public Sub SelectorDeHora_DaLaVueltaAlReloj()
+        Dim u As New UcSeleccionarHora With {.HoraInicial = "01:02", .SumarMinuto = False, .Intervalo = 5}
+        Dim f As New Form
+        formularios.Add(f)
+        f.Controls.Add(u)
+        f.Show()
+        u.Carga()
+        u.ButtonHoraMenosTres.PerformClick()
+        u.ButtonMinutosMenos.PerformClick()
+        u.ButtonOk.PerformClick()
+        Assert.Equal("22:57", u.HoraSeleccionada)
+    End Sub
+
+#End Region
+
+End Class
