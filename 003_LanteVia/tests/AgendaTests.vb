@@ -30,8 +30,8 @@ Public Class AgendaTests
         Loop
 
         Sqlite(File.ReadAllText(BuscarFichero("003_LanteVia/src/BBDD/LanteViaInicial.sql")))
-        Sqlite("INSERT INTO Usuarios (Id, Nombre, NombreCorto, Iniciales, Clave, EjecutarPrograma, EsMedico, EsAdministrador, TieneAgenda, Activo, IdSiguientePaciente) VALUES (1, 'DRA. LOPEZ', 'DRA.LOPEZ', 'DL', '', 1, 1, 0, 1, 1, 0);" &
-               "INSERT INTO Usuarios (Id, Nombre, NombreCorto, Iniciales, Clave, EjecutarPrograma, EsMedico, EsAdministrador, TieneAgenda, Activo, IdSiguientePaciente) VALUES (2, 'RECEPCION', 'RECEPCION', 'RC', '', 1, 0, 1, 1, 1, 0);" &
+        Sqlite("UPDATE Usuarios SET Nombre='DRA. LOPEZ', NombreCorto='DRA.LOPEZ', Iniciales='DL', EjecutarPrograma=1, EsMedico=1, TieneAgenda=1, Activo=1 WHERE Id=1;" &
+               "UPDATE Usuarios SET Nombre='RECEPCION', NombreCorto='RECEPCION', Iniciales='RC', EjecutarPrograma=1, EsAdministrador=1, TieneAgenda=1, Activo=1 WHERE Id=2;" &
                "INSERT INTO Agenda_Plantillas (Id, Intervalo, Desde, Hasta, Operario, Dias, Huecos) VALUES (1, 15, '09:00', '10:00', 1, 'L,M,X,J,V', 0);" &
                "INSERT INTO Agenda_Plantilla_Horas (Plantilla_ID, Hora, Estado) VALUES (1, '09:00', 'Disponible'), (1, '09:15', 'Disponible'), (1, '09:30', 'Disponible'), (1, '09:45', 'Disponible'), (1, '10:00', 'Disponible');" &
                "INSERT INTO Paciente (cp, Nombre, Apellidos, NIF, Sexo, Telefono, Movil) VALUES (7, 'ANA', 'GARCIA', '12345678Z', 'M', '911111111', '611111111');")
@@ -139,6 +139,30 @@ Public Class AgendaTests
         Llamar(f, "DGV_CellValidated", f.DGV, New DataGridViewCellEventArgs(f.DGV.Columns("paciente").Index, f.DGV.CurrentRow.Index))
     End Sub
 
+    ''' <summary>
+    ''' Ejecuta una acción cerrando los MessageBox que muestre (se cierran como Cancelar); devuelve sus títulos.
+    ''' </summary>
+    Private Shared Function ConMensajes(accion As Action) As List(Of String)
+        Dim titulos As New List(Of String)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each m As Form In Application.OpenForms.Cast(Of Form).ToList
+                                   If m.GetType.Name.Contains("MessageBox") Then
+                                       titulos.Add(m.Text)
+                                       m.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            accion()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return titulos
+    End Function
+
 #End Region
 
 #Region "Abrir y recorrer días"
@@ -242,6 +266,40 @@ Public Class AgendaTests
         Assert.True(f.GrabarCita())
         Dim a As FormAgenda = AbrirAgenda(lunes)
         Assert.Equal("PEREZ, LUIS", Fila(a, "09:20").Cells("paciente").Value)
+    End Sub
+
+    <Fact>
+    Public Sub CitarFueraDelPeriodoDemo_SeRechaza()
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        DemoFinalizada = True
+        Dim mensajes = ConMensajes(Sub() Escribir(f, "09:00", "GARCIA, ANA"))
+        Assert.Contains("Comprobando licenciamiento...", mensajes)
+        Assert.Null(Fila(f, "09:00").Cells("paciente").Value)
+        Dim c As New FormCita
+        formularios.Add(c)
+        c.EntidadCita.Fecha = lunes
+        c.EntidadCita.Hora = "09:15"
+        c.EntidadCita.Medico = 1
+        c.Show()
+        c.TextBoxPaciente.Text = "GARCIA, ANA"
+        mensajes = ConMensajes(Sub() Assert.False(c.GrabarCita()))
+        Assert.Contains("Comprobando licenciamiento...", mensajes)
+        Assert.Equal("0", Sqlite("SELECT COUNT(*) FROM Agenda_Citacion;"))
+    End Sub
+
+    <Fact>
+    Public Sub CitaPorDialogo_EnHoraOcupadaSeRechaza()
+        NuevaCitaBD(lunes, "09:15", "PEREZ, LUIS")
+        Dim c As New FormCita
+        formularios.Add(c)
+        c.EntidadCita.Fecha = lunes
+        c.EntidadCita.Hora = "09:15"
+        c.EntidadCita.Medico = 1
+        c.Show()
+        c.TextBoxPaciente.Text = "GARCIA, ANA"
+        Dim mensajes = ConMensajes(Sub() Assert.False(c.GrabarCita()))
+        Assert.Contains("Comprobando hora disponible...", mensajes)
+        Assert.Equal("1", Sqlite("SELECT COUNT(*) FROM Agenda_Citacion;"))
     End Sub
 
     <Fact>
