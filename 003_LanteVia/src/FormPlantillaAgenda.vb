@@ -550,6 +550,18 @@ Public Class FormPlantillaAgenda
 
     End Sub
 
+    ''' <summary>
+    ''' Saved templates reach the agendas, the calendar and the agenda buttons through DScomun, as the
+    ''' users screen does after a change (FormUsuarios.RecargarRegistros).
+    ''' </summary>
+    Private Sub FormPlantillaAgenda_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If seGrabo Then
+            CargarPlantillas()
+            CreaDiccionarioAgendaPlantilla()
+            FormMain.RecargarBotonesAgenda()
+        End If
+    End Sub
+
     Private Sub ComboBoxIntervalo_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles ComboBoxIntervalo.SelectionChangeCommitted
         hayCambios = True
     End Sub
