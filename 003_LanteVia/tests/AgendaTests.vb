@@ -451,6 +451,29 @@ Public Class AgendaTests
     End Sub
 
     <Fact>
+    Public Sub PlantillaSemanal_SeGeneraYGrabaDesdeSuPantalla()
+        Dim p As New FormPlantillaAgenda
+        formularios.Add(p)
+        p.Show()
+        Application.DoEvents()
+        p.ComboBoxOperarios.SelectedValue = 1
+        p.ClbDias.SetItemChecked(5, True)
+        p.TextBoxDesde.Text = "16:00"
+        p.TextBoxHasta.Text = "17:00"
+        p.ComboBoxIntervalo.SelectedItem = "30"
+        p.ButtonGenerarPlantilla.PerformClick()
+        Assert.Equal(3, p.DgvPlantilla.Rows.Count)
+        Dim mensajes = ConMensajes(Sub() p.ButtonGrabar.PerformClick())
+        Assert.Single(mensajes)
+        Assert.Equal("S|16:00|17:00|30", Sqlite("SELECT Dias, Desde, Hasta, Intervalo FROM Agenda_Plantillas WHERE Id<>1;"))
+        Assert.Equal("16:00,16:30,17:00", Sqlite("SELECT group_concat(Hora) FROM (SELECT Hora FROM Agenda_Plantilla_Horas WHERE Plantilla_ID<>1 ORDER BY Hora);"))
+        ' Al cerrar, las agendas ya usan la plantilla del sábado
+        p.Close()
+        Dim sabado As FormAgenda = AbrirAgenda(lunes.AddDays(5))
+        Assert.Equal({"16:00", "16:30", "17:00"}, sabado.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("hora").Value)).ToArray)
+    End Sub
+
+    <Fact>
     Public Sub PlantillaDiaEspecifico_DaLasHorasDeUnSabado()
         Dim sabado As Date = lunes.AddDays(5)
         Sqlite(String.Format("INSERT INTO AgendaDia (Fecha, IdMedico, Plantilla, PlantillaDesde, PlantillaHasta, PlantillaIntervalo, PlantillaHuecos) VALUES ('{0}', 1, 1, '10:00', '11:00', 30, 1);", Fecha(sabado)))
