@@ -348,7 +348,7 @@ Public Class AgendaTests
     End Sub
 
     <Fact>
-    Public Sub CortarYPegar_MueveLaCitaAOtroHueco()
+    Public Sub CortarCopiarYPegar_MueveODuplicaLaCita()
         NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
         Dim f As FormAgenda = AbrirAgenda(lunes)
         Seleccionar(f, "09:15")
@@ -358,6 +358,12 @@ Public Class AgendaTests
         f.MenPegarCita.PerformClick()
         Assert.Equal("09:45|GARCIA, ANA|7", Sqlite("SELECT Hora, Nombre, cp FROM Agenda_Citacion;"))
         Assert.Equal("", ppAgenda.Paciente)
+        ' Copiar deja la cita original
+        Seleccionar(f, "09:45")
+        f.MenCopiarCita.PerformClick()
+        Seleccionar(f, "10:00")
+        f.MenPegarCita.PerformClick()
+        Assert.Equal("09:45|GARCIA, ANA" & vbLf & "10:00|GARCIA, ANA", Sqlite("SELECT Hora, Nombre FROM Agenda_Citacion ORDER BY Hora;"))
     End Sub
 
     <Fact>
