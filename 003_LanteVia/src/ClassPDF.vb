@@ -194,6 +194,7 @@ Public Class ClassPDF : Inherits ClassBD
 
                 'Logo
                 Dim rutaLogo As String = QueLogoCargar()
+                If rutaLogo <> "" Then ' Without Logo.jpg/png the request goes without a logo.
                 Dim image As New Image(ImageDataFactory.Create(rutaLogo))
                 Dim imAncho As Single = image.GetImageWidth()
                 Dim imAlto As Single = image.GetImageHeight()
@@ -206,6 +207,7 @@ Public Class ClassPDF : Inherits ClassBD
 
                 image.SetFixedPosition(20, 705)
                 Documento.Add(image)
+                End If
 
                 ''Grupo
                 AddSaltoLinea(5, Documento)
@@ -357,6 +359,7 @@ Public Class ClassPDF : Inherits ClassBD
 
                 'Logo
                 Dim rutaLogo As String = QueLogoCargar()
+                If rutaLogo <> "" Then ' Without Logo.jpg/png the request goes without a logo.
                 Dim image As New Image(ImageDataFactory.Create(rutaLogo))
                 Dim imAncho As Single = image.GetImageWidth()
                 Dim imAlto As Single = image.GetImageHeight()
@@ -369,6 +372,7 @@ Public Class ClassPDF : Inherits ClassBD
 
                 image.SetFixedPosition(20, 705)
                 Documento.Add(image)
+                End If
 
                 ''Grupo
                 AddSaltoLinea(5, Documento)
