@@ -25,3 +25,13 @@ UPDATE Usuarios SET Nombre = 'Marta López Ruiz', NombreCorto = 'DRA. LOPEZ', In
 
 INSERT INTO Aseguradoras (Aseguradora) VALUES ('PRIVADO');
 INSERT INTO Aseguradoras (Aseguradora) VALUES ('SEGUROS EJEMPLO');
+
+-- == clinical ==
+-- A laboratory, test types, nursing reasons and a few medicines (one for the
+-- official prescription).
+INSERT INTO Laboratorios (Nombre) VALUES ('LABORATORIO CENTRAL');
+INSERT INTO Pruebas (Prueba) VALUES ('ANALITICA DE SANGRE');
+INSERT INTO Enfermeria_Motivos (Motivo) VALUES ('CURA');
+INSERT INTO Enfermeria_Motivos (Motivo) VALUES ('TOMA DE TENSION');
+INSERT INTO Medicamentos ([Nombre Comercial], RMO, [Modo de Empleo]) VALUES ('PARACETAMOL 1 G COMPRIMIDOS', 0, '1 comprimido cada 8 horas');
+INSERT INTO Medicamentos ([Nombre Comercial], RMO, [Modo de Empleo]) VALUES ('AMOXICILINA 500 MG CAPSULAS', 1, '1 cápsula cada 8 horas durante 7 días');
