@@ -94,6 +94,14 @@ Public Class RecetatorTests
         Return "" & Comando(sql).ExecuteScalar()
     End Function
 
+    ''' <summary>
+    ''' Printing needs a printer even when the pages are captured: the CUPS PDF queue of
+    ''' stubs/printer/setup-printer.sh.
+    ''' </summary>
+    Private Shared Sub RequiereImpresora()
+        Assert.True(New PrinterSettings().IsValid, "No printer: run stubs/printer/setup-printer.sh first.")
+    End Sub
+
     Private Sub CargarLoteDemo()
         conRecetasDePrueba = True
         Assert.True(AbrirXMLrecetasYcomprobarColegiado(carpeta & "Recetas_De_Pruebas.xml"))
@@ -118,6 +126,7 @@ Public Class RecetatorTests
     '-----------------------------------------------------------------
     <Fact>
     Public Sub ImprimirReceta_DibujaNumeroYCodigoDeBarras_GrabaLaRecetaYAvanzaElContador()
+        RequiereImpresora()
         Dim f As FrmDatosReceta = FormularioPrincipal()
         f.BtnTest.PerformClick()
         f.BtnImprimir.PerformClick()
@@ -176,6 +185,7 @@ Public Class RecetatorTests
 
     <Fact>
     Public Sub RecetasEnBlanco_GastanUnNumeroCadaUnaSinGrabarPaciente()
+        RequiereImpresora()
         Dim f As FrmDatosReceta = FormularioPrincipal()
         f.Button1.PerformClick()
         Assert.True(f.PanNumeroRecetas.Visible)
@@ -199,6 +209,7 @@ Public Class RecetatorTests
 
     <Fact>
     Public Sub Traspaso_ImprimeCadaMedicamentoDelFicheroYLoBorra()
+        RequiereImpresora()
         CargarLoteDemo()
         Dim traspaso As String = carpeta & "Traspaso_Recetator.xml"
         ' One element a line, as the other program writes it (CrearXMLtraspaso's template).
