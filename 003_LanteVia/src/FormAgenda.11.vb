@@ -2,7 +2,6 @@ Imports System.Data.SqlClient
 Imports System.ComponentModel
 
 Imports iTextSharp.text
-Imports iTextSharp.text.pdf
 Imports iTextSharp.text.html
 
 Imports GesFacProMini
@@ -624,10 +623,11 @@ Partial Public Class FormAgenda
 
         Try
 
-            ' The day-template flag and the counter are reset before loading, so a template from
-            ' the previous day does not carry over.
+            ' The day-template flag, the counter and the weekly template are reset before loading,
+            ' so a template from the previous day does not carry over.
             UsarPlantillaDiaEspecifico = False
             contadorVecesSinPlantilla = 0
+            plantillaActual = 0
 
             Select Case operacion
                 Case 1
