@@ -136,7 +136,7 @@ Public Class FrmVisorReceta
         Dim bmp As New Bitmap(794, 1123)
         Using g As Graphics = Graphics.FromImage(bmp)
             g.Clear(Color.White)
-            DibujarReceta(g)
+            DibujarReceta(g, GraphicsUnit.Pixel, g.DpiX / 100)
         End Using
         PicVista.Image = bmp
     End Sub
@@ -256,22 +256,23 @@ Public Class FrmVisorReceta
     End Sub
 
     Private Sub PrintDocument1_PrintPage(sender As Object, e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        DibujarReceta(e.Graphics)
+        DibujarReceta(e.Graphics, GraphicsUnit.Point, 0.72F)
         e.HasMorePages = False
     End Sub
 
     '-----------------------------------------------------------------
-    'DIBUJO DE LA PÁGINA (A4; medidas en centésimas de pulgada, dibujadas en puntos)
+    'DIBUJO DE LA PÁGINA (A4; medidas en centésimas de pulgada)
     '-----------------------------------------------------------------
     ''' <summary>
-    ''' Points per hundredth of an inch: the page is drawn with PageUnit Point, which places text
-    ''' and lines alike on the printer and on the screen.
+    ''' Device units per hundredth of an inch. The page is drawn in the device's own unit (points
+    ''' on the printer, pixels on the screen), where text and lines land in the same place.
     ''' </summary>
-    Private Const k As Single = 0.72F
+    Private k As Single = 1
 
-    Private Sub DibujarReceta(ByVal g As Graphics)
+    Private Sub DibujarReceta(ByVal g As Graphics, ByVal unidad As GraphicsUnit, ByVal escala As Single)
         TextosImpresos.Clear()
-        g.PageUnit = GraphicsUnit.Point
+        g.PageUnit = unidad
+        k = escala
         Dim x0 As Integer = 40
         DibujarParteFarmacia(g, x0, 30)
         Using p As New Pen(Color.Gray, 1)
