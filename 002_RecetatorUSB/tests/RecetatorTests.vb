@@ -500,7 +500,7 @@ Public Class RecetatorTests
     End Sub
 
     <Fact>
-    Public Sub Logos_SeMuestranEnLaVentanaYSeImprimen()
+    Public Sub Logos_SeMuestranEnLaVentana()
         Using logo As New Bitmap(40, 20)
             logo.Save(carpeta & "LogoColegio.png", Imaging.ImageFormat.Png)
         End Using
