@@ -297,7 +297,7 @@ Public Class FrmVisorReceta
         If logoColegio IsNot Nothing Then
             Imagen(g, logoColegio, x0 + 5, y0 + 5, 110, 60)
         End If
-        Escribir(g, "RECETA MÉDICA", x0 + 125, y0 + 8, 290, 24, 13, FontStyle.Bold)
+        Escribir(g, "RECETA MÉDICA", x0 + 125, y0 + 4, 290, 30, 13, FontStyle.Bold)
         Escribir(g, "Asistencia sanitaria privada", x0 + 125, y0 + 36, 290, 18, 8, FontStyle.Regular)
         DibujarNumero(g, x0 + 425, y0 + 6)
 
@@ -379,7 +379,8 @@ Public Class FrmVisorReceta
     Private Sub Escribir(ByVal g As Graphics, ByVal texto As String, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer, ByVal tamaño As Single, ByVal estilo As FontStyle)
         If String.IsNullOrEmpty(texto) Then Exit Sub
         TextosImpresos.Add(texto)
-        Using f As New Font("Arial", tamaño, estilo)
+        ' The size in points, given in page units (World): so it prints at its size on Mono too.
+        Using f As New Font("Arial", tamaño * k * 100 / 72, estilo, GraphicsUnit.World)
             g.DrawString(texto, f, Brushes.Black, New RectangleF(x * k, y * k, w * k, h * k))
         End Using
     End Sub
