@@ -32,11 +32,16 @@ Public Class FormMedicamentos
             Dgv.AllowUserToDeleteRows = False
             Dgv.MultiSelect = True
             Dgv.SelectionMode = DataGridViewSelectionMode.FullRowSelect
-            Dgv.ClearSelection()
         Else
             Me.Text = "Medicamentos"
             BtnAceptar.Visible = False
         End If
+    End Sub
+
+    Private Sub FormMedicamentos_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' Nothing is chosen until the user picks it.
+        If modoCaptura Then Dgv.ClearSelection()
+        TexBuscar.Focus()
     End Sub
 
     Private Sub TexBuscar_TextChanged(sender As Object, e As EventArgs) Handles TexBuscar.TextChanged

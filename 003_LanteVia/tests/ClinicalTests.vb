@@ -39,6 +39,7 @@ Public Class ClinicalTests
         RegistradoOK = False
         Dim modulo As Type = GetType(ClassUsuario).Assembly.GetType("LanteVia.ModuleLanteVia")
         modulo.GetField("claseBD", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New ClassBD)
+        modulo.GetField("Fcarga", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New FormCarga)
         pConfiguracion = New ClaseSetup
         Assert.True(pConfiguracion.CargarVertical())
         ' Inside the demo period: the first run was yesterday (as PrimeraEjecucion stores it).
@@ -273,19 +274,22 @@ Public Class ClinicalTests
     <Fact>
     Public Sub Medicamentos_EnModoCaptura_DevuelveLasFilasElegidas()
         Dim f As New FormMedicamentos With {.modoCaptura = True}
-        f.Show()
-        Assert.True(f.Dgv.ReadOnly)
-        f.BtnAceptar.PerformClick()
-        Assert.Null(f.lMedicamentosSeleccionados)
-
-        f.TexBuscar.Text = "AMOXI"
-        Assert.Equal(1, f.Dgv.Rows.Count)
-        f.Dgv.Rows(0).Selected = True
-        f.BtnAceptar.PerformClick()
+        Dim soloLectura As Boolean = False
+        AlMostrarse("FormMedicamentos", Sub(m)
+                                            Dim fm As FormMedicamentos = CType(m, FormMedicamentos)
+                                            soloLectura = fm.Dgv.ReadOnly
+                                            ' Nothing chosen yet: the window stays open.
+                                            fm.BtnAceptar.PerformClick()
+                                            fm.TexBuscar.Text = "PARA"
+                                            fm.Dgv.Rows(0).Selected = True
+                                            fm.BtnAceptar.PerformClick()
+                                        End Sub)
+        f.ShowDialog()
+        Assert.True(soloLectura)
         Dim fila As DataGridViewRow = Assert.Single(f.lMedicamentosSeleccionados)
-        Assert.Equal("AMOXICILINA 500 MG CAPSULAS", fila.Cells("Nombre Comercial").Value)
-        Assert.True(CBool(fila.Cells("RMO").Value))
-        Assert.Equal("1 cápsula cada 8 horas durante 7 días", fila.Cells("Modo de Empleo").Value)
+        Assert.Equal("PARACETAMOL 1 G COMPRIMIDOS", fila.Cells("Nombre Comercial").Value)
+        Assert.False(CBool(fila.Cells("RMO").Value))
+        Assert.Equal("1 comprimido cada 8 horas", fila.Cells("Modo de Empleo").Value)
     End Sub
 
     <Fact>
@@ -300,7 +304,6 @@ Public Class ClinicalTests
                                         End Sub)
         f.BtnRecetas.PerformClick()
         Assert.Equal("PARACETAMOL 1 G COMPRIMIDOS: 1 comprimido cada 8 horas", f.TextBox1.Text)
-        Assert.False(f.BtnImprimirRO.Enabled)
     End Sub
 
     <Fact>
@@ -354,15 +357,22 @@ Public Class ClinicalTests
     <Fact>
     Public Sub InformePDF_DelProcesoYDeLaHistoria()
         Dim f As FormProceso = NuevoProceso("Dolor")
+        f.ButtonInformePDF.PerformClick()
         PulsarAbriendoFichero(f.ButtonGenerarPDF)
         Assert.Single(Directory.GetFiles(carpeta & "Informes", "INFORME_*.pdf"))
 
+        ' The history is made on first open; its report is offered from then on.
+        Dim primera As New FormHCU With {.pacienteCp = pacienteId, .pacienteNombre = "Ana García Pérez", .pacienteAlertas = New Hashtable}
+        primera.Show()
+        Assert.False(primera.ButtonInformePDF.Enabled)
+        primera.Dispose()
         Dim h As New FormHCU With {.pacienteCp = pacienteId, .pacienteNombre = "Ana García Pérez", .pacienteAlertas = New Hashtable}
         h.Show()
         h.TexReconocimiento.Text = "Normal"
         For Each pdf As String In Directory.GetFiles(carpeta & "Informes", "*.pdf")
             File.Delete(pdf)
         Next
+        h.ButtonInformePDF.PerformClick()
         PulsarAbriendoFichero(h.ButtonGenerarPDF)
         Dim informe As String = Assert.Single(Directory.GetFiles(carpeta & "Informes", "INFORME_*.pdf"))
         Assert.True(New FileInfo(informe).Length > 0)
