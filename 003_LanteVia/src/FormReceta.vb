@@ -135,8 +135,8 @@ Public Class FormReceta
         ' The month name comes from Format "MMMM" and so follows the current culture.
         fechaPorExtenso += Now.Day.ToString & " de " & Strings.Format(Now, "MMMM") & " de " & Now.Year.ToString
         texto_actual = fechaPorExtenso
-        ' Drawn at localPuestoYrecetasNombre, which ImprimirTextoLargo has already moved past the
-        ' body text's start.
+        ' Drawn at localPuestoYrecetasNombre, which ImprimirTextoLargo has moved below the last line
+        ' of the body text.
         lienzo.DrawString(texto_actual, font3, Brushes.Black, CInt(localPuestoXrecetasNombre + 192) - lienzo.MeasureString(texto_actual, font3).Width, localPuestoYrecetasNombre)
 
         If UsuarioApp.EsMedico Then
@@ -210,7 +210,7 @@ Public Class FormReceta
             Linea += 1
         Next
 
-        localPuestoYrecetasNombre += CInt(Y / relacion)
+        localPuestoYrecetasNombre = CInt((Y + Linea * AltoDeLinea) / relacion)
     End Sub
 
     ''' <summary>
