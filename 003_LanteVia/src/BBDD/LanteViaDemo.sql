@@ -25,3 +25,21 @@ UPDATE Usuarios SET Nombre = 'Marta López Ruiz', NombreCorto = 'DRA. LOPEZ', In
 
 INSERT INTO Aseguradoras (Aseguradora) VALUES ('PRIVADO');
 INSERT INTO Aseguradoras (Aseguradora) VALUES ('SEGUROS EJEMPLO');
+
+-- == patients ==
+-- Demo patients: adults, a minor whose tutor is his mother (cp 3), a history, a consent text with its parameters.
+INSERT INTO Paciente (HC, NIF, Nombre, Apellidos, Direccion, CPostal, Localidad, Provincia, Telefono, CorreoE, FechaN, Profesion, F_Ult_Act, Notas, Alerta1, Alerta2, Alerta3, Alerta4, Movil, Sexo, CorreoConsentimiento, AseguradoraId, MedicoId, TutorId, Antecedentes, Evolucion, CuentaId, Baja)
+  VALUES (1, '00000001R', 'JUAN', 'GARCÍA PÉREZ', 'CALLE ALTA, 3', '28001', 'VILLAEJEMPLO', 'MADRID', '910000001', 'juan@correo.example', '1970-05-12 00:00:00', 'PROFESOR', '2026-01-10 00:00:00', '', 'ALÉRGICO A LA PENICILINA', '', '', '', '600000001', 'H', 1, 1, 2, 0, '', '', 0, 0);
+INSERT INTO Paciente (HC, NIF, Nombre, Apellidos, Direccion, CPostal, Localidad, Provincia, Telefono, CorreoE, FechaN, Profesion, F_Ult_Act, Notas, Alerta1, Alerta2, Alerta3, Alerta4, Movil, Sexo, CorreoConsentimiento, AseguradoraId, MedicoId, TutorId, Antecedentes, Evolucion, CuentaId, Baja)
+  VALUES (2, '00000002W', 'ANA', 'MARTÍN SÁNCHEZ', 'PLAZA NUEVA, 7', '28002', 'VILLAEJEMPLO', 'MADRID', '', '', '1985-11-30 00:00:00', 'ABOGADA', '2026-01-10 00:00:00', '', '', '', '', '', '600000002', 'M', 0, 2, 2, 0, '', '', 0, 0);
+INSERT INTO Paciente (HC, NIF, Nombre, Apellidos, Direccion, CPostal, Localidad, Provincia, Telefono, CorreoE, FechaN, Profesion, F_Ult_Act, Notas, Alerta1, Alerta2, Alerta3, Alerta4, Movil, Sexo, CorreoConsentimiento, AseguradoraId, MedicoId, TutorId, Antecedentes, Evolucion, CuentaId, Baja)
+  VALUES (3, '00000003A', 'LUCÍA', 'RUIZ GÓMEZ', 'CALLE BAJA, 12', '28003', 'VILLAEJEMPLO', 'MADRID', '910000003', '', '1980-02-20 00:00:00', 'ENFERMERA', '2026-01-10 00:00:00', '', '', '', '', '', '600000003', 'M', 0, 1, 2, 0, '', '', 0, 0);
+INSERT INTO Paciente (HC, NIF, Nombre, Apellidos, Direccion, CPostal, Localidad, Provincia, Telefono, CorreoE, FechaN, Profesion, F_Ult_Act, Notas, Alerta1, Alerta2, Alerta3, Alerta4, Movil, Sexo, CorreoConsentimiento, AseguradoraId, MedicoId, TutorId, Antecedentes, Evolucion, CuentaId, Baja)
+  VALUES (4, '', 'PABLO', 'LÓPEZ RUIZ', 'CALLE BAJA, 12', '28003', 'VILLAEJEMPLO', 'MADRID', '910000003', '', '2016-09-01 00:00:00', 'ESTUDIANTE', '2026-01-10 00:00:00', '', '', '', '', '', '600000003', 'H', 0, 1, 2, 3, '', '', 0, 0);
+INSERT INTO Antecedentes (PacienteId, Medicacion, Personales, Familiares, Biologicos)
+  VALUES (1, 'ENALAPRIL 10 MG', 'HIPERTENSIÓN', 'PADRE DIABÉTICO', '');
+INSERT INTO CONSENTIMIENTOS_TXT (TITULO, CONTENIDO)
+  VALUES ('EXTIRPACIÓN DE LESIÓN CUTÁNEA', 'Que he sido informado por [DOCTOR] de la extirpación de la lesión de la zona [ZONA], de sus riesgos habituales (dolor, sangrado, infección, cicatriz) y de las alternativas. [COMPLICACIONES]');
+INSERT INTO CONSENTIMIENTOS_TXT_RELACION_PARAMETROS (CONSENTIMIENTO_ID, PARAMETRO_ID) VALUES (1, 1);
+INSERT INTO CONSENTIMIENTOS_TXT_RELACION_PARAMETROS (CONSENTIMIENTO_ID, PARAMETRO_ID) VALUES (1, 2);
+INSERT INTO CONSENTIMIENTOS_TXT_RELACION_PARAMETROS (CONSENTIMIENTO_ID, PARAMETRO_ID) VALUES (1, 3);

@@ -417,3 +417,162 @@ CREATE VIEW V_PACIENTES_POR_PATOLOGIAS AS
          pr.FechaAlta AS fecha, pr.Diagnostico AS diagnostico, pr.Tratamiento AS tratamiento
   FROM (Procesos AS pr LEFT JOIN Paciente AS pa ON pa.cp = pr.PacienteId)
        LEFT JOIN Especialidades AS e ON e.Id = pr.EspecialidadId;
+
+-- == patients ==
+-- Patients (ClasePaciente, FormPacientes, FormPaciente, FormPacientesFusionar, FormPacienteAlertas, FormEvolucion),
+-- their history (FormAntecedentes), documents (FormGestionDocumental, FormGesDocDetalle, FormGesDocTipos), images
+-- (FormImagenes, Listados > Fotos por patología), consent texts (FormConsentimientosTxt, FormGenerarConsentimientoTxt)
+-- and treatment sheets (FormATS: column 1 Id, column 2 cp, then one section per column, "_" shown as a space).
+-- Every text column defaults to '' because FormPaciente.CargarDatos converts each one with CStr.
+CREATE TABLE Paciente (
+  cp INTEGER PRIMARY KEY AUTOINCREMENT,
+  HC LONG DEFAULT 0,
+  NIF VARCHAR(20) DEFAULT '',
+  Nombre VARCHAR(50) DEFAULT '',
+  Apellidos VARCHAR(100) DEFAULT '',
+  Direccion VARCHAR(150) DEFAULT '',
+  CPostal VARCHAR(10) DEFAULT '',
+  Localidad VARCHAR(50) DEFAULT '',
+  Provincia VARCHAR(50) DEFAULT '',
+  Telefono VARCHAR(50) DEFAULT '',
+  CorreoE VARCHAR(100) DEFAULT '',
+  FechaN DATETIME,
+  Profesion VARCHAR(50) DEFAULT '',
+  F_Ult_Act DATETIME,
+  Notas MEMO DEFAULT '',
+  Alerta1 VARCHAR(255) DEFAULT '',
+  Alerta2 VARCHAR(255) DEFAULT '',
+  Alerta3 VARCHAR(255) DEFAULT '',
+  Alerta4 VARCHAR(255) DEFAULT '',
+  Movil VARCHAR(50) DEFAULT '',
+  Sexo VARCHAR(1) DEFAULT 'M',
+  CorreoConsentimiento YESNO DEFAULT 0,
+  AseguradoraId LONG DEFAULT 0,
+  MedicoId LONG DEFAULT 0,
+  TutorId LONG DEFAULT 0,
+  Antecedentes MEMO DEFAULT '',
+  Evolucion MEMO DEFAULT '',
+  CuentaId LONG DEFAULT 0,
+  Baja YESNO DEFAULT 0
+);
+CREATE INDEX Paciente_Apellidos ON Paciente (Apellidos, Nombre);
+CREATE INDEX Paciente_NIF ON Paciente (NIF);
+
+CREATE TABLE Antecedentes (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  PacienteId LONG DEFAULT 0,
+  Medicacion MEMO DEFAULT '',
+  Personales MEMO DEFAULT '',
+  Familiares MEMO DEFAULT '',
+  Biologicos MEMO DEFAULT ''
+);
+CREATE INDEX Antecedentes_PacienteId ON Antecedentes (PacienteId);
+
+-- Documents: the file is <datos>Documentos\doc_<Paciente without spaces>_<PacienteId>_<Id><Extension>.
+CREATE TABLE Gestion_Documental_Tipos (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  Tipo VARCHAR(30)
+);
+INSERT INTO Gestion_Documental_Tipos (Tipo) VALUES ('CONSENTIMIENTO');
+INSERT INTO Gestion_Documental_Tipos (Tipo) VALUES ('INFORME');
+INSERT INTO Gestion_Documental_Tipos (Tipo) VALUES ('ANALÍTICA');
+INSERT INTO Gestion_Documental_Tipos (Tipo) VALUES ('OTROS');
+CREATE TABLE Gestion_Documental (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  PacienteId LONG DEFAULT 0,
+  TipoId LONG DEFAULT 0,
+  Fecha DATETIME,
+  Nota MEMO DEFAULT '',
+  Extension VARCHAR(10) DEFAULT ''
+);
+CREATE INDEX Gestion_Documental_PacienteId ON Gestion_Documental (PacienteId);
+CREATE VIEW V_GESTION_DOCUMENTAL AS
+  SELECT g.Id AS Id, g.Fecha AS Fecha, g.TipoId AS TipoId, COALESCE(t.Tipo, '') AS Tipo, g.Nota AS Nota,
+         g.Extension AS Extension, g.PacienteId AS PacienteId,
+         (COALESCE(p.Apellidos, '') || ' ' || COALESCE(p.Nombre, '')) AS Paciente
+  FROM (Gestion_Documental AS g LEFT JOIN Gestion_Documental_Tipos AS t ON t.Id = g.TipoId)
+       LEFT JOIN Paciente AS p ON p.cp = g.PacienteId;
+
+-- Images: the file is <datos>Imagenes\img_<Id_Imagen><Extension>. Tabla is the screen's table (VisitasG,
+-- ProcesosVisitas, Procesos, a treatment key...), VisitaId the visit or process (0 none).
+CREATE TABLE Imagenes (
+  Id_Imagen INTEGER PRIMARY KEY AUTOINCREMENT,
+  Cp LONG DEFAULT 0,
+  Tabla VARCHAR(50) DEFAULT '',
+  VisitaId LONG DEFAULT 0,
+  EspecialidadId LONG DEFAULT 0,
+  Fecha DATETIME,
+  Descripcion VARCHAR(100) DEFAULT '',
+  Observaciones MEMO DEFAULT '',
+  Extension VARCHAR(10) DEFAULT ''
+);
+CREATE INDEX Imagenes_Cp ON Imagenes (Cp, Tabla);
+CREATE VIEW V_FOTOS_POR_PATOLOGIA AS
+  SELECT i.Id_Imagen AS Id_Imagen, i.Cp AS cp, (COALESCE(p.Apellidos, '') || ', ' || COALESCE(p.Nombre, '')) AS paciente,
+         i.Tabla AS tabla, i.EspecialidadId AS especialidadid, COALESCE(e.Descripcion, '') AS descripcion,
+         i.Fecha AS fecha, i.Observaciones AS observaciones
+  FROM (Imagenes AS i LEFT JOIN Paciente AS p ON p.cp = i.Cp)
+       LEFT JOIN Especialidades AS e ON e.Id = i.EspecialidadId;
+
+-- Consent texts; the text names its parameters in brackets ([DOCTOR], [ZONA], [COMPLICACIONES]).
+CREATE TABLE CONSENTIMIENTOS_TXT (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  TITULO VARCHAR(150),
+  CONTENIDO MEMO
+);
+CREATE TABLE CONSENTIMIENTO_TXT_PARAMETROS (
+  ID INTEGER PRIMARY KEY AUTOINCREMENT,
+  PARAMETRO VARCHAR(50)
+);
+INSERT INTO CONSENTIMIENTO_TXT_PARAMETROS (PARAMETRO) VALUES ('DOCTOR');
+INSERT INTO CONSENTIMIENTO_TXT_PARAMETROS (PARAMETRO) VALUES ('ZONA');
+INSERT INTO CONSENTIMIENTO_TXT_PARAMETROS (PARAMETRO) VALUES ('COMPLICACIONES');
+CREATE TABLE CONSENTIMIENTOS_TXT_RELACION_PARAMETROS (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  CONSENTIMIENTO_ID LONG,
+  PARAMETRO_ID LONG
+);
+
+-- Treatment sheets, one row per patient (cp).
+CREATE TABLE T_ATS (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  cp LONG DEFAULT 0,
+  Resumen MEMO DEFAULT '',
+  Curas MEMO DEFAULT '',
+  Tratamientos MEMO DEFAULT '',
+  Observaciones MEMO DEFAULT ''
+);
+CREATE TABLE T_ESTETICA (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  cp LONG DEFAULT 0,
+  Resumen MEMO DEFAULT '',
+  Tratamientos MEMO DEFAULT '',
+  Productos MEMO DEFAULT '',
+  Observaciones MEMO DEFAULT ''
+);
+CREATE TABLE [T_LASER ALEJANDRITA] (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  cp LONG DEFAULT 0,
+  Resumen MEMO DEFAULT '',
+  Fototipo MEMO DEFAULT '',
+  Zonas_Tratadas MEMO DEFAULT '',
+  Parametros MEMO DEFAULT '',
+  Observaciones MEMO DEFAULT ''
+);
+CREATE TABLE [T_LASER NEODIMIO] (
+  Id INTEGER PRIMARY KEY AUTOINCREMENT,
+  cp LONG DEFAULT 0,
+  Resumen MEMO DEFAULT '',
+  Fototipo MEMO DEFAULT '',
+  Zonas_Tratadas MEMO DEFAULT '',
+  Parametros MEMO DEFAULT '',
+  Observaciones MEMO DEFAULT ''
+);
+
+-- Treatment sheets offered (group TRATAMIENTOS: CLAVE = FormPaciente's key, VALOR1 = caption, VALOR2 = in use) and
+-- the consent button of the patient record (CONSIN).
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('TRATAMIENTOS', 'T_ATS', 'Enfermería', '1', 'Hoja de enfermería (T_ATS)', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('TRATAMIENTOS', 'T_ESTETICA', 'Estética', '1', 'Hoja de estética (T_ESTETICA)', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('TRATAMIENTOS', 'T_ALEJANDRITA', 'Láser alejandrita', '1', 'Hoja de láser alejandrita', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('TRATAMIENTOS', 'T_NEODIMIO', 'Láser neodimio', '1', 'Hoja de láser neodimio', 'TEXT', '');
+INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, VALOR2, COMENTARIO, TIPO, POR_DEFECTO) VALUES ('PACIENTES', 'CONSIN', '1', '', 'Consentimientos (PDF) en la ficha del paciente (0/1)', 'BOOLEAN', '0');
