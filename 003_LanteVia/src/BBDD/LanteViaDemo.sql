@@ -26,6 +26,15 @@ UPDATE Usuarios SET Nombre = 'Marta López Ruiz', NombreCorto = 'DRA. LOPEZ', In
 INSERT INTO Aseguradoras (Aseguradora) VALUES ('PRIVADO');
 INSERT INTO Aseguradoras (Aseguradora) VALUES ('SEGUROS EJEMPLO');
 
+-- == clinical ==
+-- A laboratory, test types, nursing reasons and a few medicines (one for the
+-- official prescription).
+INSERT INTO Laboratorios (Nombre) VALUES ('LABORATORIO CENTRAL');
+INSERT INTO Pruebas (Prueba) VALUES ('ANALITICA DE SANGRE');
+INSERT INTO Enfermeria_Motivos (Motivo) VALUES ('CURA');
+INSERT INTO Enfermeria_Motivos (Motivo) VALUES ('TOMA DE TENSION');
+INSERT INTO Medicamentos ([Nombre Comercial], RMO, [Modo de Empleo]) VALUES ('PARACETAMOL 1 G COMPRIMIDOS', 0, '1 comprimido cada 8 horas');
+INSERT INTO Medicamentos ([Nombre Comercial], RMO, [Modo de Empleo]) VALUES ('AMOXICILINA 500 MG CAPSULAS', 1, '1 cápsula cada 8 horas durante 7 días');
 -- == patients ==
 -- Demo patients: adults, a minor whose tutor is his mother (cp 3), a history, a consent text with its parameters.
 INSERT INTO Paciente (HC, NIF, Nombre, Apellidos, Direccion, CPostal, Localidad, Provincia, Telefono, CorreoE, FechaN, Profesion, F_Ult_Act, Notas, Alerta1, Alerta2, Alerta3, Alerta4, Movil, Sexo, CorreoConsentimiento, AseguradoraId, MedicoId, TutorId, Antecedentes, Evolucion, CuentaId, Baja)
