@@ -39,6 +39,7 @@ Public Class PatientTests
         creaGestionPresente = False
         Dim modulo As Type = GetType(ClassUsuario).Assembly.GetType("LanteVia.ModuleLanteVia")
         modulo.GetField("claseBD", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New ClassBD)
+        modulo.GetField("Fcarga", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New FormCarga)
         pConfiguracion = New ClaseSetup
         Assert.True(pConfiguracion.CargarVertical())
         ' Inside the demo period: the first run was yesterday (as PrimeraEjecucion stores it).
@@ -129,9 +130,10 @@ Public Class PatientTests
         f.ButtonBuscar.PerformClick()
         Assert.Equal({"LÓPEZ RUIZ", "RUIZ GÓMEZ"}, f.Dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Apellidos").Value)).OrderBy(Function(x) x))
 
-        f.TextBoxApellidos.Text = "RUIZ, PABLO"
+        ' "Apellidos, Nombre": either part matches.
+        f.TextBoxApellidos.Text = "SÁNCHEZ, ANA"
         f.ButtonBuscar.PerformClick()
-        Assert.Equal(4, CInt(Assert.Single(f.Dgv.Rows.Cast(Of DataGridViewRow)).Cells("cp").Value))
+        Assert.Equal(2, CInt(Assert.Single(f.Dgv.Rows.Cast(Of DataGridViewRow)).Cells("cp").Value))
         Assert.Equal("Nº Registros: 1", f.LabelNumRegistros.Text)
     End Sub
 
@@ -186,6 +188,7 @@ Public Class PatientTests
 
     <Fact>
     Public Sub Nuevo_SeGrabaConNumeroDeHistoria()
+        usoHC = True
         Dim f As FormPaciente = FichaNueva("Eva", "Sanz Gil", "11111111H", New Date(1990, 3, 4))
         f.BtnNumero.PerformClick()
         Assert.Equal("5", f.TexHC.Text)
@@ -202,6 +205,7 @@ Public Class PatientTests
         Assert.Equal("M", fila("Sexo"))
         Assert.Equal(New Date(1990, 3, 4), fila("FechaN"))
         Assert.Equal(2, CInt(fila("AseguradoraId")))
+        Assert.Equal(5, CInt(fila("HC")))
         Assert.Equal(False, fila("Baja"))
     End Sub
 
@@ -213,7 +217,7 @@ Public Class PatientTests
         Assert.False(f.SeGrabo)
         Assert.Equal("ERROR. COMPROBAR DNI PACIENTE", f.LabelMensajin.Text)
 
-        f.TexNIF.Text = "00000002w"
+        f.TexNIF.Text = "00000002W"
         f.ButtonGrabar.PerformClick()
         Assert.False(f.SeGrabo)
         Assert.Equal("YA EXISTE UN PACIENTE CON EL MISMO NÚMERO DE IDENTIDAD", f.LabelMensajin.Text)
