@@ -491,10 +491,13 @@ Public Class PatientTests
         Dim ficha As New FormPaciente
         ficha.ClasePaciente.EntidadPaciente.PacienteCp = 4
         ficha.Show()
-        Dim f As FormGenerarConsentimientoTxt = Nothing
-        Dim sexo As String = ficha.ComboBoxSexo.Text
-        f = New FormGenerarConsentimientoTxt With {.pacienteNombre = "PABLO LÓPEZ RUIZ", .pacienteNIF = "", .pacienteEdad = ficha.TexEdad.Text,
-                                                   .pacienteSexo = sexo, .tutorId = ficha.ClasePaciente.EntidadPaciente.PacienteTutorId}
+        ficha.TsbConsentimientosTxt.PerformClick()
+        Dim hija As FormGenerarConsentimientoTxt = LanteVia.My.MyProject.Forms.FormMain.MdiChildren.OfType(Of FormGenerarConsentimientoTxt).Single()
+        Assert.Equal("HOMBRE", hija.pacienteSexo)
+        Assert.Equal(3, hija.tutorId)
+        ' The main window is not shown here: the same consent window is used on its own.
+        Dim f As New FormGenerarConsentimientoTxt With {.pacienteNombre = hija.pacienteNombre, .pacienteNIF = hija.pacienteNIF,
+                                                        .pacienteEdad = hija.pacienteEdad, .pacienteSexo = hija.pacienteSexo, .tutorId = hija.tutorId}
         f.Show()
 
         ' The consent is chosen twice: its parameter boxes are not repeated.
