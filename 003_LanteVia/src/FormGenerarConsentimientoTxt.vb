@@ -562,7 +562,7 @@ Public Class FormGenerarConsentimientoTxt
 
         DatoLocalidad = pConfiguracion.Vertical("LOCALIDAD", False)
         If Not String.IsNullOrEmpty(DatoLocalidad) Then
-            Localidad = Localidad & "En " & DatoLocalidad & " a, "
+            Localidad = Localidad & "En " & DatoLocalidad & ", a "
         End If
 
         ' The month name follows the current culture.

@@ -270,6 +270,24 @@ Public Class PatientTests
         Assert.Equal("ABOGADA", Escalar("SELECT Profesion FROM Paciente WHERE cp=2"))
     End Sub
 
+    <Fact>
+    Public Sub BarraDeLaFicha_AbreSusPantallas()
+        UsuarioApp.Tratamientos = "T_ESTETICA"
+        Dim f As New FormPaciente
+        f.ClasePaciente.EntidadPaciente.PacienteCp = 1
+        f.Show()
+        f.TsbDocumentos.PerformClick()
+        f.TsbAntecedentes.PerformClick()
+        f.TsbProcesos.PerformClick()
+        f.ToolStrip1.Items.OfType(Of ToolStripButton).Single(Function(b) CStr(b.Tag) = "T_ESTETICA").PerformClick()
+
+        Dim hijas As Form() = LanteVia.My.MyProject.Forms.FormMain.MdiChildren
+        Assert.Equal(1, hijas.OfType(Of FormGestionDocumental).Single(Function(x) x.Name = "FormGD1").pacienteId)
+        Assert.Equal(1, hijas.OfType(Of FormAntecedentes).Single(Function(x) x.Name = "Antecedentes1").pacienteId)
+        Assert.Equal(1, hijas.OfType(Of FormProcesos).Single(Function(x) x.Name = "1FormProcesos1").pacienteId)
+        Assert.Equal("T_ESTETICA", hijas.OfType(Of FormATS).Single(Function(x) x.Name = "FormEstetica1").NombreTabla)
+    End Sub
+
     ' ---------------------------------------------------------------- tutor of a minor
 
     <Fact>
@@ -531,6 +549,7 @@ Public Class PatientTests
         Assert.Contains("ANTEBRAZO IZQUIERDO", texto)
         Assert.DoesNotContain("[COMPLICACIONES]", texto)
         Assert.Contains("Fdo.: LUCÍA RUIZ GÓMEZ", texto)
+        Assert.Contains("En Villaejemplo, a ", texto)
     End Sub
 
     <Fact>
