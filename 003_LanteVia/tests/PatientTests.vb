@@ -206,6 +206,12 @@ Public Class PatientTests
         Assert.Equal(New Date(1990, 3, 4), fila("FechaN"))
         Assert.Equal(2, CInt(fila("AseguradoraId")))
         Assert.Equal(5, CInt(fila("HC")))
+
+        Dim otra As New FormPaciente
+        otra.ClasePaciente.EntidadPaciente.PacienteCp = cp
+        otra.Show()
+        Assert.Equal("SANZ GIL", otra.TexApellidos.Text)
+        Assert.Equal(Now.Date, otra.ClasePaciente.EntidadPaciente.PacienteFultAct)
         Assert.Equal(False, fila("Baja"))
     End Sub
 
@@ -298,6 +304,8 @@ Public Class PatientTests
         Assert.True(f.TextBoxTutor.Visible)
         Assert.Equal("RUIZ GÓMEZ, LUCÍA", f.TextBoxTutor.Text)
         Assert.True(f.ButtonVerFichaTutor.Visible)
+        f.ButtonVerFichaTutor.PerformClick()
+        Assert.Equal(3, LanteVia.My.MyProject.Forms.FormMain.MdiChildren.OfType(Of FormPaciente).Single(Function(x) x.Name = "FormPaciente3").ClasePaciente.EntidadPaciente.PacienteCp)
 
         AlMostrarse("FormPacientes", Sub(p)
                                           Dim lista As FormPacientes = CType(p, FormPacientes)
