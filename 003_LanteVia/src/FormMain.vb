@@ -434,7 +434,7 @@ Public Class FormMain
                         ' The backup name is a weekday name, "_" and nombreBBDD. The copy
                         ' overwrites, so there is one file per weekday name and each is replaced a
                         ' week later.
-                        baseDatosBackup = String.Concat(WeekdayName(Weekday(Now, FirstDayOfWeek.Monday), False, FirstDayOfWeek.System), "_", nombreBBDD)
+                        baseDatosBackup = String.Concat(WeekdayName(Weekday(Now, FirstDayOfWeek.Monday), False, FirstDayOfWeek.Monday), "_", nombreBBDD)
                         ' The copy is taken before the compactor starts, so the backup holds the
                         ' file as it was before compaction.
                         My.Computer.FileSystem.CopyFile(IO.Path.Combine(carpetaDatosLanteVia, nombreBBDD), IO.Path.Combine(carpetaBase, "BBDD", baseDatosBackup), True)

@@ -1,7 +1,7 @@
 ' Stand-in for System.Threading.Mutex as LanteVia's Sub Main uses it: a named mutex that tells whether another
 ' process already holds the name (one program running per computer). Mono's named mutexes live inside one process
 ' only, so a second start would not see the first. Here the holder writes its process id to <temp>/<name>.mutex;
-' the name counts as taken while that process is alive. Only the members Sub Main calls are here.
+' the name counts as taken while that process (the same program) is alive. Only the members Sub Main calls are here.
 Namespace Global.System.Threading
 
     Friend NotInheritable Class Mutex
@@ -28,7 +28,8 @@ Namespace Global.System.Threading
                 Dim pid As Integer
                 If Not Integer.TryParse(Global.System.IO.File.ReadAllText(fichero).Trim(), pid) Then Return False
                 If pid = Global.System.Diagnostics.Process.GetCurrentProcess().Id Then Return False
-                Return Not Global.System.Diagnostics.Process.GetProcessById(pid).HasExited
+                Dim titular As Global.System.Diagnostics.Process = Global.System.Diagnostics.Process.GetProcessById(pid)
+                Return Not titular.HasExited AndAlso titular.ProcessName = Global.System.Diagnostics.Process.GetCurrentProcess().ProcessName
             Catch
                 Return False
             End Try
