@@ -49,6 +49,10 @@ Public Class FormAseguradoras
     ''' Graba los cambios de la tabla Aseguradoras y vuelve a cargar dicAseguradoras.
     ''' </summary>
     Public Function GrabarCambios() As Boolean
+        'Una fila nueva sin nombre no se graba
+        For Each fila As DataRow In DScomun.Tables(tabla).Select("", "", DataViewRowState.Added)
+            If String.IsNullOrEmpty(fila("Aseguradora").ToString.Trim) Then fila.Delete()
+        Next
         Dim dtCambios As DataTable = DScomun.Tables(tabla).GetChanges()
         If dtCambios Is Nothing OrElse dtCambios.Rows.Count = 0 Then Return False
 
@@ -63,7 +67,6 @@ Public Class FormAseguradoras
     End Function
 
     Private Sub FormAseguradoras_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        Dgv.EndEdit()
         Dim dtCambios As DataTable = DScomun.Tables(tabla).GetChanges()
         If dtCambios IsNot Nothing AndAlso dtCambios.Rows.Count > 0 Then
             If MessageBox.Show("Hay cambios. ¿Desea guardar estos cambios?", "Guardar datos", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then

@@ -340,10 +340,15 @@ Public Class FormMain
             ' from a path starting "C:\".
             Dim unit As String = Mid(Environment.SystemDirectory, 1, 1)
             Dim serialObject As New ClassSerial
+            Try
             ' Muestra en el cuadro de texto el serial de la partición con sistema
             RichTextBox1.Text = serialObject.GetHDSerialNo(unit)
             ' Muestra en el cuadro de texto el serial del primer HD
             RichTextBox2.Text = serialObject.GetHDSerialNo1
+            Catch ex As Exception
+                ' Without WMI (Mono does not implement it) the error goes to the box instead of ending the program.
+                RichTextBox1.Text = ex.Message
+            End Try
             ' A Shift-click only fills the two hidden text boxes and does not open the users form.
             Exit Sub
         End If
