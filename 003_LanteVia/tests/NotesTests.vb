@@ -9,9 +9,9 @@ Imports LanteVia
 
 ''' <summary>
 ''' Internal notes, SMS reminders and the messaging between stations (issues 15 and 16). Each test works on its own
-''' copy of the demo database (ADMIN = 1, DRA. LOPEZ = 2), set up as Sub Main leaves the module. The SMS gateway is
-''' the stand-in of stubs/sms started here on the port App.config names; the other station of the messaging is a
-''' UDP peer on loopback (App.config sends the messages to 127.0.0.1:59901).
+''' copy of the fresh database with an administrator (ADMIN = 1) and a doctor (DRA. LOPEZ = 2), set up as Sub Main
+''' leaves the module. The SMS gateway is the stand-in of stubs/sms, started here on the port App.config names; the
+''' other station of the messaging is a UDP peer on loopback (App.config sends the messages to 127.0.0.1:59901).
 ''' </summary>
 Public Class NotesTests
     Implements IDisposable
@@ -24,7 +24,7 @@ Public Class NotesTests
         Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
         carpeta = Path.Combine(Path.GetTempPath(), "lantevia_notas_" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(carpeta)
-        File.Copy(BaseDatosConstruida("LanteViaDemo.accdb"), carpeta & "LanteVia.accdb")
+        File.Copy(BaseDatosConstruida("LanteViaInicial.accdb"), carpeta & "LanteVia.accdb")
         carpetaDatosLanteVia = carpeta
         carpetaLocal = carpeta
         carpetaBase = carpeta
@@ -34,6 +34,12 @@ Public Class NotesTests
         UsuarioApp = New ClassEntidadUsuario
         Dim modulo As Type = GetType(ClassUsuario).Assembly.GetType("LanteVia.ModuleLanteVia")
         modulo.GetField("claseBD", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New ClassBD)
+        ' The practice: its name, an administrator (1) and a doctor (2).
+        Ejecutar("UPDATE CONFI_VERTICAL SET VALOR1=@e WHERE CLAVE='EMPRESA'", New Dictionary(Of String, Object) From {{"@e", "Clínica Demostración S.L."}})
+        For Each usuario In {({1, "ADMIN", True}), ({2, "DRA. LOPEZ", False})}
+            Ejecutar("UPDATE Usuarios SET Nombre=@n, NombreCorto=@c, EjecutarPrograma=@e, Activo=@s, EsAdministrador=@a, EsMedico=@m WHERE Id=@id",
+                     New Dictionary(Of String, Object) From {{"@n", usuario(1) & " NOMBRE"}, {"@c", usuario(1)}, {"@e", True}, {"@s", True}, {"@a", usuario(2)}, {"@m", Not usuario(2)}, {"@id", usuario(0)}})
+        Next
         pConfiguracion = New ClaseSetup
         Assert.True(pConfiguracion.CargarVertical())
         Assert.True(CargaUsuarios())
