@@ -36,6 +36,7 @@ Public Class NotesTests
         modulo.GetField("claseBD", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New ClassBD)
         ' The practice: its name, an administrator (1) and a doctor (2).
         Ejecutar("UPDATE CONFI_VERTICAL SET VALOR1=@e WHERE CLAVE='EMPRESA'", New Dictionary(Of String, Object) From {{"@e", "Clínica Demostración S.L."}})
+        Ejecutar("UPDATE Usuarios SET NumColegiado=@n WHERE Id=2", New Dictionary(Of String, Object) From {{"@n", "280000000"}})
         For Each usuario In {({1, "ADMIN", True}), ({2, "DRA. LOPEZ", False})}
             Ejecutar("UPDATE Usuarios SET Nombre=@n, NombreCorto=@c, EjecutarPrograma=@e, Activo=@s, EsAdministrador=@a, EsMedico=@m WHERE Id=@id",
                      New Dictionary(Of String, Object) From {{"@n", usuario(1) & " NOMBRE"}, {"@c", usuario(1)}, {"@e", True}, {"@s", True}, {"@a", usuario(2)}, {"@m", Not usuario(2)}, {"@id", usuario(0)}})
@@ -235,6 +236,35 @@ Public Class NotesTests
         Assert.EndsWith("Gracias", texto)
         Entrar(2)
         Assert.True((New ClassNotas).HayNovedades())
+    End Sub
+
+    <Fact>
+    Public Sub FormNota_AbreLaHistoriaDelPacienteDeLaNota()
+        Dim cPaciente As New ClasePaciente
+        With cPaciente.EntidadPaciente
+            .PacienteNombre = "ANA"
+            .PacienteApellidos = "PÉREZ GIL"
+            .PacienteNif = "00000000T"
+            .PacienteFechaN = New Date(1980, 5, 1)
+            .PacienteAleta1 = "ALERGIA A PENICILINA"
+        End With
+        Assert.True(cPaciente.InsertarPaciente())
+        Dim nota As Nota = NuevaNota("Resultados", 2)
+        nota.IdPaciente = cPaciente.EntidadPaciente.PacienteCp
+        nota.Paciente = "PÉREZ GIL, ANA"
+        Dim id As Integer = (New ClassNotas).InsertarNuevaNota(nota)
+
+        Entrar(2)
+        historiaClinicaUnica = True
+        Dim f As New FormNota With {.Id = id}
+        f.Show()
+        f.ButtonAbrirHC.PerformClick()
+        Dim hc As FormHCU = FormMain.MdiChildren.OfType(Of FormHCU).Single
+        Assert.Equal("FormHC" & nota.IdPaciente, hc.Name)
+        Assert.Equal(nota.IdPaciente, hc.pacienteCp)
+        Assert.Equal("PÉREZ GIL ANA", hc.pacienteNombre)
+        Assert.Equal("00000000T", hc.pacienteDni)
+        Assert.Equal("ALERGIA A PENICILINA", hc.pacienteAlertas(1))
     End Sub
 
     <Fact>
