@@ -32,6 +32,7 @@ Public Class NotesTests
         ccLanteVia = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & carpeta & "LanteVia.accdb;" & pCredenciales
         DScomun = New DataSet
         UsuarioApp = New ClassEntidadUsuario
+        historiaClinicaUnica = False
         Dim modulo As Type = GetType(ClassUsuario).Assembly.GetType("LanteVia.ModuleLanteVia")
         modulo.GetField("claseBD", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New ClassBD)
         ' The practice: its name, an administrator (1) and a doctor (2).
