@@ -260,7 +260,7 @@ Public Class NotesTests
         Dim f As New FormNota With {.Id = id}
         f.Show()
         f.ButtonAbrirHC.PerformClick()
-        Dim hc As FormHCU = FormMain.MdiChildren.OfType(Of FormHCU).Single
+        Dim hc As FormHCU = Application.OpenForms.OfType(Of FormHCU).Single
         Assert.Equal("FormHC" & nota.IdPaciente, hc.Name)
         Assert.Equal(nota.IdPaciente, hc.pacienteCp)
         Assert.Equal("PÉREZ GIL ANA", hc.pacienteNombre)
