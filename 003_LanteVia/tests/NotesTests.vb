@@ -260,7 +260,11 @@ Public Class NotesTests
         Dim f As New FormNota With {.Id = id}
         f.Show()
         f.ButtonAbrirHC.PerformClick()
-        Dim hc As FormHCU = Application.OpenForms.OfType(Of FormHCU).Single
+        ' The program's main window is the default instance FormMain (My.Forms, not visible from here).
+        Dim myProject As Type = GetType(FormNota).Assembly.GetType("LanteVia.My.MyProject")
+        Dim formularios As Object = myProject.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim principal As Form = formularios.GetType.GetProperty("FormMain").GetValue(formularios)
+        Dim hc As FormHCU = principal.MdiChildren.OfType(Of FormHCU).Single
         Assert.Equal("FormHC" & nota.IdPaciente, hc.Name)
         Assert.Equal(nota.IdPaciente, hc.pacienteCp)
         Assert.Equal("PÉREZ GIL ANA", hc.pacienteNombre)
