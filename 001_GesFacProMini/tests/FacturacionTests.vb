@@ -43,7 +43,7 @@ Public Class FacturacionTests
     End Sub
 
     <Fact>
-    Public Sub ActualizarUsuarioCreaYLuegoActualizaElOperario()
+    Public Sub ActualizarUsuarioActualizaOCreaElOperario()
         Dim eu As New ClassEntidadUsuario With {.Id = 7, .Nombre = "ANA", .Nivel = 1, .Clave = "x", .Acceso = True, .Activo = True, .IdUsuarioAppVinculada = 7}
         Assert.True(ActualizarUsuario(eu))
         Assert.Equal("ANA", Escalar("SELECT Nombre FROM OPERARIOS WHERE Id=@p0", 7))
@@ -51,7 +51,10 @@ Public Class FacturacionTests
         eu.Activo = False
         Assert.True(ActualizarUsuario(eu))
         Assert.Equal("ANA B", Escalar("SELECT Nombre FROM OPERARIOS WHERE Id=@p0", 7))
-        Assert.Equal(2, CInt(Escalar("SELECT COUNT(Id) FROM OPERARIOS")))
+        Assert.Equal(15, CInt(Escalar("SELECT COUNT(Id) FROM OPERARIOS")))
+        ' A user beyond the 15 slots gets a new operator with its Id.
+        Assert.True(ActualizarUsuario(New ClassEntidadUsuario With {.Id = 16, .Nombre = "LUIS"}))
+        Assert.Equal("LUIS", Escalar("SELECT Nombre FROM OPERARIOS WHERE Id=@p0", 16))
     End Sub
 
     <Fact>

@@ -244,8 +244,9 @@ CREATE VIEW V_ARTICULOS_BAJA AS
     SELECT Id, Codigo, Descripcion, Stock, FechaModificacion FROM ALMACEN
     WHERE Obsoleto <> 0;
 
--- Rows of a fresh invoicing database: both sales modules on and the first operator, who matches
--- the linked program's first user until the users are synchronised.
+-- Rows of a fresh invoicing database: both sales modules on, and the 15 free operator slots that
+-- match the linked program's 15 user slots (its user synchronisation updates them by Id).
 INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1) VALUES ('MODULOS', 'USO DE BONOS', '1');
 INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1) VALUES ('MODULOS', 'USO DE TARJETAS REGALO', '1');
-INSERT INTO OPERARIOS (Id, Nombre, Nivel, Clave, Acceso, Activo, IdUsuarioAppVinculada) VALUES (1, 'ADMINISTRADOR', 0, '1234', 1, 1, 1);
+WITH RECURSIVE n(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM n WHERE i < 15)
+INSERT INTO OPERARIOS (Id, Nombre, Nivel, Acceso, Activo, IdUsuarioAppVinculada) SELECT i, 'LIBRE', 1, 0, 0, i FROM n;
