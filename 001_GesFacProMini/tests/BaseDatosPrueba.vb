@@ -7,8 +7,15 @@ Imports System.IO
 ''' schema (GesFacProMini.accdb, copied next to the tests), opened through InicializarGesFacProMini.
 ''' </summary>
 Public Module BaseDatosPrueba
+    Private ReadOnly raiz As String = Path.Combine(Path.GetTempPath(), "GesFacProMiniTests")
+
     Public Function Preparar() As String
-        Dim carpeta As String = Path.Combine(Path.GetTempPath(), "GesFacProMiniTests", Guid.NewGuid.ToString("N"))
+        ' The previous test's copy is no longer used (the tests run one at a time).
+        Try
+            If Directory.Exists(raiz) Then Directory.Delete(raiz, True)
+        Catch
+        End Try
+        Dim carpeta As String = Path.Combine(raiz, Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(carpeta)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "GesFacProMini.accdb"), Path.Combine(carpeta, "GesFacProMini.accdb"))
         ModuleMain.rutaBD = carpeta
