@@ -26,7 +26,7 @@ Partial Public Class FormAgenda
             cita = DGV.CurrentRow.Cells("idcita").Value
         End If
 
-        If CStr(DGV.CurrentRow.Cells("EstadoFinal").Value) = "NOTA" Then
+        If CStr(DGV.CurrentRow.Cells("estadoFinal").Value) = "NOTA" Then
             bloqueada = True
         End If
         If cita > 0 And Not bloqueada Then
@@ -49,7 +49,7 @@ Partial Public Class FormAgenda
                     Case Else
                         '// si es nota se deja transparente
                         '// lo mismo que por defecto 0
-                        If CStr(DGV.CurrentRow.Cells("EstadoFinal").Value) = "NOTA" Then
+                        If CStr(DGV.CurrentRow.Cells("estadoFinal").Value) = "NOTA" Then
                             DGV.CurrentRow.Cells("ColorLedBtn").Value = My.Resources.transparente16x16
                         Else
                             '// pongo el Rosa.. 
@@ -78,12 +78,12 @@ Partial Public Class FormAgenda
                 Exit Sub
             End If
         End If
-        If idCita > 0 And CStr(DGV.CurrentRow.Cells("EstadoFinal").Value) <> "NOTA" Then
+        If idCita > 0 And CStr(DGV.CurrentRow.Cells("estadoFinal").Value) <> "NOTA" Then
             ' This local ClaseAgenda hides the form's cAgenda field for the rest of the method.
             Dim cAgenda = New ClaseAgenda
             Dim v As Integer = cAgenda.GuardarCitaComo(idCita, "NOTA")
             If v > 0 Then
-                DGV.CurrentRow.Cells("EstadoFinal").Value = "NOTA"
+                DGV.CurrentRow.Cells("estadoFinal").Value = "NOTA"
                 '// pongo el ModoCitacion No usar..
                 DGV.CurrentRow.Cells("ColorLedBtn").Tag = "0"
                 DGV.CurrentRow.Cells("ColorLedBtn").Value = My.Resources.transparente16x16
@@ -114,7 +114,7 @@ Partial Public Class FormAgenda
         'no dejamos insertar cita. Para programar dos citas a la misma hora tienen que usar
         'la opcion de hacerla multiCita.
 
-        If ComprobarHoraDisponible(DGV.CurrentRow.Cells("Hora").Value.ToString) Then
+        If ComprobarHoraDisponible(DGV.CurrentRow.Cells("hora").Value.ToString) Then
             Return False
         End If
 
@@ -155,7 +155,7 @@ Partial Public Class FormAgenda
             '// el ID lo busco y genero al final
             objAgenda.EntidadCita.Id = 0
             objAgenda.EntidadCita.Fecha = _vFechaSel
-            objAgenda.EntidadCita.Hora = DGV.CurrentRow.Cells("Hora").Value.ToString
+            objAgenda.EntidadCita.Hora = DGV.CurrentRow.Cells("hora").Value.ToString
 
             '// paciente
             objAgenda.EntidadCita.Nombre = NombrePaciente
@@ -168,8 +168,8 @@ Partial Public Class FormAgenda
             End If
             objAgenda.EntidadCita.Fila = 0
             objAgenda.EntidadCita.Motivo = "" 'texto pequeño
-            If Not DGV.CurrentRow.Cells("MotivoC").Value Is Nothing Then
-                objAgenda.EntidadCita.Motivo = DGV.CurrentRow.Cells("MotivoC").Value.ToString
+            If Not DGV.CurrentRow.Cells("motivoC").Value Is Nothing Then
+                objAgenda.EntidadCita.Motivo = DGV.CurrentRow.Cells("motivoC").Value.ToString
             End If
 
             objAgenda.EntidadCita.Medico = C_Medico
@@ -211,8 +211,8 @@ Partial Public Class FormAgenda
 
             objAgenda.EntidadCita.Notas = ""
 
-            If Not (DGV.CurrentRow.Cells("Notas").Value Is Nothing) Then
-                objAgenda.EntidadCita.Notas = CStr(DGV.CurrentRow.Cells("Notas").Value)
+            If Not (DGV.CurrentRow.Cells("notas").Value Is Nothing) Then
+                objAgenda.EntidadCita.Notas = CStr(DGV.CurrentRow.Cells("notas").Value)
             End If
             objAgenda.EntidadCita.Final = 0
             ' Defaults to 1 when the cell is empty; a note converted later is set to "0".
@@ -232,14 +232,14 @@ Partial Public Class FormAgenda
                 End If
             End If
             objAgenda.EntidadCita.AseguradoraId = 0
-            If Not (DGV.CurrentRow.Cells("aseguradoraId").Value Is Nothing) Then
-                objAgenda.EntidadCita.AseguradoraId = CInt(DGV.CurrentRow.Cells("aseguradoraId").Value)
+            If Not (DGV.CurrentRow.Cells("AseguradoraId").Value Is Nothing) Then
+                objAgenda.EntidadCita.AseguradoraId = CInt(DGV.CurrentRow.Cells("AseguradoraId").Value)
             End If
 
             'revisar si el paciente tiene asignado un médico favorito y comprobar que es el mismo médico que el de la agenda
             objAgenda.EntidadCita.MedicoPreferidoId = 0
-            If Not (DGV.CurrentRow.Cells("medicoPreferidoId").Value Is Nothing) Then
-                Dim medicoPreferidoId As Integer = CInt(DGV.CurrentRow.Cells("medicoPreferidoId").Value)
+            If Not (DGV.CurrentRow.Cells("MedicoPreferidoId").Value Is Nothing) Then
+                Dim medicoPreferidoId As Integer = CInt(DGV.CurrentRow.Cells("MedicoPreferidoId").Value)
                 If medicoPreferidoId > 0 Then
                     ' Only a warning: the insert goes ahead with the preferred doctor stored. It
                     ' is shown only when the agenda owner is a doctor.
@@ -530,7 +530,7 @@ Partial Public Class FormAgenda
             ' open patient selection. Notes and secondary multi-appointment rows do nothing.
             If Not (.CurrentRow.Cells("cp").Value Is Nothing) AndAlso IsNumeric(.CurrentRow.Cells("cp").Value) AndAlso CInt(.CurrentRow.Cells("cp").Value) > 0 Then
                 AbrirFichaPaciente(CInt(.CurrentRow.Cells("cp").Value))
-            ElseIf CType(.CurrentRow.Cells("EstadoFinal").Value, String) <> "NOTA" AndAlso CInt(.CurrentRow.Cells("Fila").Value) <= 0 Then
+            ElseIf CType(.CurrentRow.Cells("estadoFinal").Value, String) <> "NOTA" AndAlso CInt(.CurrentRow.Cells("fila").Value) <= 0 Then
                 AbrirSeleccionDePaciente()
             End If
         End With

@@ -85,8 +85,8 @@ Partial Public Class FormAgenda
                     .CurrentRow.Cells("telefono").Value = oPacientes.ePacienteSeleccionado.PacienteTelefono
                     .CurrentRow.Cells("movil").Value = oPacientes.ePacienteSeleccionado.PacienteMovil
                     .CurrentRow.Cells("cp").Value = CStr(oPacientes.ePacienteSeleccionado.PacienteCp)
-                    .CurrentRow.Cells("aseguradoraId").Value = CStr(oPacientes.ePacienteSeleccionado.PacienteAseguradoraId)
-                    .CurrentRow.Cells("medicoPreferidoId").Value = CStr(oPacientes.ePacienteSeleccionado.PacienteMedicoId)
+                    .CurrentRow.Cells("AseguradoraId").Value = CStr(oPacientes.ePacienteSeleccionado.PacienteAseguradoraId)
+                    .CurrentRow.Cells("MedicoPreferidoId").Value = CStr(oPacientes.ePacienteSeleccionado.PacienteMedicoId)
 
                     ' CONVERTIR EN UNA CITA RÁPIDA
                     If Not NuevaCita() Then
@@ -96,8 +96,8 @@ Partial Public Class FormAgenda
                         .CurrentRow.Cells("telefono").Value = Nothing
                         .CurrentRow.Cells("movil").Value = Nothing
                         .CurrentRow.Cells("cp").Value = Nothing
-                        .CurrentRow.Cells("aseguradoraId").Value = Nothing
-                        .CurrentRow.Cells("medicoPreferidoId").Value = Nothing
+                        .CurrentRow.Cells("AseguradoraId").Value = Nothing
+                        .CurrentRow.Cells("MedicoPreferidoId").Value = Nothing
 
                     End If
 
@@ -168,8 +168,8 @@ Partial Public Class FormAgenda
                         .CurrentRow.Cells("paciente").Value = nombrePaciente
                         .CurrentRow.Cells("telefono").Value = oPacientes.ePacienteSeleccionado.PacienteTelefono
                         .CurrentRow.Cells("movil").Value = oPacientes.ePacienteSeleccionado.PacienteMovil
-                        .CurrentRow.Cells("aseguradoraId").Value = CStr(oPacientes.ePacienteSeleccionado.PacienteAseguradoraId)
-                        .CurrentRow.Cells("medicoPreferidoId").Value = CStr(oPacientes.ePacienteSeleccionado.PacienteMedicoId)
+                        .CurrentRow.Cells("AseguradoraId").Value = CStr(oPacientes.ePacienteSeleccionado.PacienteAseguradoraId)
+                        .CurrentRow.Cells("MedicoPreferidoId").Value = CStr(oPacientes.ePacienteSeleccionado.PacienteMedicoId)
                     End If
 
                 End If ' ES CITA O NOTA??
@@ -370,7 +370,7 @@ Partial Public Class FormAgenda
 
             ' ACTUALIZAR FILA EN LA AGENDA, COLOR Y ESTADO
             With DGV
-                .Rows(LabelIndiceFila.Text).Cells("ID_documento").Value = idFactura
+                .Rows(LabelIndiceFila.Text).Cells("id_documento").Value = idFactura
                 ' State 4 is the invoiced state. estadoFinal, the llego image index, its Tag and
                 ' the colour must all be set together so the row stays consistent.
                 ActualizarEstado(LabelCitaId.Text, 4, False)
@@ -416,7 +416,7 @@ Partial Public Class FormAgenda
         End If
 
         ' COMPROBAR SI HAY NOMBRE DE PACIENTE A CITAR
-        If (idcita > 0 And CStr(DGV.CurrentRow.Cells("EstadoFinal").Value) = "NOTA") AndAlso DGV.CurrentRow.Cells("paciente").Value IsNot Nothing Then
+        If (idcita > 0 And CStr(DGV.CurrentRow.Cells("estadoFinal").Value) = "NOTA") AndAlso DGV.CurrentRow.Cells("paciente").Value IsNot Nothing Then
 
             ' ... y si la cadena de paciente está en el formato adecuado (separada por "," y con dos subcadenas (apellidos-nombre)
             Dim listaNombrePaciente() As String = DGV.CurrentRow.Cells("paciente").Value.ToString.Split(",")
@@ -437,7 +437,7 @@ Partial Public Class FormAgenda
 
                 ' State 0 is applied to every state cell, Tag and LED icon together, so the row
                 ' matches a freshly booked appointment.
-                DGV.CurrentRow.Cells("EstadoFinal").Value = "0"
+                DGV.CurrentRow.Cells("estadoFinal").Value = "0"
                 DGV.CurrentRow.Cells("estadoModoCitacion").Value = "0"
                 DGV.CurrentRow.Cells("llego").Tag = "0"
                 DGV.CurrentRow.Cells("llego").Value = ImageList1.Images(0)
@@ -455,7 +455,7 @@ Partial Public Class FormAgenda
                 aFragmentoCita.Add(DGV.CurrentRow.Cells("paciente").Value, "5")
                 aFragmentoCita.Add(DGV.CurrentRow.Cells("telefono").Value, "6")
                 aFragmentoCita.Add(DGV.CurrentRow.Cells("movil").Value, "7")
-                aFragmentoCita.Add(DGV.CurrentRow.Cells("motivoc").Value, "8")
+                aFragmentoCita.Add(DGV.CurrentRow.Cells("motivoC").Value, "8")
                 aFragmentoCita.Add("+ ALTA", "9")
 
                 oAgenda.SalvarCitaTXT(aFragmentoCita)

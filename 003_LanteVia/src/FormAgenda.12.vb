@@ -15,13 +15,13 @@ Partial Public Class FormAgenda
         Dim Sexo As String = ""
         Dim noExisteFichaPaciente As Boolean = False
 
-        If DGV.CurrentRow.Cells("IDCita").Value Is Nothing Then
+        If DGV.CurrentRow.Cells("idcita").Value Is Nothing Then
             Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
         ' Rows with no appointment id, whether Nothing or 0, get no certificate.
-        If CType(DGV.CurrentRow.Cells("IDCita").Value, Integer) = 0 Then
+        If CType(DGV.CurrentRow.Cells("idcita").Value, Integer) = 0 Then
             Me.Cursor = Cursors.Default
             Exit Sub
         End If

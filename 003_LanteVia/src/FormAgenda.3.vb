@@ -285,14 +285,14 @@ Partial Public Class FormAgenda
             End If
 
             If IsDBNull(rowBD("AseguradoraId")) Then
-                datagrid1.Rows.Item(nRow).Cells("aseguradoraId").Value = "0"
+                datagrid1.Rows.Item(nRow).Cells("AseguradoraId").Value = "0"
             Else
-                datagrid1.Rows.Item(nRow).Cells("aseguradoraId").Value = rowBD("AseguradoraId").ToString
+                datagrid1.Rows.Item(nRow).Cells("AseguradoraId").Value = rowBD("AseguradoraId").ToString
             End If
             If IsDBNull(rowBD("MedicoPreferidoId")) Then
-                datagrid1.Rows.Item(nRow).Cells("medicoPreferidoId").Value = "0"
+                datagrid1.Rows.Item(nRow).Cells("MedicoPreferidoId").Value = "0"
             Else
-                datagrid1.Rows.Item(nRow).Cells("medicoPreferidoId").Value = rowBD("MedicoPreferidoId").ToString
+                datagrid1.Rows.Item(nRow).Cells("MedicoPreferidoId").Value = rowBD("MedicoPreferidoId").ToString
             End If
 
             datagrid1.Rows.Item(nRow).Cells("PrimeraVez").Value = rowBD("PrimeraVez").ToString

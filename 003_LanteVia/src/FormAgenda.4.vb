@@ -223,9 +223,9 @@ Partial Public Class FormAgenda
         ' "aseguradoraId" below refer to the same column, as do "IDcita" and "idcita". Renaming
         ' any hidden column breaks every handler that reads it by name.
         DGV.Columns.Add("AseguradoraId", "aseguradoraId")
-        DGV.Columns("aseguradoraId").Visible = False
+        DGV.Columns("AseguradoraId").Visible = False
         DGV.Columns.Add("MedicoPreferidoId", "medicoPreferidoId")
-        DGV.Columns("medicoPreferidoId").Visible = False
+        DGV.Columns("MedicoPreferidoId").Visible = False
 
 
         DGV.Columns.Add("PrimeraVez", "PrimeraVez")
@@ -257,7 +257,7 @@ Partial Public Class FormAgenda
         Dim esOK As Boolean
         esOK = False
 
-        If IsNumeric(fila.Cells("IDcita").Value) AndAlso CInt(fila.Cells("IDcita").Value) > 0 Then
+        If IsNumeric(fila.Cells("idcita").Value) AndAlso CInt(fila.Cells("idcita").Value) > 0 Then
             Dim consulta As String
             Dim parametros As Dictionary(Of String, Object)
 
@@ -266,7 +266,7 @@ Partial Public Class FormAgenda
 
             consulta = "DELETE * FROM Agenda_Citacion WHERE IDcita=@IDcita"
             parametros = New Dictionary(Of String, Object)
-            parametros.Add("@IDcita", CInt(fila.Cells("IDcita").Value))
+            parametros.Add("@IDcita", CInt(fila.Cells("idcita").Value))
 
             If claseBD.EjecutarComando(ccLanteVia, consulta, parametros, False) > 0 Then
                 ' A row whose patient is exactly "''" is deleted but not written to the text log.
@@ -284,7 +284,7 @@ Partial Public Class FormAgenda
                     unaCita.Add(fila.Cells("paciente").Value, "5")
                     unaCita.Add(fila.Cells("telefono").Value, "6")
                     unaCita.Add(fila.Cells("movil").Value, "7")
-                    unaCita.Add(fila.Cells("motivoc").Value, "8")
+                    unaCita.Add(fila.Cells("motivoC").Value, "8")
                     unaCita.Add("- BAJA", "9")
                     mClaseAgenda.SalvarCitaTXT(unaCita)
                 End If
@@ -453,8 +453,8 @@ Partial Public Class FormAgenda
                 Case "estadoModoCitacion"
                     If Not esNota Then
                         Me.Cursor = Cursors.WaitCursor
-                        If Not IsNothing(rejilla.CurrentRow.Cells("idCita").Value) And IsNumeric(rejilla.CurrentRow.Cells("idCita").Value) Then
-                            idCita = CInt(rejilla.CurrentRow.Cells("idCita").Value)
+                        If Not IsNothing(rejilla.CurrentRow.Cells("idcita").Value) And IsNumeric(rejilla.CurrentRow.Cells("idcita").Value) Then
+                            idCita = CInt(rejilla.CurrentRow.Cells("idcita").Value)
                         End If
                         If idCita > 0 Then
                             Dim seleccionador As New FormSeleccionador
@@ -490,8 +490,8 @@ Partial Public Class FormAgenda
             If CStr(.CurrentRow.Cells("estadoFinal").Value) <> "NOTA" Then
                 Dim idCita As Integer = 0
                 ' A non-numeric id is passed as 0.
-                If IsNumeric(.CurrentRow.Cells("idCita").Value) Then
-                    idCita = CInt(.CurrentRow.Cells("idCita").Value)
+                If IsNumeric(.CurrentRow.Cells("idcita").Value) Then
+                    idCita = CInt(.CurrentRow.Cells("idcita").Value)
                 End If
 
                 Dim formularioCita As New FormCita
@@ -503,8 +503,8 @@ Partial Public Class FormAgenda
                 End If
                 formularioCita.titularAgendaNombre = titularAgendaNombreCorto
                 ' CInt turns an empty (Nothing) cell into 0, but a DBNull value here would throw.
-                formularioCita.EntidadCita.AseguradoraId = CInt(.CurrentRow.Cells("aseguradoraId").Value)
-                formularioCita.EntidadCita.MedicoPreferidoId = CInt(.CurrentRow.Cells("medicoPreferidoId").Value)
+                formularioCita.EntidadCita.AseguradoraId = CInt(.CurrentRow.Cells("AseguradoraId").Value)
+                formularioCita.EntidadCita.MedicoPreferidoId = CInt(.CurrentRow.Cells("MedicoPreferidoId").Value)
                 formularioCita.EntidadCita.EsMedico = titularAgendaEsMedico
                 formularioCita.EntidadCita.Medico = C_Medico
                 formularioCita.EntidadCita.Fecha = _vFechaSel

@@ -26,8 +26,8 @@ Partial Public Class FormAgenda
             Dim idCita As Integer = 0
             ' idCita stays 0 when the cell is empty or not numeric. In the paciente column, 0
             ' sends the row to NuevaCita instead of an update.
-            If Not IsNothing(dgvCell.CurrentRow.Cells("idCita").Value) And IsNumeric(dgvCell.CurrentRow.Cells("idCita").Value) Then
-                idCita = CInt(dgvCell.CurrentRow.Cells("idCita").Value)
+            If Not IsNothing(dgvCell.CurrentRow.Cells("idcita").Value) And IsNumeric(dgvCell.CurrentRow.Cells("idcita").Value) Then
+                idCita = CInt(dgvCell.CurrentRow.Cells("idcita").Value)
             End If
             Select Case dgvCell.Columns(e.ColumnIndex).Name
                 Case "paciente"
@@ -90,8 +90,8 @@ Partial Public Class FormAgenda
                                             Else
                                                 mvColSalvarCita.Add(String.Empty, "7")
                                             End If
-                                            If Not IsDBNull(dgvCell.CurrentRow.Cells("motivoc").Value) Then
-                                                Dim tmp As String = dgvCell.CurrentRow.Cells("motivoc").Value
+                                            If Not IsDBNull(dgvCell.CurrentRow.Cells("motivoC").Value) Then
+                                                Dim tmp As String = dgvCell.CurrentRow.Cells("motivoC").Value
                                                 mvColSalvarCita.Add(tmp, "8")
                                             Else
                                                 mvColSalvarCita.Add(String.Empty, "8")
@@ -113,7 +113,7 @@ Partial Public Class FormAgenda
                             End If
                         End If
                     End If
-                ' Cells("motivoc") elsewhere in this code reaches the same column, because
+                ' Cells("motivoC") elsewhere in this code reaches the same column, because
                 ' DataGridView column lookup by name ignores case.
                 Case "motivoC"
                     Dim tmp As String = ""
@@ -140,8 +140,8 @@ Partial Public Class FormAgenda
                         Else
                             mvColSalvarCita.Add(String.Empty, "7")
                         End If
-                        If Not IsDBNull(dgvCell.CurrentRow.Cells("motivoc").Value) Then
-                            Dim tmp2 As String = dgvCell.CurrentRow.Cells("motivoc").Value
+                        If Not IsDBNull(dgvCell.CurrentRow.Cells("motivoC").Value) Then
+                            Dim tmp2 As String = dgvCell.CurrentRow.Cells("motivoC").Value
                             mvColSalvarCita.Add(tmp2, "8")
                         Else
                             mvColSalvarCita.Add(String.Empty, "8")
@@ -174,8 +174,8 @@ Partial Public Class FormAgenda
                         Else
                             mvColSalvarCita.Add(String.Empty, "7")
                         End If
-                        If Not IsDBNull(dgvCell.CurrentRow.Cells("motivoc").Value) Then
-                            Dim tmp2 As String = dgvCell.CurrentRow.Cells("motivoc").Value
+                        If Not IsDBNull(dgvCell.CurrentRow.Cells("motivoC").Value) Then
+                            Dim tmp2 As String = dgvCell.CurrentRow.Cells("motivoC").Value
                             mvColSalvarCita.Add(tmp2, "8")
                         Else
                             mvColSalvarCita.Add(String.Empty, "8")
@@ -211,8 +211,8 @@ Partial Public Class FormAgenda
                             Else
                                 mvColSalvarCita.Add(String.Empty, "7")
                             End If
-                            If Not IsDBNull(dgvCell.CurrentRow.Cells("motivoc").Value) Then
-                                Dim tmp2 As String = dgvCell.CurrentRow.Cells("motivoc").Value
+                            If Not IsDBNull(dgvCell.CurrentRow.Cells("motivoC").Value) Then
+                                Dim tmp2 As String = dgvCell.CurrentRow.Cells("motivoC").Value
                                 mvColSalvarCita.Add(tmp2, "8")
                             Else
                                 mvColSalvarCita.Add(String.Empty, "8")
@@ -306,8 +306,8 @@ Salir:
                                         Else
                                             mvColSalvarCita.Add(String.Empty, "7")
                                         End If
-                                        If Not IsDBNull(dgvActual.CurrentRow.Cells("motivoc").Value) Then
-                                            mvColSalvarCita.Add(dgvActual.CurrentRow.Cells("motivoc").Value.ToString, "8")
+                                        If Not IsDBNull(dgvActual.CurrentRow.Cells("motivoC").Value) Then
+                                            mvColSalvarCita.Add(dgvActual.CurrentRow.Cells("motivoC").Value.ToString, "8")
                                         Else
                                             mvColSalvarCita.Add(String.Empty, "8")
                                         End If
@@ -406,7 +406,7 @@ Salir:
                 ' turning DBNull into an empty string.
                 mvColSalvarCita.Add(dgvr.Cells("telefono").Value, "6")
                 mvColSalvarCita.Add(dgvr.Cells("movil").Value, "7")
-                mvColSalvarCita.Add(dgvr.Cells("motivoc").Value, "8")
+                mvColSalvarCita.Add(dgvr.Cells("motivoC").Value, "8")
                 mvColSalvarCita.Add("+ ACTUALIZACION ESTADO CITACION", "9")
                 cCita.SalvarCitaTXT(mvColSalvarCita)
 

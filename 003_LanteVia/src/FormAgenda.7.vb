@@ -42,7 +42,7 @@ Partial Public Class FormAgenda
                 Case DgvColumnaColorLed
                     ' The LED menu needs exactly one selected row that holds a real appointment
                     ' and not a note; otherwise no menu is shown for this column.
-                    If grid.SelectedRows.Count = 1 AndAlso (idcita > 0 And CStr(grid.CurrentRow.Cells("EstadoFinal").Value) <> "NOTA") Then
+                    If grid.SelectedRows.Count = 1 AndAlso (idcita > 0 And CStr(grid.CurrentRow.Cells("estadoFinal").Value) <> "NOTA") Then
                         grid.ContextMenuStrip = ContextMenuLed
 
                         Exit Sub
@@ -51,7 +51,7 @@ Partial Public Class FormAgenda
                 Case DgvColumnaLlega
                     ' The arrival menu follows the same rule as the LED menu: one selected row, a
                     ' real appointment, not a note.
-                    If grid.SelectedRows.Count = 1 AndAlso (idcita > 0 And CStr(grid.CurrentRow.Cells("EstadoFinal").Value) <> "NOTA") Then
+                    If grid.SelectedRows.Count = 1 AndAlso (idcita > 0 And CStr(grid.CurrentRow.Cells("estadoFinal").Value) <> "NOTA") Then
                         grid.ContextMenuStrip = ContextMenuStripLlego
                         Exit Sub
                     End If
@@ -302,9 +302,9 @@ Partial Public Class FormAgenda
         ' by time.
         For Each fila As DataGridViewRow In grid.SelectedRows
             'UNA MULTICITA, O YA CITADA, ES UN PROBLEMA SI SE SELECCIONA PARA MULTICITAR
-            If IsNumeric(fila.Cells("IDcita").Value) Then
+            If IsNumeric(fila.Cells("idcita").Value) Then
                 ' Any row already holding an appointment blocks the range; notes do not block it.
-                If CInt(fila.Cells("IDcita").Value) > 0 And CStr(fila.Cells("estadoFinal").Value) <> "NOTA" Then
+                If CInt(fila.Cells("idcita").Value) > 0 And CStr(fila.Cells("estadoFinal").Value) <> "NOTA" Then
                     MsgBox("La selección de filas incluye al menos una hora asignada.", vbCritical, "Error en la multiselección")
                     grid.ClearSelection()
                     grid.ContextMenuStrip = Nothing
@@ -342,7 +342,7 @@ Partial Public Class FormAgenda
         If Fila.Cells("paciente").ReadOnly = True Then Fila.Cells("paciente").ReadOnly = False
         Fila.Cells("paciente").Value = ""
         Fila.Cells("motivoC").Value = ""
-        Fila.Cells("idCita").Value = "0"
+        Fila.Cells("idcita").Value = "0"
         Fila.Cells("cp").Value = ""
         Fila.Cells("estadoFinal").Value = ""
         Fila.Cells("telefono").Value = ""
@@ -388,7 +388,7 @@ Partial Public Class FormAgenda
         strPaciente = DGV.CurrentRow.Cells("paciente").Value
         strHora = DGV.CurrentRow.Cells("hora").Value
 
-        If CStr(DGV.CurrentRow.Cells("EstadoFinal").Value) <> "NOTA" Then
+        If CStr(DGV.CurrentRow.Cells("estadoFinal").Value) <> "NOTA" Then
             sQue = "cita"
         Else
             sQue = "nota"
@@ -399,11 +399,11 @@ Partial Public Class FormAgenda
         'id de cita
         Dim idcita As Integer = 0
 
-        If Not IsNumeric(DGV.CurrentRow.Cells("IDcita").Value) Then
+        If Not IsNumeric(DGV.CurrentRow.Cells("idcita").Value) Then
             MsgBox("No es posible borrar la " & sQue & " de las " & strHora & " ya que su identificador no es válido.", vbInformation)
             Exit Sub
         Else
-            idcita = CInt(DGV.CurrentRow.Cells("IDcita").Value)
+            idcita = CInt(DGV.CurrentRow.Cells("idcita").Value)
         End If
 
         Cursor = Cursors.WaitCursor
@@ -488,7 +488,7 @@ Partial Public Class FormAgenda
         ppAgenda.cp = DGV.CurrentRow.Cells("cp").Value
         ppAgenda.Id_documento = 0  'no se copia también el documento,sería dejar un duplicado
         ppAgenda.Paciente = DGV.CurrentRow.Cells("paciente").Value
-        ppAgenda.MotivoC = DGV.CurrentRow.Cells("MotivoC").Value
+        ppAgenda.MotivoC = DGV.CurrentRow.Cells("motivoC").Value
         ' Setting the action to "copiar" means a later copy will not show the pending-cut warning
         ' again.
         ppAgenda.Accion = "copiar"
@@ -497,11 +497,11 @@ Partial Public Class FormAgenda
         ppAgenda.Movil = DGV.CurrentRow.Cells("movil").Value
         ' Only the note state survives the copy; any other final state becomes "0", so the pasted
         ' entry starts as a fresh appointment.
-        ppAgenda.EstadoFinal = If(CStr(DGV.CurrentRow.Cells("EstadoFinal").Value) = "NOTA", "NOTA", "0")
+        ppAgenda.EstadoFinal = If(CStr(DGV.CurrentRow.Cells("estadoFinal").Value) = "NOTA", "NOTA", "0")
         ppAgenda.ColorLed = 0  'no se copia el color del led
         ppAgenda.TipoConsulta = DGV.CurrentRow.Cells("tipoConsulta").Value
 
-        If crearColumnaNotasCortas Then ppAgenda.NotaCorta = DGV.CurrentRow.Cells("NotaCorta").Value Else ppAgenda.NotaCorta = ""
+        If crearColumnaNotasCortas Then ppAgenda.NotaCorta = DGV.CurrentRow.Cells("notaCorta").Value Else ppAgenda.NotaCorta = ""
         ppAgenda.EstadoModoCitacion = 0 'no se copia el estado del modo de citacion de la cita origen al de la copia
         ppAgenda.AseguradoraId = DGV.CurrentRow.Cells("AseguradoraId").Value
         ppAgenda.MedicoPreferidoId = DGV.CurrentRow.Cells("MedicoPreferidoId").Value

@@ -16,13 +16,13 @@ Partial Public Class FormAgenda
             DGV.CurrentRow.Cells("ColorLedBtn").Style.BackColor = Color.FromArgb(255, 128, 128)
         End If
         DGV.CurrentRow.Cells("paciente").Value = ppAgenda.Paciente
-        DGV.CurrentRow.Cells("MotivoC").Value = ppAgenda.MotivoC
-        DGV.CurrentRow.Cells("idCita").Value = "0"
+        DGV.CurrentRow.Cells("motivoC").Value = ppAgenda.MotivoC
+        DGV.CurrentRow.Cells("idcita").Value = "0"
         DGV.CurrentRow.Cells("notas").Value = ppAgenda.Notas
 
         DGV.CurrentRow.Cells("telefono").Value = ppAgenda.Telefono
         DGV.CurrentRow.Cells("movil").Value = ppAgenda.Movil
-        DGV.CurrentRow.Cells("EstadoFinal").Value = ppAgenda.EstadoFinal
+        DGV.CurrentRow.Cells("estadoFinal").Value = ppAgenda.EstadoFinal
         DGV.CurrentRow.Cells("ColorLedBtn").Tag = ppAgenda.ColorLed
         DGV.CurrentRow.Cells("tipoConsulta").Value = ppAgenda.TipoConsulta
         If crearColumnaNotasCortas Then
@@ -41,12 +41,12 @@ Partial Public Class FormAgenda
             DGV.CurrentRow.Cells("cp").Value = Nothing
             DGV.CurrentRow.Cells("id_documento").Value = "0"
             DGV.CurrentRow.Cells("paciente").Value = Nothing
-            DGV.CurrentRow.Cells("MotivoC").Value = Nothing
-            DGV.CurrentRow.Cells("idCita").Value = "0"
+            DGV.CurrentRow.Cells("motivoC").Value = Nothing
+            DGV.CurrentRow.Cells("idcita").Value = "0"
             DGV.CurrentRow.Cells("notas").Value = Nothing
             DGV.CurrentRow.Cells("telefono").Value = Nothing
             DGV.CurrentRow.Cells("movil").Value = Nothing
-            DGV.CurrentRow.Cells("EstadoFinal").Value = Nothing
+            DGV.CurrentRow.Cells("estadoFinal").Value = Nothing
             DGV.CurrentRow.Cells("ColorLedBtn").Tag = Nothing
             DGV.CurrentRow.Cells("tipoConsulta").Value = Nothing
             DGV.CurrentRow.Cells("ColorLedBtn").Style.BackColor = Color.White
@@ -114,21 +114,21 @@ Partial Public Class FormAgenda
             Exit Sub
         End If
 
-        Dim idCita As Integer = CType(DGV.CurrentRow.Cells("IDcita").Value, Integer)
+        Dim idCita As Integer = CType(DGV.CurrentRow.Cells("idcita").Value, Integer)
         ppAgenda.cp = DGV.CurrentRow.Cells("cp").Value
         ppAgenda.Accion = "cortar"
-        ppAgenda.Id_documento = DGV.CurrentRow.Cells("Id_documento").Value
+        ppAgenda.Id_documento = DGV.CurrentRow.Cells("id_documento").Value
         ppAgenda.Paciente = CStr(DGV.CurrentRow.Cells("paciente").Value)
-        ppAgenda.MotivoC = CStr(DGV.CurrentRow.Cells("MotivoC").Value)
+        ppAgenda.MotivoC = CStr(DGV.CurrentRow.Cells("motivoC").Value)
         ppAgenda.Notas = CStr(DGV.CurrentRow.Cells("notas").Value)
 
         ppAgenda.Telefono = CStr(DGV.CurrentRow.Cells("telefono").Value)
         ppAgenda.Movil = CStr(DGV.CurrentRow.Cells("movil").Value)
-        ppAgenda.EstadoFinal = CStr(DGV.CurrentRow.Cells("EstadoFinal").Value)
-        ppAgenda.TipoConsulta = CStr(DGV.CurrentRow.Cells("TipoConsulta").Value)
+        ppAgenda.EstadoFinal = CStr(DGV.CurrentRow.Cells("estadoFinal").Value)
+        ppAgenda.TipoConsulta = CStr(DGV.CurrentRow.Cells("tipoConsulta").Value)
         ppAgenda.ColorLed = DGV.CurrentRow.Cells("ColorLedBtn").Tag
         If crearColumnaNotasCortas Then
-            ppAgenda.NotaCorta = CStr(DGV.CurrentRow.Cells("NotaCorta").Value)
+            ppAgenda.NotaCorta = CStr(DGV.CurrentRow.Cells("notaCorta").Value)
         Else
             ppAgenda.NotaCorta = ""
         End If
@@ -296,8 +296,8 @@ Partial Public Class FormAgenda
         Dim idCita As Integer = 0
 
         With DGV
-            If IsNumeric(.CurrentRow.Cells("IDcita").Value) Then
-                idCita = .CurrentRow.Cells("IDcita").Value
+            If IsNumeric(.CurrentRow.Cells("idcita").Value) Then
+                idCita = .CurrentRow.Cells("idcita").Value
             End If
 
             ' IDcita 0 means an empty slot with no patient to open.
@@ -461,8 +461,8 @@ Partial Public Class FormAgenda
         ' Any selected slot holding a real appointment (idCita > 0 and not a "NOTA") blocks the
         ' whole deletion, so nothing is deleted partially.
         For Each _Dgvr In DGV.SelectedRows
-            If IsNumeric(_Dgvr.Cells("idCita").Value) Then
-                If CInt(_Dgvr.Cells("idCita").Value) > 0 And CStr(_Dgvr.Cells("EstadoFinal").Value) <> "NOTA" Then
+            If IsNumeric(_Dgvr.Cells("idcita").Value) Then
+                If CInt(_Dgvr.Cells("idcita").Value) > 0 And CStr(_Dgvr.Cells("estadoFinal").Value) <> "NOTA" Then
                     If DGV.SelectedRows.Count > 1 Then
                         msg = "No es posible borrar el intervalo seleccionado porque al menos una de las horas tiene asignada una cita."
                     Else
@@ -517,8 +517,8 @@ Partial Public Class FormAgenda
         ' Rows that reach this loop with IDcita > 0 can only be notes, because real appointments
         ' were rejected above. Rows with IDcita 0 have nothing to delete.
         For Each _Dgvr In DGV.SelectedRows
-            If IsNumeric(_Dgvr.Cells("IDcita").Value) Then
-                If CInt(_Dgvr.Cells("IDcita").Value) > 0 Then
+            If IsNumeric(_Dgvr.Cells("idcita").Value) Then
+                If CInt(_Dgvr.Cells("idcita").Value) > 0 Then
                     _BorrarCitaBaseDatos(_Dgvr)
                     _BorrarCitaDBG(_Dgvr)
                 End If
@@ -605,13 +605,13 @@ Partial Public Class FormAgenda
 
     Private Sub MenBorrarUno_Click(sender As Object, e As EventArgs) Handles MenBorrarUno.Click
 
-        If Not IsNumeric(DGV.CurrentRow.Cells("IDcita").Value) Then
+        If Not IsNumeric(DGV.CurrentRow.Cells("idcita").Value) Then
             MsgBox("No es posible borrar el registro ya que su identificador no es válido.", MsgBoxStyle.Information)
             Exit Sub
         End If
         ' Read as Long after the IsNumeric check, so a non-numeric id never reaches the
         ' conversion.
-        Dim _IDcita As Long = CLng(DGV.CurrentRow.Cells("IDcita").Value)
+        Dim _IDcita As Long = CLng(DGV.CurrentRow.Cells("idcita").Value)
 
         ' fila > 0 marks a secondary slot of a multi-slot visit. The message tells users to delete
         ' the start hour instead.

@@ -186,7 +186,7 @@ Partial Public Class FormAgenda
     Private Sub ToolStripMenuItemInicial_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemInicial.Click
         Dim idcita As Integer = 0
         ' Rows marked "NOTA" are blocked slots, not appointments, so they take no state change.
-        If CStr(DGV.CurrentRow.Cells("EstadoFinal").Value) <> "NOTA" Then
+        If CStr(DGV.CurrentRow.Cells("estadoFinal").Value) <> "NOTA" Then
             If IsNumeric(DGV.CurrentRow.Cells("idcita").Value) Then
                 idcita = DGV.CurrentRow.Cells("idcita").Value
             End If
@@ -203,7 +203,7 @@ Partial Public Class FormAgenda
 
     Private Sub ToolStripMenuItemEspera_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemEspera.Click
         Dim idcita As Integer = 0
-        If CStr(DGV.CurrentRow.Cells("EstadoFinal").Value) <> "NOTA" Then
+        If CStr(DGV.CurrentRow.Cells("estadoFinal").Value) <> "NOTA" Then
             If IsNumeric(DGV.CurrentRow.Cells("idcita").Value) Then
                 idcita = DGV.CurrentRow.Cells("idcita").Value
             End If
@@ -215,7 +215,7 @@ Partial Public Class FormAgenda
     End Sub
 
     Private Sub ToolStripMenuItemConsulta_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemConsulta.Click
-        If CStr(DGV.CurrentRow.Cells("EstadoFinal").Value) <> "NOTA" Then
+        If CStr(DGV.CurrentRow.Cells("estadoFinal").Value) <> "NOTA" Then
             ' The llego cell's Tag holds the state number as text (see ActualizarEstado); a
             ' missing Tag converts to 0.
             Dim estadoFilaActual As Byte = DGV.CurrentRow.Cells("llego").Tag
@@ -269,7 +269,7 @@ Partial Public Class FormAgenda
     End Sub
 
     Private Sub ToolStripMenuItemCobrar_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemCobrar.Click
-        If CStr(DGV.CurrentRow.Cells("EstadoFinal").Value) <> "NOTA" Then
+        If CStr(DGV.CurrentRow.Cells("estadoFinal").Value) <> "NOTA" Then
             Dim cp As Integer = 0
             If IsNumeric(DGV.CurrentRow.Cells("cp").Value) Then
                 cp = DGV.CurrentRow.Cells("cp").Value
@@ -289,7 +289,7 @@ Partial Public Class FormAgenda
                     Dim c As New ClaseAgenda
                     ' A value above 0 means the billing application already has this appointment
                     ' as billed; billing again needs a Yes from the user.
-                    Dim est As Integer = c.CitaFacturada(DGV.CurrentRow.Cells("IDcita").Value)
+                    Dim est As Integer = c.CitaFacturada(DGV.CurrentRow.Cells("idcita").Value)
                     If est > 0 Then
                         If MsgBox("La cita seleccionada figura como facturada en " + nombreAppFacturacion + ". ¿Desea volver a facturar?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Atención") = MsgBoxResult.No Then
                             Exit Sub
@@ -343,7 +343,7 @@ Partial Public Class FormAgenda
             ' The row index, appointment id and patient code are kept in labels on the panel,
             ' together with the patient details shown in it.
             LabelIndiceFila.Text = DGV.CurrentRow.Index
-            LabelCitaId.Text = DGV.CurrentRow.Cells("IDcita").Value
+            LabelCitaId.Text = DGV.CurrentRow.Cells("idcita").Value
             LabelPacienteCP.Text = pacienteDocumento.EntidadPaciente.PacienteCp
             TexNIF.Text = pacienteDocumento.EntidadPaciente.PacienteNif
             TexNombre.Text = pacienteDocumento.EntidadPaciente.PacienteApellidos + " " + pacienteDocumento.EntidadPaciente.PacienteNombre
@@ -402,7 +402,7 @@ Partial Public Class FormAgenda
             End If
 
             LabelIndiceFila.Text = DGV.CurrentRow.Index
-            LabelCitaId.Text = DGV.CurrentRow.Cells("IDcita").Value
+            LabelCitaId.Text = DGV.CurrentRow.Cells("idcita").Value
             LabelPacienteCP.Text = pacienteDocumento.EntidadPaciente.PacienteCp
             TexNIF.Text = pacienteDocumento.EntidadPaciente.PacienteNif
             TexNombre.Text = pacienteDocumento.EntidadPaciente.PacienteApellidos + " " + pacienteDocumento.EntidadPaciente.PacienteNombre

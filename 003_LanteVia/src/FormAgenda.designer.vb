@@ -615,6 +615,7 @@ Partial Class FormAgenda
         'ImageList1
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        If Me.ImageList1.Images.Count = 0 Then Me.ImageList1.Images.AddRange(Enumerable.Range(0, 11).Select(Function(i) CType(New System.Drawing.Bitmap(16, 16), System.Drawing.Image)).ToArray()) ' Mono cannot read the resx image strip: 11 blank state images stand in
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "estado_inicial.png")
         Me.ImageList1.Images.SetKeyName(1, "estado_espera.png")

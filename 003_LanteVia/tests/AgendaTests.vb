@@ -1,5 +1,7 @@
+Imports System.Globalization
 Imports System.IO
 Imports System.Reflection
+Imports System.Threading
 
 ''' <summary>
 ''' Pruebas de la agenda (issue 11): cada una recorre un trabajo de la agenda a través de las clases
@@ -8,7 +10,6 @@ Imports System.Reflection
 ''' LanteViaInicial.sql. El titular de agenda 1 tiene una plantilla de lunes a viernes de 09:00 a
 ''' 10:00 cada 15 minutos.
 ''' </summary>
-<Collection("LanteVia")>
 Public Class AgendaTests
     Implements IDisposable
 
@@ -19,6 +20,7 @@ Public Class AgendaTests
     Private ReadOnly formularios As New List(Of Form)
 
     Public Sub New()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
         carpeta = Path.Combine(Path.GetTempPath(), "agenda_" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(carpeta)
         Directory.CreateDirectory(carpeta & "Justificantes")
@@ -29,18 +31,18 @@ Public Class AgendaTests
             lunes = lunes.AddDays(1)
         Loop
 
-        Sqlite(File.ReadAllText(BuscarFichero("003_LanteVia/src/BBDD/LanteViaInicial.sql")))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LanteViaInicial.accdb"), baseDatos)
         Sqlite("UPDATE Usuarios SET Nombre='DRA. LOPEZ', NombreCorto='DRA.LOPEZ', Iniciales='DL', EjecutarPrograma=1, EsMedico=1, TieneAgenda=1, Activo=1 WHERE Id=1;" &
                "UPDATE Usuarios SET Nombre='RECEPCION', NombreCorto='RECEPCION', Iniciales='RC', EjecutarPrograma=1, EsAdministrador=1, TieneAgenda=1, Activo=1 WHERE Id=2;" &
                "INSERT INTO Agenda_Plantillas (Id, Intervalo, Desde, Hasta, Operario, Dias, Huecos) VALUES (1, 15, '09:00', '10:00', 1, 'L,M,X,J,V', 0);" &
-               "INSERT INTO Agenda_Plantilla_Horas (Plantilla_ID, Hora, Estado) VALUES (1, '09:00', 'Disponible'), (1, '09:15', 'Disponible'), (1, '09:30', 'Disponible'), (1, '09:45', 'Disponible'), (1, '10:00', 'Disponible');" &
-               "INSERT INTO Paciente (cp, Nombre, Apellidos, NIF, Sexo, Telefono, Movil) VALUES (7, 'ANA', 'GARCIA', '12345678Z', 'M', '911111111', '611111111');")
+               "INSERT INTO Agenda_Plantilla_Horas (Plantilla_ID, Hora, Estado) VALUES (1, '09:00', 'Disponible'), (1, '09:15', 'Disponible'), (1, '09:30', 'Disponible'), (1, '09:45', 'Disponible'), (1, '10:00', 'Disponible');")
 
         ' Estado del programa tras el arranque (ModuleLanteVia.Main), dentro del periodo de demostración
         ccLanteVia = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & baseDatos & ";"
         carpetaDatosLanteVia = carpeta
         DScomun = New DataSet
-        claseBD = New ClassBD
+        ' El ClassBD propio de Sub Main es privado del módulo
+        GetType(ClassBD).Assembly.GetType("LanteVia.ModuleLanteVia").GetField("claseBD", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New ClassBD)
         pConfiguracion = New ClaseSetup
         pConfiguracion.CargarVertical()
         Assert.True(CargaUsuarios())
@@ -67,16 +69,6 @@ Public Class AgendaTests
     End Sub
 
 #Region "Utilidades"
-
-    Private Shared Function BuscarFichero(relativo As String) As String
-        Dim dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do While dir IsNot Nothing
-            Dim ruta As String = Path.Combine(dir.FullName, relativo)
-            If File.Exists(ruta) Then Return ruta
-            dir = dir.Parent
-        Loop
-        Throw New FileNotFoundException(relativo)
-    End Function
 
     ''' <summary>Ejecuta SQL directamente en la base de datos de la prueba (preparación y comprobación).</summary>
     Private Function Sqlite(sql As String) As String
@@ -107,6 +99,7 @@ Public Class AgendaTests
         Dim f As New FormAgenda
         f.C_Medico = 1
         f.FechaSel = dia
+        f.MdiParent = LanteVia.My.MyProject.Forms.FormMain
         formularios.Add(f)
         Assert.False(f.CargaFormulario())
         f.Show()
@@ -144,7 +137,7 @@ Public Class AgendaTests
     ''' </summary>
     Private Shared Function ConMensajes(accion As Action) As List(Of String)
         Dim titulos As New List(Of String)
-        Dim t As New Timer With {.Interval = 100}
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each m As Form In Application.OpenForms.Cast(Of Form).ToList
                                    If m.GetType.Name.Contains("MessageBox") Then

@@ -67,7 +67,7 @@ CREATE TABLE Agenda_Plantillas (
 -- unless set otherwise, so an unset value takes the default.
 CREATE TABLE Agenda_Plantilla_Horas (
   Id INTEGER PRIMARY KEY AUTOINCREMENT,
-  Plantilla_ID LONG DEFAULT 0,
+  Plantilla_Id LONG DEFAULT 0,
   Hora VARCHAR(10),
   Estado VARCHAR(20),
   Activo YESNO NOT NULL ON CONFLICT REPLACE DEFAULT 1
