@@ -121,6 +121,20 @@ Public Class AgendaTests
         r.Selected = True
     End Sub
 
+    ''' <summary>Pulsa un botón como el usuario (PerformClick solo actúa con el formulario principal visible).</summary>
+    Private Shared Sub Pulsar(boton As Button)
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(boton, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Esperar(condicion As Func(Of Boolean))
+        Dim limite As Date = Now.AddSeconds(5)
+        Do Until condicion() OrElse Now > limite
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+    End Sub
+
     Private Shared Function Llamar(objeto As Object, metodo As String, ParamArray argumentos() As Object) As Object
         Return objeto.GetType().GetMethod(metodo, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objeto, argumentos)
     End Function
@@ -176,13 +190,13 @@ Public Class AgendaTests
         formularios.Add(festivos)
         Assert.True(festivos.AñadirFestivo(lunes.AddDays(1), 1))
         Dim f As FormAgenda = AbrirAgenda(lunes)
-        f.BtnDiaMas.PerformClick()
+        Pulsar(f.BtnDiaMas)
         Assert.Contains(lunes.AddDays(2).Day & " de ", f.LabFecha.Text)
         ' Del viernes se pasa al lunes: sábado y domingo no tienen plantilla ni citas
-        f.BtnDiaMas.PerformClick() : f.BtnDiaMas.PerformClick()
-        f.BtnDiaMas.PerformClick()
+        Pulsar(f.BtnDiaMas) : Pulsar(f.BtnDiaMas)
+        Pulsar(f.BtnDiaMas)
         Assert.Contains(lunes.AddDays(7).Day & " de ", f.LabFecha.Text)
-        f.BtnDiaMenos.PerformClick()
+        Pulsar(f.BtnDiaMenos)
         Assert.Contains(lunes.AddDays(4).Day & " de ", f.LabFecha.Text)
     End Sub
 
@@ -190,7 +204,7 @@ Public Class AgendaTests
     Public Sub Refrescar_PresentaLasCitasGrabadasDesdeOtroPuesto()
         Dim f As FormAgenda = AbrirAgenda(lunes)
         NuevaCitaBD(lunes, "09:30", "PEREZ, LUIS")
-        f.BtnRefrescar.PerformClick()
+        Pulsar(f.BtnRefrescar)
         Assert.Equal("PEREZ, LUIS", Fila(f, "09:30").Cells("paciente").Value)
     End Sub
 
@@ -199,7 +213,7 @@ Public Class AgendaTests
         NuevaCitaBD(lunes, "09:00", "GARCIA, ANA", 7)
         Dim f As FormAgenda = AbrirAgenda(lunes)
         Assert.False(f.DGV.Columns("estadoModoCitacion").Visible)
-        f.ButtonPermutarModoAgenda.PerformClick()
+        Pulsar(f.ButtonPermutarModoAgenda)
         Assert.True(f.DGV.Columns("estadoModoCitacion").Visible)
         Assert.True(f.DGV.Columns("usuarioCita").Visible)
         Assert.Equal("NO CONFIRMADA", Fila(f, "09:00").Cells("estadoModoCitacion").Value)
@@ -235,7 +249,7 @@ Public Class AgendaTests
         f.TextBoxMotivo.Text = "REVISION"
         f.TextBoxMovil.Text = "611111111"
         f.CheckBoxPrimeraVez.Checked = True
-        f.ButtonAceptar.PerformClick()
+        Pulsar(f.ButtonAceptar)
         Assert.True(f.SeleccionOK)
         Assert.Equal(Fecha(lunes) & "|09:45|GARCIA, ANA|REVISION|611111111|1|0|0", Sqlite("SELECT Fecha, Hora, Nombre, motivoC, Movil, PrimeraVez, EstadoFinal, Fila FROM Agenda_Citacion;"))
     End Sub
@@ -327,7 +341,7 @@ Public Class AgendaTests
         Assert.Equal("09:30", f.LabelHora.Text)
         f.TextBoxMotivo.Text = "CONTROL"
         f.TextBoxNotas.Text = "Trae analítica"
-        f.ButtonAceptar.PerformClick()
+        Pulsar(f.ButtonAceptar)
         Assert.True(f.SeleccionOK)
         Assert.Equal("CONTROL|Trae analítica|7|2", Sqlite("SELECT motivoC, Notas, cp, idUsuarioUltimo FROM Agenda_Citacion WHERE IDCita=" & id & ";"))
     End Sub
@@ -384,7 +398,7 @@ Public Class AgendaTests
         Assert.Equal("2", Sqlite("SELECT EstadoFinal FROM Agenda_Citacion;"))
         Assert.Equal("7", Sqlite("SELECT IdSiguientePaciente FROM Usuarios WHERE Id=1;"))
         Assert.Equal("0", f.LabHanLLegado.Text)
-        f.BtnRefrescar.PerformClick()
+        Pulsar(f.BtnRefrescar)
         Assert.Equal("2", Fila(f, "09:15").Cells("llego").Tag)
     End Sub
 
@@ -398,7 +412,7 @@ Public Class AgendaTests
         ' Rosa se guarda como 0, el valor que al recargar se presenta en rosa
         f.ToolStripMenuItem7.PerformClick()
         Assert.Equal("0", Sqlite("SELECT ColorLed FROM Agenda_Citacion;"))
-        f.BtnRefrescar.PerformClick()
+        Pulsar(f.BtnRefrescar)
         Assert.Equal("0", Fila(f, "09:15").Cells("ColorLedBtn").Tag)
     End Sub
 
@@ -424,12 +438,12 @@ Public Class AgendaTests
     <Fact>
     Public Sub BloquearDiaYObservaciones_SeGuardanEnAgendaDia()
         Dim f As FormAgenda = AbrirAgenda(lunes)
-        f.ButtonBloquear.PerformClick()
+        Pulsar(f.ButtonBloquear)
         Assert.Equal("1|2", Sqlite("SELECT Bloqueada, BloqueadaUsuario FROM AgendaDia;"))
-        f.ButtonBloquear.PerformClick()
+        Pulsar(f.ButtonBloquear)
         Assert.Equal("0", Sqlite("SELECT Bloqueada FROM AgendaDia;"))
         f.TextBoxObservaciones.Text = "Llega tarde"
-        f.ButtonGrabarObservaciones.PerformClick()
+        Pulsar(f.ButtonGrabarObservaciones)
         Assert.Equal("1|Llega tarde", Sqlite("SELECT COUNT(*), Observaciones FROM AgendaDia;"))
     End Sub
 
@@ -460,9 +474,9 @@ Public Class AgendaTests
         p.TextBoxDesde.Text = "16:00"
         p.TextBoxHasta.Text = "17:00"
         p.ComboBoxIntervalo.SelectedItem = "30"
-        p.ButtonGenerarPlantilla.PerformClick()
+        Pulsar(p.ButtonGenerarPlantilla)
         Assert.Equal(3, p.DgvPlantilla.Rows.Count)
-        Dim mensajes = ConMensajes(Sub() p.ButtonGrabar.PerformClick())
+        Dim mensajes = ConMensajes(Sub() Pulsar(p.ButtonGrabar))
         Assert.Single(mensajes)
         Assert.Equal("S|16:00|17:00|30", Sqlite("SELECT Dias, Desde, Hasta, Intervalo FROM Agenda_Plantillas WHERE Id<>1;"))
         Assert.Equal("16:00,16:30,17:00", Sqlite("SELECT group_concat(Hora) FROM (SELECT Hora FROM Agenda_Plantilla_Horas WHERE Plantilla_ID<>1 ORDER BY Hora);"))
@@ -483,7 +497,7 @@ Public Class AgendaTests
     <Fact>
     Public Sub IntervaloExtra_SeAñadeALaPlantillaDelDiaAunqueElDiaEsteBloqueado()
         Dim f As FormAgenda = AbrirAgenda(lunes)
-        f.ButtonBloquear.PerformClick()
+        Pulsar(f.ButtonBloquear)
         Dim p As New FormPlantillaDia
         formularios.Add(p)
         p.Fecha = lunes
@@ -494,10 +508,10 @@ Public Class AgendaTests
         p.LabelDesde.Text = "17:00"
         p.LabelHasta.Text = "17:30"
         p.ComboBoxIntervalo.SelectedItem = "15"
-        p.ButtonGenerarPlantilla.PerformClick()
+        Pulsar(p.ButtonGenerarPlantilla)
         Assert.Equal("ACTUALIZADO", p.BorradoActualizado)
         Assert.Equal("1|0|1", Sqlite("SELECT Bloqueada, Plantilla, SubPlantilla FROM AgendaDia;"))
-        f.BtnRefrescar.PerformClick()
+        Pulsar(f.BtnRefrescar)
         Assert.Equal({"09:00", "09:15", "09:30", "09:45", "10:00", "17:00", "17:15", "17:30"}, f.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("hora").Value)).ToArray)
     End Sub
 
@@ -551,12 +565,12 @@ Public Class AgendaTests
         Dim r As KeyValuePair(Of Boolean, String) = New ClassPDF().JustificanteAsistencia("ANA GARCIA", "12345678Z", "M", lunes.ToShortDateString)
         Assert.True(r.Key)
         Assert.True(File.Exists(r.Value))
-        Dim psi As New ProcessStartInfo("pdftotext", """" & r.Value & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
+        Dim psi As New ProcessStartInfo("pdftotext", """" & r.Value.Replace("\", "/") & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
         Dim texto As String
         Using p As Process = Process.Start(psi)
             texto = p.StandardOutput.ReadToEnd
         End Using
-        Assert.Contains("JUSTIFICANTE ASISTENCIA CONSULTA", texto)
+        Assert.True(texto.Contains("JUSTIFICANTE ASISTENCIA CONSULTA"), texto)
         Assert.Contains("La paciente ANA GARCIA con DNI 12345678Z", texto)
     End Sub
 
@@ -569,7 +583,7 @@ Public Class AgendaTests
         Application.DoEvents()
         Assert.Equal(1, e.Dgv.Rows.Count)
         e.Dgv.CurrentCell = e.Dgv.Rows(0).Cells("Paciente")
-        e.ButtonCopiar.PerformClick()
+        Pulsar(e.ButtonCopiar)
         Dim f As FormAgenda = AbrirAgenda(lunes)
         Seleccionar(f, "09:30")
         f.MenPegarCita.PerformClick()
@@ -587,8 +601,19 @@ Public Class AgendaTests
         v.SqlStringInicial = "SELECT * FROM V_CITAS WHERE (FECHA>=@p1) AND (PACIENTE LIKE @p2)"
         v.listaParametros = New Dictionary(Of String, Object) From {{"@p1", Today}, {"@p2", "GAR%"}}
         v.NombreTabla = "V_CITAS"
+        v.Titulo = "CONSULTA DE CITAS"
+        v.AnchosColumnas = New Hashtable From {{"paciente", 300}, {"motivo", 250}, {"hora", 50}}
+        v.CamposEnLosQueBuscar = New Dictionary(Of String, String) From {{"PACIENTE", "CADENA"}, {"TITULAR", "CADENA"}, {"TELEFONO", "CADENA"}, {"MOVIL", "CADENA"}}
+        v.PanelFechasVisibles = True
+        v.FechaDesde = Today
+        v.FechaHasta = Nothing
+        v.CampoFecha = "FECHA"
+        v.CamposOcultos = New List(Of String) From {"c_medico"}
+        v.cadenaBuscar = "GAR"
+        v.OcultarFechaHasta = True
+        v.verRegistroSeleccionado = "CITA"
         v.Show()
-        Application.DoEvents()
+        Esperar(Function() v.DGV.Rows.Count > 0)
         Assert.Equal(1, v.DGV.Rows.Count)
         Assert.Equal("DRA.LOPEZ", v.DGV.Rows(0).Cells("TITULAR").Value)
         Assert.Equal("2", Sqlite(String.Format("SELECT COUNT(*) FROM V_CITAS WHERE FECHA BETWEEN '{0}' AND '{0}';", Fecha(lunes))))
@@ -614,9 +639,9 @@ Public Class AgendaTests
         f.Controls.Add(u)
         f.Show()
         u.Carga()
-        u.ButtonHoraMenosTres.PerformClick()
-        u.ButtonMinutosMenos.PerformClick()
-        u.ButtonOk.PerformClick()
+        Pulsar(u.ButtonHoraMenosTres)
+        Pulsar(u.ButtonMinutosMenos)
+        Pulsar(u.ButtonOk)
         Assert.Equal("22:57", u.HoraSeleccionada)
     End Sub
 
