@@ -87,14 +87,27 @@ Public Module ClasePrintDGV
         Return resp
     End Function
 
+    ''' <summary>
+    ''' Escribe el texto de una celda recortado a su rectángulo y centrado en altura.
+    ''' </summary>
+    Private Sub Escribir(g As Graphics, texto As String, fuente As Font, celda As RectangleF)
+        Dim alto As Single = g.MeasureString("Hg", fuente).Height
+        g.SetClip(celda)
+        g.DrawString(texto, fuente, Brushes.Black, celda.X + 2, celda.Y + (celda.Height - alto) / 2)
+        g.ResetClip()
+    End Sub
+
     Private Sub ImprimirPagina(sender As Object, e As PrintPageEventArgs)
 
-        Dim area As Rectangle = e.MarginBounds
+        ' La página se dibuja en puntos: texto y líneas coinciden así en cualquier impresora.
+        ' Los márgenes (centésimas de pulgada) se pasan a puntos.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        Dim m As Rectangle = e.MarginBounds
+        Dim area As New RectangleF(m.Left * 0.72F, m.Top * 0.72F, m.Width * 0.72F, m.Height * 0.72F)
         Dim fuente As New Font("Arial", TamañoFuente)
         Dim fuenteNegrita As New Font("Arial", TamañoFuente, FontStyle.Bold)
         Dim fuenteTitulo As New Font("Arial", TamañoFuente + 4, FontStyle.Bold)
-        Dim formato As New StringFormat With {.Trimming = StringTrimming.EllipsisCharacter, .FormatFlags = StringFormatFlags.NoWrap, .LineAlignment = StringAlignment.Center}
-        Dim altoFila As Single = fuente.GetHeight(e.Graphics) + 6
+        Dim altoFila As Single = e.Graphics.MeasureString("Hg", fuente).Height + 6
         Dim y As Single = area.Top
 
         numeroPagina += 1
@@ -104,7 +117,7 @@ Public Module ClasePrintDGV
         Dim textoPagina As String = "Página " & numeroPagina.ToString
         Dim anchoPagina As Single = e.Graphics.MeasureString(textoPagina, fuente).Width
         e.Graphics.DrawString(textoPagina, fuente, Brushes.Black, area.Right - anchoPagina, y)
-        y += fuenteTitulo.GetHeight(e.Graphics) + 8
+        y += e.Graphics.MeasureString(tituloListado & "Hg", fuenteTitulo).Height + 8
 
         ' ANCHOS PROPORCIONALES AL DE LA PANTALLA
         Dim anchoTotal As Integer = 0
@@ -119,7 +132,7 @@ Public Module ClasePrintDGV
             Dim celda As New RectangleF(x, y, col.Width * factor, altoFila)
             e.Graphics.FillRectangle(Brushes.LightGray, celda)
             e.Graphics.DrawRectangle(Pens.Black, celda.X, celda.Y, celda.Width, celda.Height)
-            e.Graphics.DrawString(col.HeaderText, fuenteNegrita, Brushes.Black, New RectangleF(celda.X + 2, celda.Y, celda.Width - 4, celda.Height), formato)
+            Escribir(e.Graphics, col.HeaderText, fuenteNegrita, celda)
             x += celda.Width
         Next
         y += altoFila
@@ -138,7 +151,7 @@ Public Module ClasePrintDGV
                     e.Graphics.DrawRectangle(Pens.Gray, celda.X, celda.Y, celda.Width, celda.Height)
                     Dim valor As Object = fila.Cells(col.Index).FormattedValue
                     Dim texto As String = If(valor Is Nothing, "", valor.ToString)
-                    e.Graphics.DrawString(texto, fuente, Brushes.Black, New RectangleF(celda.X + 2, celda.Y, celda.Width - 4, celda.Height), formato)
+                    Escribir(e.Graphics, texto, fuente, celda)
                     x += celda.Width
                 Next
                 y += altoFila

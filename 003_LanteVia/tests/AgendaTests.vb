@@ -552,10 +552,30 @@ Public Class AgendaTests
 #Region "Imprimir, justificante, lista de espera, listado de citas"
 
     <Fact>
-    Public Sub ImprimirDia_EligeLasColumnasPorSuCabecera()
+    Public Sub ImprimirDia_SaleEnLaImpresoraConLasColumnasDeLaCabecera()
+        NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
         Dim f As FormAgenda = AbrirAgenda(lunes)
         Dim columnas = ClasePrintDGV.SeleccionarColumnas(f.DGV, "Hora Paciente Motivo@Consulta Teléfono Móvil CT CF UT")
         Assert.Equal({"hora", "paciente", "motivoC", "telefono", "movil"}, columnas.Select(Function(c) c.Name).ToArray)
+        ' La impresora PDF de CUPS (stubs/printer/setup-printer.sh) deja cada trabajo en /tmp/recetas-pdf
+        Dim salida As New DirectoryInfo("/tmp/recetas-pdf")
+        Dim antes As Date = Now.AddSeconds(-1)
+        Pulsar(f.BtnImprimir)
+        Dim pdf As FileInfo = Nothing
+        Esperar(Function()
+                    salida.Refresh()
+                    pdf = If(salida.Exists, salida.GetFiles("*.pdf").Where(Function(x) x.LastWriteTime >= antes AndAlso x.Length > 0).OrderBy(Function(x) x.LastWriteTime).LastOrDefault, Nothing)
+                    Return pdf IsNot Nothing
+                End Function)
+        Assert.NotNull(pdf)
+        Thread.Sleep(500)
+        Dim psi As New ProcessStartInfo("pdftotext", "-layout """ & pdf.FullName & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
+        Dim texto As String
+        Using p As Process = Process.Start(psi)
+            texto = p.StandardOutput.ReadToEnd
+        End Using
+        Assert.Contains("Motivo Consulta", texto)
+        Assert.Contains("GARCIA, ANA", texto)
     End Sub
 
     <Fact>
