@@ -135,6 +135,30 @@ Public Class AgendaTests
         Loop
     End Sub
 
+    ''' <summary>
+    ''' Ejecuta una acción que abre un diálogo modal de tipo T y lo maneja con rellenar cuando aparece.
+    ''' </summary>
+    Private Shared Sub ConDialogo(Of T As Form)(accion As Action, rellenar As Action(Of T))
+        Dim hecho As Boolean = False
+        Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                If hecho Then Exit Sub
+                                Dim d As T = Application.OpenForms.OfType(Of T).FirstOrDefault
+                                If d IsNot Nothing AndAlso d.Visible Then
+                                    hecho = True
+                                    rellenar(d)
+                                End If
+                            End Sub
+        tm.Start()
+        Try
+            accion()
+        Finally
+            tm.Stop()
+            tm.Dispose()
+        End Try
+        Assert.True(hecho)
+    End Sub
+
     Private Shared Function Llamar(objeto As Object, metodo As String, ParamArray argumentos() As Object) As Object
         Return objeto.GetType().GetMethod(metodo, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objeto, argumentos)
     End Function
@@ -177,7 +201,11 @@ Public Class AgendaTests
     <Fact>
     Public Sub AbrirDia_PresentaLasHorasDeLaPlantillaConSusCitas()
         NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
-        Dim f As FormAgenda = AbrirAgenda(lunes)
+        ' Como desde los botones de agenda de la ventana principal
+        AbrirFormularioAgenda(lunes, 1, True)
+        Dim f As FormAgenda = LanteVia.My.MyProject.Forms.FormMain.MdiChildren.OfType(Of FormAgenda).Single(Function(x) x.Name = "Agenda1")
+        formularios.Add(f)
+        Application.DoEvents()
         Assert.Equal({"09:00", "09:15", "09:30", "09:45", "10:00"}, f.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("hora").Value)).ToArray)
         Assert.Equal("GARCIA, ANA", Fila(f, "09:15").Cells("paciente").Value)
         Assert.Equal("1", f.LabHuecosOcupados.Text)
@@ -233,6 +261,28 @@ Public Class AgendaTests
         Assert.Equal("LLAMAR A PROVEEDOR|NOTA", Sqlite("SELECT Nombre, EstadoFinal FROM Agenda_Citacion WHERE Hora='09:15';"))
         Assert.Contains("+ ALTA", File.ReadAllText(carpeta & "Citas.txt"))
         Assert.Contains(vbTab & "09:00" & vbTab, File.ReadAllText(carpeta & "Citas.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub CitarYMultiCitaDesdeLaAgenda_AbrenElDialogoYRecarganElDia()
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Seleccionar(f, "09:30")
+        ConDialogo(Of FormCita)(Sub() f.MenCitarUno.PerformClick(),
+                                Sub(c)
+                                    Assert.Equal("09:30", c.LabelHora.Text)
+                                    c.TextBoxPaciente.Text = "GARCIA, ANA"
+                                    Pulsar(c.ButtonAceptar)
+                                End Sub)
+        Assert.Equal("GARCIA, ANA", Fila(f, "09:30").Cells("paciente").Value)
+        Seleccionar(f, "09:00")
+        Fila(f, "09:15").Selected = True
+        ConDialogo(Of FormCita)(Sub() f.MenCitarMulti.PerformClick(),
+                                Sub(c)
+                                    c.TextBoxPaciente.Text = "PEREZ, LUIS"
+                                    Pulsar(c.ButtonAceptar)
+                                End Sub)
+        Assert.Equal("09:00|-1" & vbLf & "09:15|" & Sqlite("SELECT IDCita FROM Agenda_Citacion WHERE Fila=-1;"), Sqlite("SELECT Hora, Fila FROM Agenda_Citacion WHERE Nombre='PEREZ, LUIS' ORDER BY Hora;"))
+        Assert.Equal("PEREZ, LUIS", Fila(f, "09:15").Cells("paciente").Value)
     End Sub
 
     <Fact>
