@@ -171,16 +171,16 @@ Public Class AgendaTests
     End Sub
 
     ''' <summary>
-    ''' Ejecuta una acción cerrando los MessageBox que muestre (se cierran como Cancelar); devuelve sus títulos.
+    ''' Ejecuta una acción respondiendo a los MessageBox que muestre (por defecto Cancelar); devuelve sus títulos.
     ''' </summary>
-    Private Shared Function ConMensajes(accion As Action) As List(Of String)
+    Private Shared Function ConMensajes(accion As Action, Optional respuesta As DialogResult = DialogResult.Cancel) As List(Of String)
         Dim titulos As New List(Of String)
         Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each m As Form In Application.OpenForms.Cast(Of Form).ToList
                                    If m.GetType.Name.Contains("MessageBox") Then
                                        titulos.Add(m.Text)
-                                       m.Close()
+                                       m.DialogResult = respuesta
                                    End If
                                Next
                            End Sub
@@ -473,6 +473,20 @@ Public Class AgendaTests
         Assert.Equal("2|2", Sqlite("SELECT estadoModoCitacion, idUsuarioConfirma FROM Agenda_Citacion;"))
         Dim f As FormAgenda = AbrirAgenda(lunes)
         Assert.Equal("CONFIRMADA", Fila(f, "09:15").Cells("estadoModoCitacion").Value)
+    End Sub
+
+    <Fact>
+    Public Sub LeyendasModoCitacion_SeEditanYSeVenEnLaAgenda()
+        NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        Sqlite("UPDATE Agenda_Citacion SET estadoModoCitacion=2;")
+        Dim l As New FormLeyendasModoCitacion
+        formularios.Add(l)
+        l.Show()
+        DScomun.Tables("leyendasModoCitacion").Select("Id=2")(0)("Leyenda") = "CONFIRMADA POR SMS"
+        Assert.Single(ConMensajes(Sub() l.Close(), DialogResult.Yes))
+        Assert.Equal("CONFIRMADA POR SMS", Sqlite("SELECT Leyenda FROM leyendasModoCitacion WHERE Id=2;"))
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Assert.Equal("CONFIRMADA POR SMS", Fila(f, "09:15").Cells("estadoModoCitacion").Value)
     End Sub
 
     <Fact>
