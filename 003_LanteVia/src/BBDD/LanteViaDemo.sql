@@ -35,3 +35,13 @@ INSERT INTO Enfermeria_Motivos (Motivo) VALUES ('CURA');
 INSERT INTO Enfermeria_Motivos (Motivo) VALUES ('TOMA DE TENSION');
 INSERT INTO Medicamentos ([Nombre Comercial], RMO, [Modo de Empleo]) VALUES ('PARACETAMOL 1 G COMPRIMIDOS', 0, '1 comprimido cada 8 horas');
 INSERT INTO Medicamentos ([Nombre Comercial], RMO, [Modo de Empleo]) VALUES ('AMOXICILINA 500 MG CAPSULAS', 1, '1 cápsula cada 8 horas durante 7 días');
+
+-- == agenda ==
+-- The doctor's weekly template (Monday to Friday, 09:00 to 14:00 every 15 minutes) and the national holidays
+-- of the coming weeks for every agenda.
+INSERT INTO Agenda_Plantillas (Id, Intervalo, Desde, Hasta, Operario, Dias, Huecos) VALUES (1, 15, '09:00', '14:00', 2, 'L,M,X,J,V', 0);
+WITH RECURSIVE minutos(m) AS (SELECT 540 UNION ALL SELECT m + 15 FROM minutos WHERE m < 840)
+INSERT INTO Agenda_Plantilla_Horas (Plantilla_Id, Hora, Estado) SELECT 1, printf('%02d:%02d', m / 60, m % 60), 'Disponible' FROM minutos;
+INSERT INTO Agenda_Festivos (Fecha, UsuarioId) VALUES ('2026-12-25 00:00:00', 0);
+INSERT INTO Agenda_Festivos (Fecha, UsuarioId) VALUES ('2027-01-01 00:00:00', 0);
+INSERT INTO Agenda_Festivos (Fecha, UsuarioId) VALUES ('2027-01-06 00:00:00', 0);
