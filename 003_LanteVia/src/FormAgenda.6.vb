@@ -323,6 +323,9 @@ Salir:
                         End If
                     End If
             End Select
+            ' The typed value goes to the cell now, so CellValidated reads it on runtimes that commit the edit after
+            ' CellValidated (Mono); where the commit comes first it stores the same value again.
+            If Not e.Cancel Then dgvActual.CurrentCell.Value = e.FormattedValue
         End If
     End Sub
 
