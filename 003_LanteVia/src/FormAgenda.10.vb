@@ -270,7 +270,7 @@ Partial Public Class FormAgenda
 
                 DGV.CurrentRow.Cells("estadoFinal").Value = EstadoFinal
                 DGV.CurrentRow.Cells("borrar").Tag = "BORRAR"
-                DGV.CurrentRow.Cells("borrar").Value = My.Resources.BorrarRojo
+                DGV.CurrentRow.Cells("borrar").Value = My.Resources.BorrarRojo.ToBitmap()
                 '//// en BBDD una cosa y en Grid otra...
                 '//// ARREGLO PARCHE COLOR LED
                 If multiCitaPendiente Then

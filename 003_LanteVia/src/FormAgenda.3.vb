@@ -80,7 +80,7 @@ Partial Public Class FormAgenda
             ' cells. The id, contact and user columns below are still filled.
             If rowBD("nombre").ToString <> "~~" Then
                 datagrid1.Rows.Item(nRow).Cells("borrar").Tag = "BORRAR"
-                datagrid1.Rows.Item(nRow).Cells("borrar").Value = My.Resources.BorrarRojo
+                datagrid1.Rows.Item(nRow).Cells("borrar").Value = My.Resources.BorrarRojo.ToBitmap()
                 ' Status codes "0" to "8" use the ImageList1 image of the same index, so
                 ' ImageList1 needs at least 9 images. Any other value, including an empty one,
                 ' shows as the initial state "0".
