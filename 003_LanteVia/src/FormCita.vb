@@ -38,7 +38,7 @@ Public Class FormCita
         End If
 
         LabelTitular.Text = titularAgendaNombre
-        LabelFecha.Text = String.Format("{0}, {1}", StrConv(EntidadCita.Fecha.ToString("dddd"), vbProperCase), EntidadCita.Fecha.ToLongDateString)
+        LabelFecha.Text = String.Format("{0}, {1} de {2} de {3}", StrConv(EntidadCita.Fecha.ToString("dddd"), vbProperCase), EntidadCita.Fecha.Day, EntidadCita.Fecha.ToString("MMMM"), EntidadCita.Fecha.Year)
         LabelHora.Text = EntidadCita.Hora
 
         ' MULTICITA: DE LA PRIMERA A LA ÚLTIMA HORA SELECCIONADA
