@@ -318,6 +318,7 @@ Partial Public Class FormAgenda
                     ' becomes the initial citation mode.
                     BsLeyendasModoCitacion.Position = 0
                     DGV.CurrentRow.Cells("estadoModoCitacion").Value = CType(BsLeyendasModoCitacion.Current, DataRowView).Row(1)
+                    DGV.CurrentRow.Cells("estadoModoCitacion").Tag = objAgenda.EntidadCita.EstadoModoCitacion
                 End If
                 CalculaOcupacionYcoloreaCeldas("SOLO FILAS SELECCIONADAS")
 

@@ -231,6 +231,7 @@ Partial Public Class FormAgenda
 
                 BsLeyendasModoCitacion.Position = pos
                 datagrid1.Rows.Item(nRow).Cells("estadoModoCitacion").Value = CType(BsLeyendasModoCitacion.Current, DataRowView).Row(1).ToString
+                datagrid1.Rows.Item(nRow).Cells("estadoModoCitacion").Tag = CType(BsLeyendasModoCitacion.Current, DataRowView).Row("Id") ' the legend id, which cutting carries to the pasted appointment
             End If
 
 

@@ -470,6 +470,7 @@ Partial Public Class FormAgenda
                                 ' updated only after the database reports at least one changed
                                 ' row.
                                 DGV.CurrentCell.Value = seleccionador.seleccionado
+                                DGV.CurrentCell.Tag = seleccionador.seleccionadoId
                             End If
                             seleccionador.Dispose()
                         End If

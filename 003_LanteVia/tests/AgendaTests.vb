@@ -407,13 +407,15 @@ Public Class AgendaTests
     <Fact>
     Public Sub CortarCopiarYPegar_MueveODuplicaLaCita()
         NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        Sqlite("UPDATE Agenda_Citacion SET estadoModoCitacion=2;")
         Dim f As FormAgenda = AbrirAgenda(lunes)
         Seleccionar(f, "09:15")
         f.MenCortarCita.PerformClick()
         Assert.Equal("GARCIA, ANA", ppAgenda.Paciente)
         Seleccionar(f, "09:45")
         f.MenPegarCita.PerformClick()
-        Assert.Equal("09:45|GARCIA, ANA|7", Sqlite("SELECT Hora, Nombre, cp FROM Agenda_Citacion;"))
+        ' Cortar y pegar conserva la confirmación de la cita
+        Assert.Equal("09:45|GARCIA, ANA|7|2", Sqlite("SELECT Hora, Nombre, cp, estadoModoCitacion FROM Agenda_Citacion;"))
         Assert.Equal("", ppAgenda.Paciente)
         ' Copiar deja la cita original
         Seleccionar(f, "09:45")
