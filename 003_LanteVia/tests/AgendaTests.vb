@@ -702,6 +702,12 @@ Public Class AgendaTests
         Esperar(Function() v.DGV.Rows.Count > 0)
         Assert.Equal(1, v.DGV.Rows.Count)
         Assert.Equal("DRA.LOPEZ", v.DGV.Rows(0).Cells("TITULAR").Value)
+        ' "Vista" abre la agenda de ese día
+        v.DGV.CurrentCell = v.DGV.Rows(0).Cells("PACIENTE")
+        Pulsar(v.BtnVista)
+        Dim agenda As FormAgenda = LanteVia.My.MyProject.Forms.FormMain.MdiChildren.OfType(Of FormAgenda).Last
+        formularios.Add(agenda)
+        Assert.Equal("GARCIA, ANA", Fila(agenda, "09:15").Cells("paciente").Value)
         Assert.Equal("2", Sqlite(String.Format("SELECT COUNT(*) FROM V_CITAS WHERE FECHA BETWEEN '{0}' AND '{0}';", Fecha(lunes))))
     End Sub
 
