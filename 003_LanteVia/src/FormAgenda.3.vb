@@ -80,7 +80,7 @@ Partial Public Class FormAgenda
             ' cells. The id, contact and user columns below are still filled.
             If rowBD("nombre").ToString <> "~~" Then
                 datagrid1.Rows.Item(nRow).Cells("borrar").Tag = "BORRAR"
-                datagrid1.Rows.Item(nRow).Cells("borrar").Value = My.Resources.BorrarRojo
+                datagrid1.Rows.Item(nRow).Cells("borrar").Value = My.Resources.BorrarRojo.ToBitmap()
                 ' Status codes "0" to "8" use the ImageList1 image of the same index, so
                 ' ImageList1 needs at least 9 images. Any other value, including an empty one,
                 ' shows as the initial state "0".
@@ -231,6 +231,7 @@ Partial Public Class FormAgenda
 
                 BsLeyendasModoCitacion.Position = pos
                 datagrid1.Rows.Item(nRow).Cells("estadoModoCitacion").Value = CType(BsLeyendasModoCitacion.Current, DataRowView).Row(1).ToString
+                datagrid1.Rows.Item(nRow).Cells("estadoModoCitacion").Tag = CType(BsLeyendasModoCitacion.Current, DataRowView).Row("Id") ' the legend id, which cutting carries to the pasted appointment
             End If
 
 
@@ -285,14 +286,14 @@ Partial Public Class FormAgenda
             End If
 
             If IsDBNull(rowBD("AseguradoraId")) Then
-                datagrid1.Rows.Item(nRow).Cells("aseguradoraId").Value = "0"
+                datagrid1.Rows.Item(nRow).Cells("AseguradoraId").Value = "0"
             Else
-                datagrid1.Rows.Item(nRow).Cells("aseguradoraId").Value = rowBD("AseguradoraId").ToString
+                datagrid1.Rows.Item(nRow).Cells("AseguradoraId").Value = rowBD("AseguradoraId").ToString
             End If
             If IsDBNull(rowBD("MedicoPreferidoId")) Then
-                datagrid1.Rows.Item(nRow).Cells("medicoPreferidoId").Value = "0"
+                datagrid1.Rows.Item(nRow).Cells("MedicoPreferidoId").Value = "0"
             Else
-                datagrid1.Rows.Item(nRow).Cells("medicoPreferidoId").Value = rowBD("MedicoPreferidoId").ToString
+                datagrid1.Rows.Item(nRow).Cells("MedicoPreferidoId").Value = rowBD("MedicoPreferidoId").ToString
             End If
 
             datagrid1.Rows.Item(nRow).Cells("PrimeraVez").Value = rowBD("PrimeraVez").ToString
