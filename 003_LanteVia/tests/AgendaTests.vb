@@ -1,5 +1,7 @@
+Imports System.Globalization
 Imports System.IO
 Imports System.Reflection
+Imports System.Threading
 
 ''' <summary>
 ''' Pruebas de la agenda (issue 11): cada una recorre un trabajo de la agenda a través de las clases
@@ -8,7 +10,6 @@ Imports System.Reflection
 ''' LanteViaInicial.sql. El titular de agenda 1 tiene una plantilla de lunes a viernes de 09:00 a
 ''' 10:00 cada 15 minutos.
 ''' </summary>
-<Collection("LanteVia")>
 Public Class AgendaTests
     Implements IDisposable
 
@@ -19,6 +20,7 @@ Public Class AgendaTests
     Private ReadOnly formularios As New List(Of Form)
 
     Public Sub New()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
         carpeta = Path.Combine(Path.GetTempPath(), "agenda_" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(carpeta)
         Directory.CreateDirectory(carpeta & "Justificantes")
@@ -29,18 +31,18 @@ Public Class AgendaTests
             lunes = lunes.AddDays(1)
         Loop
 
-        Sqlite(File.ReadAllText(BuscarFichero("003_LanteVia/src/BBDD/LanteViaInicial.sql")))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LanteViaInicial.accdb"), baseDatos)
         Sqlite("UPDATE Usuarios SET Nombre='DRA. LOPEZ', NombreCorto='DRA.LOPEZ', Iniciales='DL', EjecutarPrograma=1, EsMedico=1, TieneAgenda=1, Activo=1 WHERE Id=1;" &
                "UPDATE Usuarios SET Nombre='RECEPCION', NombreCorto='RECEPCION', Iniciales='RC', EjecutarPrograma=1, EsAdministrador=1, TieneAgenda=1, Activo=1 WHERE Id=2;" &
                "INSERT INTO Agenda_Plantillas (Id, Intervalo, Desde, Hasta, Operario, Dias, Huecos) VALUES (1, 15, '09:00', '10:00', 1, 'L,M,X,J,V', 0);" &
-               "INSERT INTO Agenda_Plantilla_Horas (Plantilla_ID, Hora, Estado) VALUES (1, '09:00', 'Disponible'), (1, '09:15', 'Disponible'), (1, '09:30', 'Disponible'), (1, '09:45', 'Disponible'), (1, '10:00', 'Disponible');" &
-               "INSERT INTO Paciente (cp, Nombre, Apellidos, NIF, Sexo, Telefono, Movil) VALUES (7, 'ANA', 'GARCIA', '12345678Z', 'M', '911111111', '611111111');")
+               "INSERT INTO Agenda_Plantilla_Horas (Plantilla_ID, Hora, Estado) VALUES (1, '09:00', 'Disponible'), (1, '09:15', 'Disponible'), (1, '09:30', 'Disponible'), (1, '09:45', 'Disponible'), (1, '10:00', 'Disponible');")
 
         ' Estado del programa tras el arranque (ModuleLanteVia.Main), dentro del periodo de demostración
         ccLanteVia = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & baseDatos & ";"
         carpetaDatosLanteVia = carpeta
         DScomun = New DataSet
-        claseBD = New ClassBD
+        ' El ClassBD propio de Sub Main es privado del módulo
+        GetType(ClassBD).Assembly.GetType("LanteVia.ModuleLanteVia").GetField("claseBD", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New ClassBD)
         pConfiguracion = New ClaseSetup
         pConfiguracion.CargarVertical()
         Assert.True(CargaUsuarios())
@@ -67,16 +69,6 @@ Public Class AgendaTests
     End Sub
 
 #Region "Utilidades"
-
-    Private Shared Function BuscarFichero(relativo As String) As String
-        Dim dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do While dir IsNot Nothing
-            Dim ruta As String = Path.Combine(dir.FullName, relativo)
-            If File.Exists(ruta) Then Return ruta
-            dir = dir.Parent
-        Loop
-        Throw New FileNotFoundException(relativo)
-    End Function
 
     ''' <summary>Ejecuta SQL directamente en la base de datos de la prueba (preparación y comprobación).</summary>
     Private Function Sqlite(sql As String) As String
@@ -107,6 +99,7 @@ Public Class AgendaTests
         Dim f As New FormAgenda
         f.C_Medico = 1
         f.FechaSel = dia
+        f.MdiParent = LanteVia.My.MyProject.Forms.FormMain
         formularios.Add(f)
         Assert.False(f.CargaFormulario())
         f.Show()
@@ -128,6 +121,44 @@ Public Class AgendaTests
         r.Selected = True
     End Sub
 
+    ''' <summary>Pulsa un botón como el usuario (PerformClick solo actúa con el formulario principal visible).</summary>
+    Private Shared Sub Pulsar(boton As Button)
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(boton, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Esperar(condicion As Func(Of Boolean))
+        Dim limite As Date = Now.AddSeconds(5)
+        Do Until condicion() OrElse Now > limite
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Ejecuta una acción que abre un diálogo modal de tipo T y lo maneja con rellenar cuando aparece.
+    ''' </summary>
+    Private Shared Sub ConDialogo(Of T As Form)(accion As Action, rellenar As Action(Of T))
+        Dim hecho As Boolean = False
+        Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                If hecho Then Exit Sub
+                                Dim d As T = Application.OpenForms.OfType(Of T).FirstOrDefault
+                                If d IsNot Nothing AndAlso d.Visible Then
+                                    hecho = True
+                                    rellenar(d)
+                                End If
+                            End Sub
+        tm.Start()
+        Try
+            accion()
+        Finally
+            tm.Stop()
+            tm.Dispose()
+        End Try
+        Assert.True(hecho)
+    End Sub
+
     Private Shared Function Llamar(objeto As Object, metodo As String, ParamArray argumentos() As Object) As Object
         Return objeto.GetType().GetMethod(metodo, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objeto, argumentos)
     End Function
@@ -140,16 +171,16 @@ Public Class AgendaTests
     End Sub
 
     ''' <summary>
-    ''' Ejecuta una acción cerrando los MessageBox que muestre (se cierran como Cancelar); devuelve sus títulos.
+    ''' Ejecuta una acción respondiendo a los MessageBox que muestre (por defecto Cancelar); devuelve sus títulos.
     ''' </summary>
-    Private Shared Function ConMensajes(accion As Action) As List(Of String)
+    Private Shared Function ConMensajes(accion As Action, Optional respuesta As DialogResult = DialogResult.Cancel) As List(Of String)
         Dim titulos As New List(Of String)
-        Dim t As New Timer With {.Interval = 100}
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each m As Form In Application.OpenForms.Cast(Of Form).ToList
                                    If m.GetType.Name.Contains("MessageBox") Then
                                        titulos.Add(m.Text)
-                                       m.Close()
+                                       m.DialogResult = respuesta
                                    End If
                                Next
                            End Sub
@@ -170,7 +201,11 @@ Public Class AgendaTests
     <Fact>
     Public Sub AbrirDia_PresentaLasHorasDeLaPlantillaConSusCitas()
         NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
-        Dim f As FormAgenda = AbrirAgenda(lunes)
+        ' Como desde los botones de agenda de la ventana principal
+        AbrirFormularioAgenda(lunes, 1, True)
+        Dim f As FormAgenda = LanteVia.My.MyProject.Forms.FormMain.MdiChildren.OfType(Of FormAgenda).Single(Function(x) x.Name = "Agenda1")
+        formularios.Add(f)
+        Application.DoEvents()
         Assert.Equal({"09:00", "09:15", "09:30", "09:45", "10:00"}, f.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("hora").Value)).ToArray)
         Assert.Equal("GARCIA, ANA", Fila(f, "09:15").Cells("paciente").Value)
         Assert.Equal("1", f.LabHuecosOcupados.Text)
@@ -183,13 +218,13 @@ Public Class AgendaTests
         formularios.Add(festivos)
         Assert.True(festivos.AñadirFestivo(lunes.AddDays(1), 1))
         Dim f As FormAgenda = AbrirAgenda(lunes)
-        f.BtnDiaMas.PerformClick()
+        Pulsar(f.BtnDiaMas)
         Assert.Contains(lunes.AddDays(2).Day & " de ", f.LabFecha.Text)
         ' Del viernes se pasa al lunes: sábado y domingo no tienen plantilla ni citas
-        f.BtnDiaMas.PerformClick() : f.BtnDiaMas.PerformClick()
-        f.BtnDiaMas.PerformClick()
+        Pulsar(f.BtnDiaMas) : Pulsar(f.BtnDiaMas)
+        Pulsar(f.BtnDiaMas)
         Assert.Contains(lunes.AddDays(7).Day & " de ", f.LabFecha.Text)
-        f.BtnDiaMenos.PerformClick()
+        Pulsar(f.BtnDiaMenos)
         Assert.Contains(lunes.AddDays(4).Day & " de ", f.LabFecha.Text)
     End Sub
 
@@ -197,7 +232,7 @@ Public Class AgendaTests
     Public Sub Refrescar_PresentaLasCitasGrabadasDesdeOtroPuesto()
         Dim f As FormAgenda = AbrirAgenda(lunes)
         NuevaCitaBD(lunes, "09:30", "PEREZ, LUIS")
-        f.BtnRefrescar.PerformClick()
+        Pulsar(f.BtnRefrescar)
         Assert.Equal("PEREZ, LUIS", Fila(f, "09:30").Cells("paciente").Value)
     End Sub
 
@@ -206,7 +241,7 @@ Public Class AgendaTests
         NuevaCitaBD(lunes, "09:00", "GARCIA, ANA", 7)
         Dim f As FormAgenda = AbrirAgenda(lunes)
         Assert.False(f.DGV.Columns("estadoModoCitacion").Visible)
-        f.ButtonPermutarModoAgenda.PerformClick()
+        Pulsar(f.ButtonPermutarModoAgenda)
         Assert.True(f.DGV.Columns("estadoModoCitacion").Visible)
         Assert.True(f.DGV.Columns("usuarioCita").Visible)
         Assert.Equal("NO CONFIRMADA", Fila(f, "09:00").Cells("estadoModoCitacion").Value)
@@ -229,6 +264,28 @@ Public Class AgendaTests
     End Sub
 
     <Fact>
+    Public Sub CitarYMultiCitaDesdeLaAgenda_AbrenElDialogoYRecarganElDia()
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Seleccionar(f, "09:30")
+        ConDialogo(Of FormCita)(Sub() f.MenCitarUno.PerformClick(),
+                                Sub(c)
+                                    Assert.Equal("09:30", c.LabelHora.Text)
+                                    c.TextBoxPaciente.Text = "GARCIA, ANA"
+                                    Pulsar(c.ButtonAceptar)
+                                End Sub)
+        Assert.Equal("GARCIA, ANA", Fila(f, "09:30").Cells("paciente").Value)
+        Seleccionar(f, "09:00")
+        Fila(f, "09:15").Selected = True
+        ConDialogo(Of FormCita)(Sub() f.MenCitarMulti.PerformClick(),
+                                Sub(c)
+                                    c.TextBoxPaciente.Text = "PEREZ, LUIS"
+                                    Pulsar(c.ButtonAceptar)
+                                End Sub)
+        Assert.Equal("09:00|-1" & vbLf & "09:15|" & Sqlite("SELECT IDCita FROM Agenda_Citacion WHERE Fila=-1;"), Sqlite("SELECT Hora, Fila FROM Agenda_Citacion WHERE Nombre='PEREZ, LUIS' ORDER BY Hora;"))
+        Assert.Equal("PEREZ, LUIS", Fila(f, "09:15").Cells("paciente").Value)
+    End Sub
+
+    <Fact>
     Public Sub CitaPorDialogo_GrabaLaCitaConSusDatos()
         Dim f As New FormCita
         formularios.Add(f)
@@ -242,7 +299,7 @@ Public Class AgendaTests
         f.TextBoxMotivo.Text = "REVISION"
         f.TextBoxMovil.Text = "611111111"
         f.CheckBoxPrimeraVez.Checked = True
-        f.ButtonAceptar.PerformClick()
+        Pulsar(f.ButtonAceptar)
         Assert.True(f.SeleccionOK)
         Assert.Equal(Fecha(lunes) & "|09:45|GARCIA, ANA|REVISION|611111111|1|0|0", Sqlite("SELECT Fecha, Hora, Nombre, motivoC, Movil, PrimeraVez, EstadoFinal, Fila FROM Agenda_Citacion;"))
     End Sub
@@ -334,7 +391,7 @@ Public Class AgendaTests
         Assert.Equal("09:30", f.LabelHora.Text)
         f.TextBoxMotivo.Text = "CONTROL"
         f.TextBoxNotas.Text = "Trae analítica"
-        f.ButtonAceptar.PerformClick()
+        Pulsar(f.ButtonAceptar)
         Assert.True(f.SeleccionOK)
         Assert.Equal("CONTROL|Trae analítica|7|2", Sqlite("SELECT motivoC, Notas, cp, idUsuarioUltimo FROM Agenda_Citacion WHERE IDCita=" & id & ";"))
     End Sub
@@ -350,13 +407,15 @@ Public Class AgendaTests
     <Fact>
     Public Sub CortarCopiarYPegar_MueveODuplicaLaCita()
         NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        Sqlite("UPDATE Agenda_Citacion SET estadoModoCitacion=2;")
         Dim f As FormAgenda = AbrirAgenda(lunes)
         Seleccionar(f, "09:15")
         f.MenCortarCita.PerformClick()
         Assert.Equal("GARCIA, ANA", ppAgenda.Paciente)
         Seleccionar(f, "09:45")
         f.MenPegarCita.PerformClick()
-        Assert.Equal("09:45|GARCIA, ANA|7", Sqlite("SELECT Hora, Nombre, cp FROM Agenda_Citacion;"))
+        ' Cortar y pegar conserva la confirmación de la cita
+        Assert.Equal("09:45|GARCIA, ANA|7|2", Sqlite("SELECT Hora, Nombre, cp, estadoModoCitacion FROM Agenda_Citacion;"))
         Assert.Equal("", ppAgenda.Paciente)
         ' Copiar deja la cita original
         Seleccionar(f, "09:45")
@@ -391,7 +450,7 @@ Public Class AgendaTests
         Assert.Equal("2", Sqlite("SELECT EstadoFinal FROM Agenda_Citacion;"))
         Assert.Equal("7", Sqlite("SELECT IdSiguientePaciente FROM Usuarios WHERE Id=1;"))
         Assert.Equal("0", f.LabHanLLegado.Text)
-        f.BtnRefrescar.PerformClick()
+        Pulsar(f.BtnRefrescar)
         Assert.Equal("2", Fila(f, "09:15").Cells("llego").Tag)
     End Sub
 
@@ -405,7 +464,7 @@ Public Class AgendaTests
         ' Rosa se guarda como 0, el valor que al recargar se presenta en rosa
         f.ToolStripMenuItem7.PerformClick()
         Assert.Equal("0", Sqlite("SELECT ColorLed FROM Agenda_Citacion;"))
-        f.BtnRefrescar.PerformClick()
+        Pulsar(f.BtnRefrescar)
         Assert.Equal("0", Fila(f, "09:15").Cells("ColorLedBtn").Tag)
     End Sub
 
@@ -416,6 +475,20 @@ Public Class AgendaTests
         Assert.Equal("2|2", Sqlite("SELECT estadoModoCitacion, idUsuarioConfirma FROM Agenda_Citacion;"))
         Dim f As FormAgenda = AbrirAgenda(lunes)
         Assert.Equal("CONFIRMADA", Fila(f, "09:15").Cells("estadoModoCitacion").Value)
+    End Sub
+
+    <Fact>
+    Public Sub LeyendasModoCitacion_SeEditanYSeVenEnLaAgenda()
+        NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
+        Sqlite("UPDATE Agenda_Citacion SET estadoModoCitacion=2;")
+        Dim l As New FormLeyendasModoCitacion
+        formularios.Add(l)
+        l.Show()
+        DScomun.Tables("leyendasModoCitacion").Select("Id=2")(0)("Leyenda") = "CONFIRMADA POR SMS"
+        Assert.Single(ConMensajes(Sub() l.Close(), DialogResult.Yes))
+        Assert.Equal("CONFIRMADA POR SMS", Sqlite("SELECT Leyenda FROM leyendasModoCitacion WHERE Id=2;"))
+        Dim f As FormAgenda = AbrirAgenda(lunes)
+        Assert.Equal("CONFIRMADA POR SMS", Fila(f, "09:15").Cells("estadoModoCitacion").Value)
     End Sub
 
     <Fact>
@@ -431,12 +504,12 @@ Public Class AgendaTests
     <Fact>
     Public Sub BloquearDiaYObservaciones_SeGuardanEnAgendaDia()
         Dim f As FormAgenda = AbrirAgenda(lunes)
-        f.ButtonBloquear.PerformClick()
+        Pulsar(f.ButtonBloquear)
         Assert.Equal("1|2", Sqlite("SELECT Bloqueada, BloqueadaUsuario FROM AgendaDia;"))
-        f.ButtonBloquear.PerformClick()
+        Pulsar(f.ButtonBloquear)
         Assert.Equal("0", Sqlite("SELECT Bloqueada FROM AgendaDia;"))
         f.TextBoxObservaciones.Text = "Llega tarde"
-        f.ButtonGrabarObservaciones.PerformClick()
+        Pulsar(f.ButtonGrabarObservaciones)
         Assert.Equal("1|Llega tarde", Sqlite("SELECT COUNT(*), Observaciones FROM AgendaDia;"))
     End Sub
 
@@ -467,9 +540,9 @@ Public Class AgendaTests
         p.TextBoxDesde.Text = "16:00"
         p.TextBoxHasta.Text = "17:00"
         p.ComboBoxIntervalo.SelectedItem = "30"
-        p.ButtonGenerarPlantilla.PerformClick()
+        Pulsar(p.ButtonGenerarPlantilla)
         Assert.Equal(3, p.DgvPlantilla.Rows.Count)
-        Dim mensajes = ConMensajes(Sub() p.ButtonGrabar.PerformClick())
+        Dim mensajes = ConMensajes(Sub() Pulsar(p.ButtonGrabar))
         Assert.Single(mensajes)
         Assert.Equal("S|16:00|17:00|30", Sqlite("SELECT Dias, Desde, Hasta, Intervalo FROM Agenda_Plantillas WHERE Id<>1;"))
         Assert.Equal("16:00,16:30,17:00", Sqlite("SELECT group_concat(Hora) FROM (SELECT Hora FROM Agenda_Plantilla_Horas WHERE Plantilla_ID<>1 ORDER BY Hora);"))
@@ -490,7 +563,7 @@ Public Class AgendaTests
     <Fact>
     Public Sub IntervaloExtra_SeAñadeALaPlantillaDelDiaAunqueElDiaEsteBloqueado()
         Dim f As FormAgenda = AbrirAgenda(lunes)
-        f.ButtonBloquear.PerformClick()
+        Pulsar(f.ButtonBloquear)
         Dim p As New FormPlantillaDia
         formularios.Add(p)
         p.Fecha = lunes
@@ -501,10 +574,10 @@ Public Class AgendaTests
         p.LabelDesde.Text = "17:00"
         p.LabelHasta.Text = "17:30"
         p.ComboBoxIntervalo.SelectedItem = "15"
-        p.ButtonGenerarPlantilla.PerformClick()
+        Pulsar(p.ButtonGenerarPlantilla)
         Assert.Equal("ACTUALIZADO", p.BorradoActualizado)
         Assert.Equal("1|0|1", Sqlite("SELECT Bloqueada, Plantilla, SubPlantilla FROM AgendaDia;"))
-        f.BtnRefrescar.PerformClick()
+        Pulsar(f.BtnRefrescar)
         Assert.Equal({"09:00", "09:15", "09:30", "09:45", "10:00", "17:00", "17:15", "17:30"}, f.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("hora").Value)).ToArray)
     End Sub
 
@@ -545,10 +618,30 @@ Public Class AgendaTests
 #Region "Imprimir, justificante, lista de espera, listado de citas"
 
     <Fact>
-    Public Sub ImprimirDia_EligeLasColumnasPorSuCabecera()
+    Public Sub ImprimirDia_SaleEnLaImpresoraConLasColumnasDeLaCabecera()
+        NuevaCitaBD(lunes, "09:15", "GARCIA, ANA", 7)
         Dim f As FormAgenda = AbrirAgenda(lunes)
         Dim columnas = ClasePrintDGV.SeleccionarColumnas(f.DGV, "Hora Paciente Motivo@Consulta Teléfono Móvil CT CF UT")
         Assert.Equal({"hora", "paciente", "motivoC", "telefono", "movil"}, columnas.Select(Function(c) c.Name).ToArray)
+        ' La impresora PDF de CUPS (stubs/printer/setup-printer.sh) deja cada trabajo en /tmp/recetas-pdf
+        Dim salida As New DirectoryInfo("/tmp/recetas-pdf")
+        Dim antes As Date = Now.AddSeconds(-1)
+        Pulsar(f.BtnImprimir)
+        Dim pdf As FileInfo = Nothing
+        Esperar(Function()
+                    salida.Refresh()
+                    pdf = If(salida.Exists, salida.GetFiles("*.pdf").Where(Function(x) x.LastWriteTime >= antes AndAlso x.Length > 0).OrderBy(Function(x) x.LastWriteTime).LastOrDefault, Nothing)
+                    Return pdf IsNot Nothing
+                End Function)
+        Assert.NotNull(pdf)
+        Thread.Sleep(500)
+        Dim psi As New ProcessStartInfo("pdftotext", "-layout """ & pdf.FullName & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
+        Dim texto As String
+        Using p As Process = Process.Start(psi)
+            texto = p.StandardOutput.ReadToEnd
+        End Using
+        Assert.Contains("Motivo Consulta", texto)
+        Assert.Contains("GARCIA, ANA", texto)
     End Sub
 
     <Fact>
@@ -558,12 +651,12 @@ Public Class AgendaTests
         Dim r As KeyValuePair(Of Boolean, String) = New ClassPDF().JustificanteAsistencia("ANA GARCIA", "12345678Z", "M", lunes.ToShortDateString)
         Assert.True(r.Key)
         Assert.True(File.Exists(r.Value))
-        Dim psi As New ProcessStartInfo("pdftotext", """" & r.Value & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
+        Dim psi As New ProcessStartInfo("pdftotext", """" & r.Value.Replace("\", "/") & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
         Dim texto As String
         Using p As Process = Process.Start(psi)
             texto = p.StandardOutput.ReadToEnd
         End Using
-        Assert.Contains("JUSTIFICANTE ASISTENCIA CONSULTA", texto)
+        Assert.True(texto.Contains("JUSTIFICANTE ASISTENCIA CONSULTA"), texto)
         Assert.Contains("La paciente ANA GARCIA con DNI 12345678Z", texto)
     End Sub
 
@@ -576,7 +669,7 @@ Public Class AgendaTests
         Application.DoEvents()
         Assert.Equal(1, e.Dgv.Rows.Count)
         e.Dgv.CurrentCell = e.Dgv.Rows(0).Cells("Paciente")
-        e.ButtonCopiar.PerformClick()
+        Pulsar(e.ButtonCopiar)
         Dim f As FormAgenda = AbrirAgenda(lunes)
         Seleccionar(f, "09:30")
         f.MenPegarCita.PerformClick()
@@ -594,10 +687,27 @@ Public Class AgendaTests
         v.SqlStringInicial = "SELECT * FROM V_CITAS WHERE (FECHA>=@p1) AND (PACIENTE LIKE @p2)"
         v.listaParametros = New Dictionary(Of String, Object) From {{"@p1", Today}, {"@p2", "GAR%"}}
         v.NombreTabla = "V_CITAS"
+        v.Titulo = "CONSULTA DE CITAS"
+        v.AnchosColumnas = New Hashtable From {{"paciente", 300}, {"motivo", 250}, {"hora", 50}}
+        v.CamposEnLosQueBuscar = New Dictionary(Of String, String) From {{"PACIENTE", "CADENA"}, {"TITULAR", "CADENA"}, {"TELEFONO", "CADENA"}, {"MOVIL", "CADENA"}}
+        v.PanelFechasVisibles = True
+        v.FechaDesde = Today
+        v.FechaHasta = Nothing
+        v.CampoFecha = "FECHA"
+        v.CamposOcultos = New List(Of String) From {"c_medico"}
+        v.cadenaBuscar = "GAR"
+        v.OcultarFechaHasta = True
+        v.verRegistroSeleccionado = "CITA"
         v.Show()
-        Application.DoEvents()
+        Esperar(Function() v.DGV.Rows.Count > 0)
         Assert.Equal(1, v.DGV.Rows.Count)
         Assert.Equal("DRA.LOPEZ", v.DGV.Rows(0).Cells("TITULAR").Value)
+        ' "Vista" abre la agenda de ese día
+        v.DGV.CurrentCell = v.DGV.Rows(0).Cells("PACIENTE")
+        Pulsar(v.BtnVista)
+        Dim agenda As FormAgenda = LanteVia.My.MyProject.Forms.FormMain.MdiChildren.OfType(Of FormAgenda).Last
+        formularios.Add(agenda)
+        Assert.Equal("GARCIA, ANA", Fila(agenda, "09:15").Cells("paciente").Value)
         Assert.Equal("2", Sqlite(String.Format("SELECT COUNT(*) FROM V_CITAS WHERE FECHA BETWEEN '{0}' AND '{0}';", Fecha(lunes))))
     End Sub
 
@@ -621,9 +731,9 @@ Public Class AgendaTests
         f.Controls.Add(u)
         f.Show()
         u.Carga()
-        u.ButtonHoraMenosTres.PerformClick()
-        u.ButtonMinutosMenos.PerformClick()
-        u.ButtonOk.PerformClick()
+        Pulsar(u.ButtonHoraMenosTres)
+        Pulsar(u.ButtonMinutosMenos)
+        Pulsar(u.ButtonOk)
         Assert.Equal("22:57", u.HoraSeleccionada)
     End Sub
 

@@ -9,9 +9,9 @@ Imports LanteVia
 
 ''' <summary>
 ''' Internal notes, SMS reminders and the messaging between stations (issues 15 and 16). Each test works on its own
-''' copy of the demo database (ADMIN = 1, DRA. LOPEZ = 2), set up as Sub Main leaves the module. The SMS gateway is
-''' the stand-in of stubs/sms started here on the port App.config names; the other station of the messaging is a
-''' UDP peer on loopback (App.config sends the messages to 127.0.0.1:59901).
+''' copy of the fresh database with an administrator (ADMIN = 1) and a doctor (DRA. LOPEZ = 2), set up as Sub Main
+''' leaves the module. The SMS gateway is the stand-in of stubs/sms, started here on the port App.config names; the
+''' other station of the messaging is a UDP peer on loopback (App.config sends the messages to 127.0.0.1:59901).
 ''' </summary>
 Public Class NotesTests
     Implements IDisposable
@@ -24,7 +24,7 @@ Public Class NotesTests
         Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
         carpeta = Path.Combine(Path.GetTempPath(), "lantevia_notas_" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(carpeta)
-        File.Copy(BaseDatosConstruida("LanteViaDemo.accdb"), carpeta & "LanteVia.accdb")
+        File.Copy(BaseDatosConstruida("LanteViaInicial.accdb"), carpeta & "LanteVia.accdb")
         carpetaDatosLanteVia = carpeta
         carpetaLocal = carpeta
         carpetaBase = carpeta
@@ -32,8 +32,16 @@ Public Class NotesTests
         ccLanteVia = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & carpeta & "LanteVia.accdb;" & pCredenciales
         DScomun = New DataSet
         UsuarioApp = New ClassEntidadUsuario
+        historiaClinicaUnica = False
         Dim modulo As Type = GetType(ClassUsuario).Assembly.GetType("LanteVia.ModuleLanteVia")
         modulo.GetField("claseBD", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New ClassBD)
+        ' The practice: its name, an administrator (1) and a doctor (2).
+        Ejecutar("UPDATE CONFI_VERTICAL SET VALOR1=@e WHERE CLAVE='EMPRESA'", New Dictionary(Of String, Object) From {{"@e", "Clínica Demostración S.L."}})
+        Ejecutar("UPDATE Usuarios SET NumColegiado=@n WHERE Id=2", New Dictionary(Of String, Object) From {{"@n", "280000000"}})
+        For Each usuario In {({1, "ADMIN", True}), ({2, "DRA. LOPEZ", False})}
+            Ejecutar("UPDATE Usuarios SET Nombre=@n, NombreCorto=@c, EjecutarPrograma=@e, Activo=@s, EsAdministrador=@a, EsMedico=@m WHERE Id=@id",
+                     New Dictionary(Of String, Object) From {{"@n", usuario(1) & " NOMBRE"}, {"@c", usuario(1)}, {"@e", True}, {"@s", True}, {"@a", usuario(2)}, {"@m", Not usuario(2)}, {"@id", usuario(0)}})
+        Next
         pConfiguracion = New ClaseSetup
         Assert.True(pConfiguracion.CargarVertical())
         Assert.True(CargaUsuarios())
@@ -229,6 +237,39 @@ Public Class NotesTests
         Assert.EndsWith("Gracias", texto)
         Entrar(2)
         Assert.True((New ClassNotas).HayNovedades())
+    End Sub
+
+    <Fact>
+    Public Sub FormNota_AbreLaHistoriaDelPacienteDeLaNota()
+        Dim cPaciente As New ClasePaciente
+        With cPaciente.EntidadPaciente
+            .PacienteNombre = "ANA"
+            .PacienteApellidos = "PÉREZ GIL"
+            .PacienteNif = "00000000T"
+            .PacienteFechaN = New Date(1980, 5, 1)
+            .PacienteAleta1 = "ALERGIA A PENICILINA"
+        End With
+        Assert.True(cPaciente.InsertarPaciente())
+        Dim nota As Nota = NuevaNota("Resultados", 2)
+        nota.IdPaciente = cPaciente.EntidadPaciente.PacienteCp
+        nota.Paciente = "PÉREZ GIL, ANA"
+        Dim id As Integer = (New ClassNotas).InsertarNuevaNota(nota)
+
+        Entrar(2)
+        historiaClinicaUnica = True
+        Dim f As New FormNota With {.Id = id}
+        f.Show()
+        f.ButtonAbrirHC.PerformClick()
+        ' The program's main window is the default instance FormMain (My.Forms, not visible from here).
+        Dim myProject As Type = GetType(FormNota).Assembly.GetType("LanteVia.My.MyProject")
+        Dim formularios As Object = myProject.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim principal As Form = formularios.GetType.GetProperty("FormMain").GetValue(formularios)
+        Dim hc As FormHCU = principal.MdiChildren.OfType(Of FormHCU).Single
+        Assert.Equal("FormHC" & nota.IdPaciente, hc.Name)
+        Assert.Equal(nota.IdPaciente, hc.pacienteCp)
+        Assert.Equal("PÉREZ GIL ANA", hc.pacienteNombre)
+        Assert.Equal("00000000T", hc.pacienteDni)
+        Assert.Equal("ALERGIA A PENICILINA", hc.pacienteAlertas(1))
     End Sub
 
     <Fact>
