@@ -422,6 +422,7 @@ Public Class NotesTests
     Public Sub Mensajeria_ATodosYAElegidos_LlegaAlOtroPuestoConSuColor()
         Ejecutar("UPDATE CONFI_HORIZONTAL SET NombrePC='PC1', UsarMensajeria=@s WHERE Estacion=1", New Dictionary(Of String, Object) From {{"@s", True}})
         Ejecutar("UPDATE CONFI_HORIZONTAL SET NombrePC='PC2', UsarMensajeria=@s WHERE Estacion=2", New Dictionary(Of String, Object) From {{"@s", True}})
+        Dim puestoAnterior As String = puestoNombre
         puestoNombre = "PC1"
         puestoPreferidosUDP = ""
         CrearSonido()
@@ -458,6 +459,7 @@ Public Class NotesTests
             Finally
                 f.OrdenCierreMDI = True
                 f.Close()
+                puestoNombre = puestoAnterior
             End Try
         End Using
     End Sub
