@@ -293,6 +293,30 @@ Public Class ClinicalTests
     End Sub
 
     <Fact>
+    Public Sub Medicamentos_Catalogo_LosCambiosSeGuardanAlCerrar()
+        Dim f As New FormMedicamentos
+        f.Show()
+        Dim t As DataTable = CType(f.Dgv.DataSource, DataTable)
+        t.Rows.Add(Nothing, "IBUPROFENO 600 MG", False, "1 cada 8 horas")
+        t.Rows(0)("Modo de Empleo") = "1 cápsula cada 12 horas"
+        ResponderMensaje(DialogResult.Yes)
+        f.Close()
+        Assert.Equal(3, CInt(Escalar("SELECT COUNT(*) FROM Medicamentos")))
+        Assert.Equal("1 cápsula cada 12 horas", Escalar("SELECT [Modo de Empleo] FROM Medicamentos WHERE [Nombre Comercial]='AMOXICILINA 500 MG CAPSULAS'"))
+    End Sub
+
+    <Fact>
+    Public Sub Laboratorios_NuevoGuardadoAlCerrarYOfrecidoEnLasSolicitudes()
+        Dim f As New FormLaboratorios
+        f.Show()
+        DScomun.Tables("Laboratorios").Rows.Add(Nothing, "LABORATORIO NORTE")
+        ResponderMensaje(DialogResult.Yes)
+        f.Close()
+        Assert.Equal(1, CInt(Escalar("SELECT COUNT(*) FROM Laboratorios WHERE Nombre='LABORATORIO NORTE'")))
+        Assert.Equal(2, DScomun.Tables("Laboratorios").Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub Receta_MedicamentoDelCatalogo_PasaAlTextoDeLaReceta()
         Dim f As New FormReceta With {.pacienteNombre = "Ana García Pérez"}
         f.Show()
