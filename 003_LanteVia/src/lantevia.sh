@@ -5,7 +5,7 @@
 # The data folder is prepared on each start where something is missing:
 #   SetupLanteVia.xml (data path LOCAL, database LanteVia.accdb, default user 1) and SetupSMS.xml (empty),
 #   Base/BBDD with the blank and demo databases (LanteViaInicial.accdb, LanteViaDemo.accdb; refreshed each start),
-#   RecetatorUSB/Base, and LanteVia.accdb as a copy of the blank database (the first start then asks for the
+#   RecetatorUSB/Base, Plantillas (the report template), the folders the PDFs are written to, and LanteVia.accdb as a copy of the blank database (the first start then asks for the
 #   company data or loads the demo).
 # stubs/cmd (Windows' cmd and robocopy for the backup) goes first on PATH.
 # Without a display: xvfb-run -a ./lantevia.sh
@@ -14,7 +14,8 @@ OUT=$(cd "$(dirname "$0")" && pwd)
 RUN=${LANTEVIA_RUN:-$OUT/run}
 DATOS="$RUN/Lanletec/LanteVia"
 
-mkdir -p "$DATOS/Base/BBDD" "$DATOS/RecetatorUSB"
+mkdir -p "$DATOS/Base/BBDD" "$DATOS/RecetatorUSB" "$DATOS/Justificantes" "$DATOS/Pruebas" "$DATOS/Informes" "$DATOS/Consentimientos"
+[ -d "$DATOS/Plantillas" ] || cp -r "$OUT/Plantillas" "$DATOS/"
 [ -f "$DATOS/SetupLanteVia.xml" ] || cp "$OUT/SetupLanteVia.xml" "$DATOS/"
 [ -f "$DATOS/SetupSMS.xml" ] || cp "$OUT/SetupSMS.xml" "$DATOS/"
 cp "$OUT/Base/BBDD/LanteViaInicial.accdb" "$OUT/Base/BBDD/LanteViaDemo.accdb" "$DATOS/Base/BBDD/"
