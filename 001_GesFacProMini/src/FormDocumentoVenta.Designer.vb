@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
-Partial Class FormDPresupuesto
+Partial Class FormDocumentoVenta
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -119,7 +119,7 @@ Partial Class FormDPresupuesto
         Me.ButtonCancelar.Text = "Cancelar"
         Me.ButtonCancelar.UseVisualStyleBackColor = True
         '
-        'FormDPresupuesto
+        'FormDocumentoVenta
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -135,8 +135,8 @@ Partial Class FormDPresupuesto
         Me.Controls.Add(Me.LabelTotal)
         Me.Controls.Add(Me.ButtonGrabar)
         Me.Controls.Add(Me.ButtonCancelar)
-        Me.Name = "FormDPresupuesto"
-        Me.Text = "Presupuesto"
+        Me.Name = "FormDocumentoVenta"
+        Me.Text = "Factura"
         CType(Me.DataGridViewLineas, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
