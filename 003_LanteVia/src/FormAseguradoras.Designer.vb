@@ -22,6 +22,8 @@ Partial Class FormAseguradoras
         Me.components = New System.ComponentModel.Container()
         Me.LabelTitulo = New System.Windows.Forms.Label()
         Me.Dgv = New System.Windows.Forms.DataGridView()
+        Me.TextBoxNueva = New System.Windows.Forms.TextBox()
+        Me.ButtonAnadir = New System.Windows.Forms.Button()
         Me.LabelMensajin = New System.Windows.Forms.Label()
         Me.TimerMensajin = New System.Windows.Forms.Timer(Me.components)
         Me.SuspendLayout()
@@ -35,13 +37,30 @@ Partial Class FormAseguradoras
         Me.LabelTitulo.TabIndex = 0
         Me.LabelTitulo.Text = "Aseguradoras"
         '
+        'TextBoxNueva
+        '
+        Me.TextBoxNueva.Location = New System.Drawing.Point(10, 32)
+        Me.TextBoxNueva.MaxLength = 100
+        Me.TextBoxNueva.Name = "TextBoxNueva"
+        Me.TextBoxNueva.Size = New System.Drawing.Size(360, 20)
+        Me.TextBoxNueva.TabIndex = 3
+        '
+        'ButtonAnadir
+        '
+        Me.ButtonAnadir.Location = New System.Drawing.Point(380, 30)
+        Me.ButtonAnadir.Name = "ButtonAnadir"
+        Me.ButtonAnadir.Size = New System.Drawing.Size(90, 23)
+        Me.ButtonAnadir.TabIndex = 4
+        Me.ButtonAnadir.Text = "Añadir"
+        '
         'Dgv
         '
-        Me.Dgv.Location = New System.Drawing.Point(10, 32)
+        Me.Dgv.Location = New System.Drawing.Point(10, 60)
         Me.Dgv.Name = "Dgv"
-        Me.Dgv.Size = New System.Drawing.Size(460, 380)
+        Me.Dgv.Size = New System.Drawing.Size(460, 352)
         Me.Dgv.TabIndex = 1
         Me.Dgv.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Dgv.AllowUserToAddRows = False
         Me.Dgv.AllowUserToDeleteRows = False
         Me.Dgv.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         '
@@ -65,6 +84,8 @@ Partial Class FormAseguradoras
         Me.ClientSize = New System.Drawing.Size(480, 445)
         Me.Controls.Add(Me.LabelMensajin)
         Me.Controls.Add(Me.Dgv)
+        Me.Controls.Add(Me.ButtonAnadir)
+        Me.Controls.Add(Me.TextBoxNueva)
         Me.Controls.Add(Me.LabelTitulo)
         Me.Name = "FormAseguradoras"
         Me.Text = "Aseguradoras"
@@ -75,6 +96,8 @@ Partial Class FormAseguradoras
 
     Friend WithEvents LabelTitulo As System.Windows.Forms.Label
     Friend WithEvents Dgv As System.Windows.Forms.DataGridView
+    Friend WithEvents TextBoxNueva As System.Windows.Forms.TextBox
+    Friend WithEvents ButtonAnadir As System.Windows.Forms.Button
     Friend WithEvents LabelMensajin As System.Windows.Forms.Label
     Friend WithEvents TimerMensajin As System.Windows.Forms.Timer
 End Class

@@ -46,13 +46,23 @@ Public Class FormAseguradoras
     End Sub
 
     ''' <summary>
+    ''' Las altas entran por la caja de texto: la fila nueva de la rejilla pierde lo tecleado en Mono.
+    ''' </summary>
+    Private Sub ButtonAnadir_Click(sender As Object, e As EventArgs) Handles ButtonAnadir.Click
+        If String.IsNullOrEmpty(TextBoxNueva.Text.Trim) Then
+            Mensajin("EL VALOR DE LA CELDA ES OBLIGATORIO")
+            Exit Sub
+        End If
+        Dim fila As DataRow = DScomun.Tables(tabla).NewRow()
+        fila("Aseguradora") = TextBoxNueva.Text.Trim
+        DScomun.Tables(tabla).Rows.Add(fila)
+        TextBoxNueva.Clear()
+    End Sub
+
+    ''' <summary>
     ''' Graba los cambios de la tabla Aseguradoras y vuelve a cargar dicAseguradoras.
     ''' </summary>
     Public Function GrabarCambios() As Boolean
-        'Una fila nueva sin nombre no se graba
-        For Each fila As DataRow In DScomun.Tables(tabla).Select("", "", DataViewRowState.Added)
-            If String.IsNullOrEmpty(fila("Aseguradora").ToString.Trim) Then fila.Delete()
-        Next
         Dim dtCambios As DataTable = DScomun.Tables(tabla).GetChanges()
         If dtCambios Is Nothing OrElse dtCambios.Rows.Count = 0 Then Return False
 
@@ -87,7 +97,6 @@ Public Class FormAseguradoras
     End Sub
 
     Private Sub Dgv_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles Dgv.CellValidating
-        If Dgv.CurrentRow.IsNewRow Then Exit Sub
         If Dgv.Columns(e.ColumnIndex).Name = "Aseguradora" Then
             If String.IsNullOrEmpty(CStr(e.FormattedValue)) Then
                 Mensajin("EL VALOR DE LA CELDA ES OBLIGATORIO")

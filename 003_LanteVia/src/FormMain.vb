@@ -1389,7 +1389,7 @@ Public Class FormMain
                             Proceso_Nue_imagen.DrawImage(imagenJPG, New Rectangle(0, 0, nuevaImagenJPG.Width, nuevaImagenJPG.Height), 0, 0, imagenJPG.Width, imagenJPG.Height, GraphicsUnit.Pixel)
                             ' The path is built by concatenation, so carpetaDatosLanteVia must end
                             ' with a path separator.
-                            nuevaImagenJPG.Save(String.Concat(carpetaDatosLanteVia, "Logo.jpg"), ImageFormat.Jpeg)
+                            GuardarImagen(nuevaImagenJPG, String.Concat(carpetaDatosLanteVia, "Logo.jpg"), ImageFormat.Jpeg)
                         Else
                             My.Computer.FileSystem.CopyFile(archEntrada, String.Concat(carpetaDatosLanteVia, "Logo.jpg"), True)
                         End If
@@ -1407,7 +1407,7 @@ Public Class FormMain
                             Proceso_Nue_imagen.InterpolationMode = InterpolationMode.HighQualityBicubic
                             Proceso_Nue_imagen.PixelOffsetMode = PixelOffsetMode.HighQuality
                             Proceso_Nue_imagen.DrawImage(imagenJPG, New Rectangle(0, 0, nuevaImagenJPG.Width, nuevaImagenJPG.Height), 0, 0, imagenJPG.Width, imagenJPG.Height, GraphicsUnit.Pixel)
-                            nuevaImagenJPG.Save(String.Concat(carpetaDatosLanteVia, "Logo.jpg"), ImageFormat.Jpeg)
+                            GuardarImagen(nuevaImagenJPG, String.Concat(carpetaDatosLanteVia, "Logo.jpg"), ImageFormat.Jpeg)
                         Else
                             My.Computer.FileSystem.CopyFile(archEntrada, String.Concat(carpetaDatosLanteVia, "Logo.jpg"), True)
 
@@ -1445,7 +1445,7 @@ Public Class FormMain
                             Proceso_Nue_imagen.InterpolationMode = InterpolationMode.HighQualityBicubic
                             Proceso_Nue_imagen.PixelOffsetMode = PixelOffsetMode.HighQuality
                             Proceso_Nue_imagen.DrawImage(imagenJPG, New Rectangle(0, 0, nuevaImagenJPG.Width, nuevaImagenJPG.Height), 0, 0, imagenJPG.Width, imagenJPG.Height, GraphicsUnit.Pixel)
-                            nuevaImagenJPG.Save(String.Concat(carpetaDatosLanteVia, "Logo.png"), ImageFormat.Png)
+                            GuardarImagen(nuevaImagenJPG, String.Concat(carpetaDatosLanteVia, "Logo.png"), ImageFormat.Png)
                         Else
                             My.Computer.FileSystem.CopyFile(archEntrada, String.Concat(carpetaDatosLanteVia, "Logo.png"), True)
                         End If
@@ -1461,7 +1461,7 @@ Public Class FormMain
                             Proceso_Nue_imagen.InterpolationMode = InterpolationMode.HighQualityBicubic
                             Proceso_Nue_imagen.PixelOffsetMode = PixelOffsetMode.HighQuality
                             Proceso_Nue_imagen.DrawImage(imagenJPG, New Rectangle(0, 0, nuevaImagenJPG.Width, nuevaImagenJPG.Height), 0, 0, imagenJPG.Width, imagenJPG.Height, GraphicsUnit.Pixel)
-                            nuevaImagenJPG.Save(String.Concat(carpetaDatosLanteVia, "Logo.png"), ImageFormat.Png)
+                            GuardarImagen(nuevaImagenJPG, String.Concat(carpetaDatosLanteVia, "Logo.png"), ImageFormat.Png)
                         Else
                             My.Computer.FileSystem.CopyFile(archEntrada, String.Concat(carpetaDatosLanteVia, "Logo.png"), True)
 
@@ -1641,7 +1641,7 @@ Public Class FormMain
                             Proceso_Nue_imagen.InterpolationMode = InterpolationMode.HighQualityBicubic
                             Proceso_Nue_imagen.PixelOffsetMode = PixelOffsetMode.HighQuality
                             Proceso_Nue_imagen.DrawImage(imagenJPG, New Rectangle(0, 0, nuevaImagenJPG.Width, nuevaImagenJPG.Height), 0, 0, imagenJPG.Width, imagenJPG.Height, GraphicsUnit.Pixel)
-                            nuevaImagenJPG.Save(String.Concat(carpetaTarget, "LogoColegio.jpg"), ImageFormat.Jpeg)
+                            GuardarImagen(nuevaImagenJPG, String.Concat(carpetaTarget, "LogoColegio.jpg"), ImageFormat.Jpeg)
                         Else
                             My.Computer.FileSystem.CopyFile(archEntrada, String.Concat(carpetaTarget, "LogoColegio.jpg"), True)
 
@@ -1658,7 +1658,7 @@ Public Class FormMain
                             Proceso_Nue_imagen.InterpolationMode = InterpolationMode.HighQualityBicubic
                             Proceso_Nue_imagen.PixelOffsetMode = PixelOffsetMode.HighQuality
                             Proceso_Nue_imagen.DrawImage(imagenJPG, New Rectangle(0, 0, nuevaImagenJPG.Width, nuevaImagenJPG.Height), 0, 0, imagenJPG.Width, imagenJPG.Height, GraphicsUnit.Pixel)
-                            nuevaImagenJPG.Save(String.Concat(carpetaTarget, "LogoColegio.jpg"), ImageFormat.Jpeg)
+                            GuardarImagen(nuevaImagenJPG, String.Concat(carpetaTarget, "LogoColegio.jpg"), ImageFormat.Jpeg)
                         Else
                             My.Computer.FileSystem.CopyFile(archEntrada, String.Concat(carpetaTarget, "LogoColegio.jpg"), True)
 
@@ -1687,7 +1687,7 @@ Public Class FormMain
                             Proceso_Nue_imagen.InterpolationMode = InterpolationMode.HighQualityBicubic
                             Proceso_Nue_imagen.PixelOffsetMode = PixelOffsetMode.HighQuality
                             Proceso_Nue_imagen.DrawImage(imagenJPG, New Rectangle(0, 0, nuevaImagenJPG.Width, nuevaImagenJPG.Height), 0, 0, imagenJPG.Width, imagenJPG.Height, GraphicsUnit.Pixel)
-                            nuevaImagenJPG.Save(String.Concat(carpetaTarget, "LogoColegio.png"), ImageFormat.Png)
+                            GuardarImagen(nuevaImagenJPG, String.Concat(carpetaTarget, "LogoColegio.png"), ImageFormat.Png)
                         Else
                             My.Computer.FileSystem.CopyFile(archEntrada, String.Concat(carpetaTarget, "LogoColegio.png"), True)
                         End If
@@ -1703,7 +1703,7 @@ Public Class FormMain
                             Proceso_Nue_imagen.InterpolationMode = InterpolationMode.HighQualityBicubic
                             Proceso_Nue_imagen.PixelOffsetMode = PixelOffsetMode.HighQuality
                             Proceso_Nue_imagen.DrawImage(imagenJPG, New Rectangle(0, 0, nuevaImagenJPG.Width, nuevaImagenJPG.Height), 0, 0, imagenJPG.Width, imagenJPG.Height, GraphicsUnit.Pixel)
-                            nuevaImagenJPG.Save(String.Concat(carpetaTarget, "LogoColegio.png"), ImageFormat.Png)
+                            GuardarImagen(nuevaImagenJPG, String.Concat(carpetaTarget, "LogoColegio.png"), ImageFormat.Png)
                         Else
                             My.Computer.FileSystem.CopyFile(archEntrada, String.Concat(carpetaTarget, "LogoColegio.png"), True)
 

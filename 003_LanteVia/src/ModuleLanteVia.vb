@@ -1617,6 +1617,15 @@ Module ModuleLanteVia
 
         Return rutaLogo
     End Function
+    ''' <summary>
+    ''' Saves through a FileStream: Mono's native Image.Save(path) does not map the program's
+    ''' backslash paths (MONO_IOMAP), and the logo would land under a wrong file name.
+    ''' </summary>
+    Public Sub GuardarImagen(imagen As Image, ruta As String, formato As Imaging.ImageFormat)
+        Using fs As New FileStream(ruta, FileMode.Create)
+            imagen.Save(fs, formato)
+        End Using
+    End Sub
     Public Function ConvertiImagenBytes(rutaImagen As String) As Byte()
         Dim imgEnBytes As Byte() = Nothing
 

@@ -336,9 +336,8 @@ Public Class StartTests
         Assert.True(CargarAseguradoras())
         Dim f As New FormAseguradoras
         f.Show()
-        Dim fila As DataRow = DScomun.Tables("Aseguradoras").NewRow()
-        fila("Aseguradora") = "MUTUA EJEMPLO"
-        DScomun.Tables("Aseguradoras").Rows.Add(fila)
+        f.TextBoxNueva.Text = "MUTUA EJEMPLO"
+        f.ButtonAnadir.PerformClick()
 
         Assert.True(f.GrabarCambios())
         Assert.Contains("MUTUA EJEMPLO", dicAseguradoras.Values)
@@ -389,5 +388,41 @@ Public Class StartTests
         Assert.True((New ClassBD).ComprobarExistenciaTabla("Script002", "Id"))
         Assert.Equal("2", pConfiguracion.Vertical("ID_ULTIMO_SCRIPT", False))
         Assert.Single(Directory.GetFiles(Path.Combine(carpeta, "Base", "BBDD"), "*.bak"))
+    End Sub
+
+    ' ---------------------------------------------------------------- logo
+
+    <Fact>
+    Public Sub CargarLogotipo_SeGuardaReducidoEnLaCarpetaDeDatos()
+        ' The data folder ends in a backslash, as CargarSetUpPuestoXml leaves it.
+        carpetaDatosLanteVia = carpeta.TrimEnd(Path.DirectorySeparatorChar) & "\"
+        Directory.CreateDirectory(carpeta & "RecetatorUSB")
+        Dim original As String = carpeta & "consulta.png"
+        Using imagen As New Bitmap(400, 100)
+            imagen.Save(original, Imaging.ImageFormat.Png)
+        End Using
+        ' Mono's file dialog and message box are forms: the file name is typed and both are answered.
+        Dim reloj As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler reloj.Tick, Sub()
+                                   For Each dialogo As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToList()
+                                       Dim controles As List(Of Control) = dialogo.Controls.Cast(Of Control).ToList()
+                                       If dialogo.GetType.Name = "DialogForm" Then
+                                           controles.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = original
+                                           controles.OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
+                                       ElseIf dialogo.GetType.Name = "MessageBoxForm" Then
+                                           dialogo.DialogResult = DialogResult.OK
+                                       End If
+                                   Next
+                               End Sub
+        reloj.Start()
+        Using f As New FormMain
+            f.MenuCargarLogo.PerformClick()
+        End Using
+        reloj.Dispose()
+
+        Using logo As Image = Image.FromFile(carpeta & "Logo.png")
+            Assert.Equal(New Size(200, 50), logo.Size)
+        End Using
+        Assert.True(File.Exists(Path.Combine(carpeta, "RecetatorUSB", "LogoColegiado.png")))
     End Sub
 End Class
