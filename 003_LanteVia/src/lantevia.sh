@@ -8,6 +8,7 @@
 #   RecetatorUSB/Base, Plantillas (the report template), the folders the PDFs are written to, and LanteVia.accdb as a copy of the blank database (the first start then asks for the
 #   company data or loads the demo).
 # stubs/cmd (Windows' cmd and robocopy for the backup) goes first on PATH.
+# LANG is Spanish, as the program expects (dates, decimal comma).
 # Without a display: xvfb-run -a ./lantevia.sh
 set -e
 OUT=$(cd "$(dirname "$0")" && pwd)
@@ -23,4 +24,4 @@ cp "$OUT/Base/BBDD/LanteViaInicial.accdb" "$OUT/Base/BBDD/LanteViaDemo.accdb" "$
 [ -f "$DATOS/LanteVia.accdb" ] || cp "$DATOS/Base/BBDD/LanteViaInicial.accdb" "$DATOS/LanteVia.accdb"
 
 cd "$OUT"
-SystemDrive=$RUN MONO_IOMAP=all PATH="$OUT/stubs/cmd:$PATH" exec mono "$OUT/LanteVia.exe" "$@"
+SystemDrive=$RUN MONO_IOMAP=all LANG=es_ES.UTF-8 PATH="$OUT/stubs/cmd:$PATH" exec mono "$OUT/LanteVia.exe" "$@"
